@@ -1,0 +1,4 @@
+Public Class QBOAPIV3
+
+
+End Class
