@@ -138,7 +138,7 @@ errhandler:
             Dim aOp As String = ""
             Dim aValue As String = ""
             Dim ItemList As List(Of Item)
-            ItemList = QBAPIItemQuerySub(ItemName, ItemObj, pListId, IsItemQuery, MaxRecords, QBFilterCollAR, ItemActive, IncludeSubItems, ItemSKU, pMatchCriterion, pCritical, pCriticalValue, CaseSens, SortOrder, pAddToQuery, Nothing, ItemCount, pItemTag, pItemType, pIncomeAcct, pBillMat, MatchItemName, aColName, aOp, aValue)
+            ItemList = QBAPIItemQuerySub(ItemName, ItemID, pListId, IsItemQuery, pCol:=QBFilterCollAR, pMatchCriteria:=pMatchCriterion, pOutCnt:=ItemCount, pOutItemNdx:=pItemTag, pOutOrType:=pItemType, pOutObj:=ItemObj)
             If ItemList Is Nothing OrElse ItemList.Count < 1 Then
                 pOutReason = "item not found " & pItemName
                 GoTo DoExit

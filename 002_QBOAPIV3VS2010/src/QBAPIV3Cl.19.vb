@@ -350,14 +350,14 @@ ErrorHandler:
             pOutConsumerSecret = TheConsumerSecret
 
             If TheConsumerKey = "" Then
-                If Configuration.ConfigurationSettings.AppSettings("consumerKey") IsNot Nothing Then
-                    pOutConsumerKey = Configuration.ConfigurationSettings.AppSettings("consumerKey").ToString
+                If System.Configuration.ConfigurationSettings.AppSettings("consumerKey") IsNot Nothing Then
+                    pOutConsumerKey = System.Configuration.ConfigurationSettings.AppSettings("consumerKey").ToString
                 End If
             End If
 
             If TheConsumerSecret = "" Then
-                If Configuration.ConfigurationSettings.AppSettings("consumerSecret") IsNot Nothing Then
-                    pOutConsumerSecret = Configuration.ConfigurationSettings.AppSettings("consumerSecret").ToString
+                If System.Configuration.ConfigurationSettings.AppSettings("consumerSecret") IsNot Nothing Then
+                    pOutConsumerSecret = System.Configuration.ConfigurationSettings.AppSettings("consumerSecret").ToString
                 End If
             End If
 

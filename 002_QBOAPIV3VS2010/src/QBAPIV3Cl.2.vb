@@ -6,7 +6,6 @@ Imports Intuit.Ipp.QueryFilter
 
 Partial Public Class QBAPIV3Cl
 
-    Public Const qbErrNotInVer As Integer = &H8004030B
 
     Private Function DoAddCreditMemo(Optional ByRef pOutReason As String = "") As Boolean
         Dim Realm As String = ""

@@ -17,7 +17,6 @@ Imports DevDefined.OAuth.Framework
 Imports System.Security.Cryptography.X509Certificates
 
 Partial Public Class QBAPIV3Cl
-    Public Const qbErrNotInVer As Integer = &H8004040B ' Not-in-version error. The version of QBFC used by the application or the QuickBooks Company File is too low. QBFC 3.0 or a newer version of QuickBooks is required
     '   --- these collections have to be module level
 
     ' --- communication vars

@@ -19,7 +19,6 @@ Imports DevDefined.OAuth.Storage.Basic
 Imports EDI.DB
 Partial Public Class QBAPIV3Cl
 
-    Public Const qbErrNotInVer = &H8004030B
 
     Public Shared Function QBAPITaxLineAddUS(ByVal pTaxCode As String, ByVal pTaxCodeID As String, Optional ByVal pTaxIncludedStr As String = "", Optional ByVal pAmtStr As String = "", Optional ByVal pTaxLetQBODo As Boolean = False, Optional ByRef pSalesItemLineDetail As Intuit.Ipp.Data.SalesItemLineDetail = Nothing, Optional ByVal pUpdateItemLine As Boolean = True, Optional ByVal pDefaultTaxCode As String = "", Optional ByVal pSetDefaultTaxCode As Boolean = False, Optional ByRef pOutReason As String = "") As Intuit.Ipp.Data.TxnTaxDetail
         QBAPITaxLineAddUS = Nothing

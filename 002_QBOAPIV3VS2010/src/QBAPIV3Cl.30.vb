@@ -61,7 +61,7 @@ Partial Public Class QBAPIV3Cl
         lIncludeLimit = Remainder
         lMaxResults = ""
         Dim lMaxNum As Integer
-        If pMaxResults <> "" AndAlso Integer.TryParse(pMaxResults, lMaxNum) Then lMaxResults = lMaxNum.ToString(Globalization.CultureInfo.InvariantCulture)
+        If pMaxResults <> "" AndAlso Integer.TryParse(pMaxResults, lMaxNum) Then lMaxResults = lMaxNum.ToString(System.Globalization.CultureInfo.InvariantCulture)
         fnDebug("AB API Credit Memo Query Sub Entered name=" & pName & " Doc=" & pDocNum & " id=" & pId & " txndatefrom=" & pTxnDateFrom &
                 " txdateto=" & pTxnDateTo & " moddatefrom" & pModDateFrom & " ModTimeFrom=" & pModTimeFrom & " ModDateTo=" &
                 pModDateTo & " ModTimeTo=" & pModTimeTo, 5, False, True, True, False, False)
@@ -241,7 +241,7 @@ ExitQuery:
         Dim obj As Object = Nothing
         Dim lMaxNum As Integer
         lMaxResults = ""
-        If Integer.TryParse(pMaxResults, lMaxNum) Then lMaxResults = lMaxNum.ToString(Globalization.CultureInfo.InvariantCulture)
+        If Integer.TryParse(pMaxResults, lMaxNum) Then lMaxResults = lMaxNum.ToString(System.Globalization.CultureInfo.InvariantCulture)
         Dim lWhere As String = " WHERE "
         Try
             lSQL = "SELECT * FROM Bill "

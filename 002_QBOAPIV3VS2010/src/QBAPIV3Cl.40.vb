@@ -10,7 +10,6 @@ Imports Intuit.Ipp.Security
 
 Partial Public Class QBAPIV3Cl
 
-    Public Shared ClassListOf As List(Of [Class])
 
     Public Shared Function CheckClassBounds(Optional ByRef pNew As Boolean = False _
         , Optional ByRef pInitVal As Integer = 50 _

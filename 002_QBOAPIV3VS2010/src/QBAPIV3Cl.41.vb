@@ -13,7 +13,6 @@ Imports System.Xml.Serialization
 
 Partial Public Class QBAPIV3Cl
 
-    Public Const qbErrNotInVer As Integer = &H8004030B
 
     Public Function GetItemRetFromOrType1(ByRef pOrItemRet As Intuit.Ipp.Data.Item, Optional ByRef pAddItemX As Boolean = False,
                                         Optional ByRef pUpdateItemX As Boolean = False,

@@ -1,5 +1,4 @@
 Partial Public Class QBAPIV3Cl
-    Public Const qbErrNotInVer = &H8004030B
 
     '  Initialize the item name and other attribute arrays.
 

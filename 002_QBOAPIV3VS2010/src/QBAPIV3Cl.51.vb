@@ -319,7 +319,7 @@ ErrHandler:
         If pDueDate <> "" Then
             If Not DateTime.TryParse(pDueDate, lValid) Then
                 pOutReason = "Invalid Due date " & pDueDate
-                lblMsg.Text = lblMsg.Text & pOutReason
+                CommonStubNew.lblMsg_Text = CommonStubNew.lblMsg_Text & pOutReason
                 Exit Function
             Else
                 pOutRefundReceipt.DueDate = lValid

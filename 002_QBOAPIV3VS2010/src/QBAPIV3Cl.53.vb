@@ -15,12 +15,17 @@ Partial Public Class QBAPIV3Cl
         mcStartsWith = 0
         mcContains = 1
         mcEndsWith = 2
+        LikeCriteria = mcContains
+        mcNone = -4
+        None = mcNone
+        NotSet = mcNone
     End Enum
 
     Public Enum enPaidStatus
         psAll = 0
         psPaidOnly = 1
         psNotPaidOnly = 2
+        All = psAll
     End Enum
 
 

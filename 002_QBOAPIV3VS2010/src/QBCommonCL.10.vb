@@ -1,6 +1,5 @@
 Partial Public Class QBCommonCL
 
-    Public Const qbErrNotInVer As Integer = -2147220725
 
     Public Function CreditMemoQuerySub(Optional ByVal pName As String = "", Optional ByVal pRefNo As String = "", Optional _
                                        ByVal pGetLines As Boolean = True, Optional ByVal pShipMeth As String = "", Optional ByVal pTxnID As String = "", Optional ByVal pGetLinked As Boolean = True, Optional ByVal pFromTxnDate As String = "", _
@@ -34,7 +33,7 @@ Partial Public Class QBCommonCL
 
         QBOpen()
 
-        CreditMemoRetList = QBAPIV3Cl.QBAPICreditMemoQuerySub(pName:=pName, pTxnID:=pTxnID, pRefNo:=pRefNo, pFromTxnDate:=pFromTxnDate, pToTxnDate:=pToTxnDate, pFromModDate:=pFromModDate, pFromModTime:=pFromModTime, pToModDate:=pToModDate, pToModTime:=pToModTime, pColLines:=Nothing, pCol:=Nothing, pTxnIDAR:=pTxnIDAR, pOutTxnID:=pOutTxnID, pOutEditSequence:=pOutEditSequence, pOutRetObj:=Nothing, pOpenedStr:=pOpenedStr, pOutReason:=pOutReason)
+        CreditMemoRetList = QBAPIV3Cl.QBAPICreditMemoQuerySub(pName:=pName, pId:=pTxnID, pDocNum:=pRefNo, pTxnDateFrom:=pFromTxnDate, pTxnDateTo:=pToTxnDate, pModDateFrom:=pFromModDate, pModTimeFrom:=pFromModTime, pModDateTo:=pToModDate, pModTimeTo:=pToModTime, pIDAR:=pTxnIDAR, pOutID:=pOutTxnID, pOutSyncToken:=pOutEditSequence, pOutRetObj:=Nothing, pOpenStr:=pOpenedStr, pOutReason:=pOutReason)
 
         tB = Not CommonStubNew.aIsNothingOrEmpty(CreditMemoRetList)
         If tB Then

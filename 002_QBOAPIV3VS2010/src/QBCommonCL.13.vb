@@ -11,7 +11,6 @@ Imports Intuit.Ipp.Exception
 
 Partial Public Class QBCommonCL
 
-    Public Const qbErrNotInVer As Integer = -2147220725
 
     Function InvoiceAddSub(Optional ByRef pName As String = "", Optional ByVal pDate As String = "", _
        Optional ByVal pMemo As String = "", Optional ByVal pCustomerMsg As String = "", Optional ByVal pPending As String = "", _

@@ -13,7 +13,6 @@ Imports System.Collections.Generic
 Partial Public Class QBCommonCL
 
   ' Sales related objects
-  Public Const qbErrNotInVer As Integer = -2147220725
 
 
   Public Function OrderAddSub( _

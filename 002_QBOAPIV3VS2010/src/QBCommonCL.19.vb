@@ -16,7 +16,6 @@ Partial Public Class QBCommonCL
     '------------------------------------------------------------------------------------------------------------------------ +
 
 
-    Public Const qbErrNotInVer As Integer = -2147220725
 
 #End Region
 

@@ -15,7 +15,6 @@ Imports Intuit.Ipp.Security
 
 Partial Public Class QBCommonCL
 
-    Public Const Bill As [String] = "BILL"
 
 #Region "Declrations independent of QB Connection type, QBStg"
     Public aQB As New QBAPIV3Cl

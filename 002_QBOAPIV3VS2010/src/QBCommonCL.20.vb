@@ -8,7 +8,6 @@ Imports Intuit.Ipp.DataService
 
 Partial Public Class QBCommonCL
 
-    Public Const qbErrNotInVer As Integer = -2147220725
 
     Public Function TrnsSalesTaxLineAddSub(ByRef pObj As Object, ByRef pCust As String, Optional ByRef pDate As String = "", Optional ByRef pItem As String = "", Optional ByRef pQty As String = "", Optional ByRef pPrice As String = "", Optional ByRef pAmt As String = "", Optional ByRef pDesc As String = "", Optional ByRef pDoTax As Object = True, Optional ByRef pPending As String = "", Optional ByRef pShipMethod As String = "", Optional ByRef pTemplate As String = "", Optional ByRef pRep As String = "", Optional ByRef pClass As String = "", Optional ByRef pClassListID As String = "", Optional ByRef pLineClass As String = "", Optional ByRef pLineClassListID As String = "", Optional ByRef pServiceDate As String = "", Optional ByRef pGroup As Object = False, Optional ByRef pAccnt As String = "", Optional ByVal pAllowBlankRefNO As Boolean = False, Optional ByVal pPoNum As String = "", Optional ByRef pOutReason As String = "") As Boolean
         '   Add Tax Line

@@ -18,7 +18,6 @@ Imports Intuit.Ipp.Exception
 
 Partial Public Class QBCommonCL
 
-    Public Const qbErrNotInVer As Integer = &H8004030B
 
     Public Function ItemServiceAddSub(ByVal pName As String, ByVal pDesc As String, ByVal pPrice As String, ByVal pAccnt As String, Optional ByVal pAccntId As String = "",
      Optional ByVal pAccntExpense As String = "", Optional ByVal pAccntExpenseId As String = "", Optional ByVal pAccntAsset As String = "", Optional pAccntAssetId As String = "", _

@@ -14,7 +14,6 @@ Imports Intuit.Ipp.DataService
 Partial Public Class QBCommonCL
 
 
-    Public Const qbErrNotInVer As Integer = -2147220725
 
 #Region "Items or Products"
 

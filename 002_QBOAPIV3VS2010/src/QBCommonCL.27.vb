@@ -16,7 +16,6 @@ Imports DevDefined.OAuth.Framework
 
 Partial Public Class QBCommonCL
 
-    Public Const qbErrNotInVer As Integer = -2147220725
 
 
     Public Function ItemInventoryAssemblyModSub(ByRef pListID As Object, ByRef pEditSequence As String, Optional ByRef pName As Object = "", Optional ByRef pParent As Object = "", Optional ByRef pDesc As Object = "", Optional ByRef pPrice As Object = "", Optional ByRef pAccnt As Object = "", Optional ByRef pAccntCOGS As Object = Nothing, Optional ByRef pAccntAsset As Object = "", Optional ByRef pTax As Object = "", Optional ByRef pOutReason As String = "") As Boolean

@@ -13,8 +13,6 @@ Imports System.Xml
 
 Imports System.Collections.Generic
 Partial Public Class QBCommonCL
-    Public Const qbErrNotInVer As Integer = &H8004030B
-    Public Const qbErrOENoConn As Integer = &H80040420
     '----------
     '-------------
 

@@ -11,11 +11,8 @@ Imports Intuit.Ipp.Security
 
 
 Partial Public Class QBCommonCL
-    Public Const qbErrNotInVer As Integer = &H8004030B
 
-    Public ClassRet As Intuit.Ipp.Data.Class
 
-    Public ClassAdd As Intuit.Ipp.Data.Class
 
 
 

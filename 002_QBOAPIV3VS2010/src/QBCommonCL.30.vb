@@ -8,8 +8,6 @@ Imports Intuit.Ipp.DataService
 Imports System.Collections.ObjectModel
 Imports System.Xml
 Partial Public Class QBCommonCL
-    Public Const qbErrNotInVer As Integer = -2147220725
-    Public Const qbErrOENoConn As Integer = -2147220448
 
 #Region "Item"
 #End Region

@@ -174,7 +174,7 @@ Err_Renamed:
     Optional ByRef pMaxNum As String = "",
     Optional ByRef pPaidStatus As String = "",
     Optional ByRef pItemTypeStrAR() As String = Nothing,
-    Optional ByRef pVendorAR = Nothing,
+    Optional ByRef pVendorAR As Object = Nothing,
     Optional ByRef pVendorListIDar() As String = Nothing,
     Optional ByRef pRefNoAR() As String = Nothing,  'can pass in an array of refnos
     Optional ByRef pClear As Boolean = True, 'clear the collection

@@ -34,7 +34,7 @@ Partial Public Class QBCommonCL
                                "", Optional ByVal pTxnDate As String = "", Optional ByVal pRefNo As String = "", Optional ByVal pMemo As String = "", _
                                Optional ByVal pClass As String = "", Optional ByVal pClassListId As String = "", Optional ByVal pTerms As String = _
                                "", Optional ByVal pTermsListId As String = "", Optional ByVal pCust As String = "", Optional ByVal pCustListId As String = _
-                               "", Optional ByVal pToPrint As Object = Nothing, Optional ByVal pAccntPayable As String = "", Optional ByVal pAccntPayableListId As String = "", Optional ByRef pRequestMsgSet = Nothing, Optional ByVal pDueDate As String = "", Optional ByVal pDepartment As String = "", Optional ByVal pDepartmentListId As String = "", Optional ByVal pAmt As String = "", Optional ByVal pAllowDupDocNum As Boolean = False, Optional ByVal pIncludeQueryParam As List(Of String) = Nothing, Optional ByRef pOutReason As String = "") As Boolean
+                               "", Optional ByVal pToPrint As Object = Nothing, Optional ByVal pAccntPayable As String = "", Optional ByVal pAccntPayableListId As String = "", Optional ByRef pRequestMsgSet As Object = Nothing, Optional ByVal pDueDate As String = "", Optional ByVal pDepartment As String = "", Optional ByVal pDepartmentListId As String = "", Optional ByVal pAmt As String = "", Optional ByVal pAllowDupDocNum As Boolean = False, Optional ByVal pIncludeQueryParam As List(Of String) = Nothing, Optional ByRef pOutReason As String = "") As Boolean
         Dim G2, i, j, k, m, n As Integer
         Dim KeyWord, lSearch As String
         Dim DT_Renamed, Temp, Reason As String
@@ -75,7 +75,7 @@ fnErr:
 
         Msg = "An internal error has prevented this transactions from being imported" & vbCrLf & Msg
         pOutReason = Msg
-        DoErrorsNoReturnStd(Msg)
+        DoErrorsNoReturnStd(Msg, "ERROR")
         Resume fnExit
     End Function
 
@@ -87,7 +87,7 @@ fnErr:
                                     "", Optional ByVal pTxnDate As String = "", Optional ByVal pRefNo As String = "", Optional ByVal pMemo As String = "", Optional ByVal pClass As String = _
                                     "", Optional ByVal pClassListId As String = "", Optional ByVal pTerms As String = "", Optional ByVal pTermsListId As String = "", _
                                     Optional ByVal pCust As String = "", Optional ByVal pCustListId As String = "", Optional ByVal pToPrint As Object = Nothing, Optional ByVal pAccntPayable As String = _
-                                    "", Optional ByVal pAccntPayableListId As String = "", Optional ByRef pRequestMsgSet = Nothing, Optional ByVal pDueDate As String = "", Optional ByVal pDepartment As String = _
+                                    "", Optional ByVal pAccntPayableListId As String = "", Optional ByRef pRequestMsgSet As Object = Nothing, Optional ByVal pDueDate As String = "", Optional ByVal pDepartment As String = _
                                     "", Optional ByVal pDepartmentListId As String = "", Optional ByRef pOutReason As String = "") As Boolean
 
         Dim G2 As Integer
@@ -143,7 +143,7 @@ fnErr:
 
         Msg = "An internal error has prevented this transactions from being imported" & vbCrLf & Msg
         pOutReason = Msg
-        DoErrorsNoReturnStd(Msg)
+        DoErrorsNoReturnStd(Msg, "ERROR")
         Resume fnExit
     End Function
 
@@ -188,7 +188,7 @@ fnErr:
 
         Msg = "An internal error has prevented this transactions from being imported" & vbCrLf & Msg
         pOutReason = Msg
-        DoErrorsNoReturnStd(Msg)
+        DoErrorsNoReturnStd(Msg, "ERROR")
         Resume fnExit
     End Function
 
@@ -249,7 +249,7 @@ fnErr:
 
         Msg = "An internal error has prevented this transactions from being imported" & vbCrLf & Msg
         pOutReason = Msg
-        DoErrorsNoReturnStd(Msg)
+        DoErrorsNoReturnStd(Msg, "ERROR")
         Resume fnExit
     End Function
 

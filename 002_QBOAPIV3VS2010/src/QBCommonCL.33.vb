@@ -13,7 +13,6 @@ Imports System.ComponentModel
 
 Partial Public Class QBCommonCL
 
-    Public Const qbErrNotInVer As Integer = &H8004030B
 
     '-------KeyWord-JournalEntryDebitLineAddSub-----
     Public Function JournalEntryDebitLineAddSub(ByVal pAmt As String, _

@@ -245,8 +245,6 @@ ErrHandler:
     End Function
 
 
-    Public Const qbErrNotInVer As Integer = &H8004030B 'operation not available in this QuickBooks version
-    Public Const qbErrStringTooLong As Integer = &H80040304
 
     ' INPUT:
     '     pName is string name of vendor or other name                No Default                  

@@ -10,8 +10,6 @@ Partial Public Class QBCommonCL
 
 #Region "ambiguous references"
 
-    Public Const qbErrNotInVer As Integer = -2147220725  ' Property doesn't exist
-    Public Const qbErrStringTooLong As Integer = -2147220732  ' string is too long
 
     Dim w As Boolean
 

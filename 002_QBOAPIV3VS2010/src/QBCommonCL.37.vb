@@ -10,7 +10,6 @@ Imports System.Collections.ObjectModel
 
 Partial Public Class QBCommonCL
 
-    Public Const qbErrNotInVer As Integer = -2147220725 'QBT Possibly not found in edition - &H8004042B
 
     'TimeActivity Object
     Public Function TimeTrackingAddSub(ByVal pEntityType As String, ByVal pEntity As String,

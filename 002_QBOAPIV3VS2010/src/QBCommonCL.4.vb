@@ -10,7 +10,6 @@ Imports Intuit.Ipp.Exception
 Partial Public Class QBCommonCL
 
 
-  Public Const qbErrNotInVer As Integer = -2147220725
 
   Public Function CompanyQuerySub(Optional ByRef pOutCompanyRetList As List(Of Company) = Nothing, _
                                   Optional ByRef pOutCompanyRet As Company = Nothing, _

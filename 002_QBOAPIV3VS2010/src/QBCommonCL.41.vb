@@ -8,22 +8,18 @@ Imports OAuthV3ProjectVS2012
 Partial Public Class QBCommonCL
 #Region "Public Property Subs v1"
 
-    Public aQB As QBAPIV3Cl
 
 
 
-    Public ProdPath As String
-    Public TheCyberKey As String
-    Public MyTesting As Boolean
-    Public Terms As String
 
-    Public _IppRealmOAuthProfile As IppRealmOAuthProfile '53 For Graph HighLevel App
 #End Region
 #Region "Public Property CLS v1"
     Public Enum ENMatchCriterion
         mcStartsWith
         mcContains
         mcEndsWith
+        mcNone = -4
+        mcNotSet = mcNone
     End Enum
     Public Structure ENQuickBooksEdition
         Const qbeUS = 0
@@ -51,6 +47,7 @@ Partial Public Class QBCommonCL
         psAll
         psPaidOnly
         psNotPaidOnly
+        enAll = psAll
     End Enum
     Public Structure ResponseX
         Public iteratorID As String
@@ -74,7 +71,6 @@ Partial Public Class QBCommonCL
 
 #End Region
 #Region "Public Property Consts v1"
-    Public Const qbErrNotInVer = -2147220725
 #End Region
 
 #Region "CALLETOR v6"

@@ -12,8 +12,6 @@ Imports Intuit.Ipp.DataService
 Imports Intuit.Ipp.LinqExtender
 Partial Public Class QBCommonCL
 
-    Public Const qbErrNotInVer = &H8004030B 'error item not support ver QB3.0
-    Public Const qbErrOENoConn = &H80040420 'QuickBooks error message - connection is not open
     Public Function ItemSubTotalQuerySub( _
                                 Optional ByVal pName As String = "", _
                                 Optional ByVal pActive As ENActiveStatus = ENActiveStatus.asAll, _

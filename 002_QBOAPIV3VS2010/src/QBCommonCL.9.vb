@@ -3,7 +3,6 @@ Imports System.ComponentModel
 Partial Public Class QBCommonCL
 
     'QBO items
-    Public Const qbErrNotInVer As Integer = -2147220725
 
     Function CheckIfNotInList(ByVal pStatusCode As Integer, _
                               Optional ByVal pStatusMessage As String = "", _

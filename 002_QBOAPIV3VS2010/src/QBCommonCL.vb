@@ -13,6 +13,8 @@ Partial Public Class QBCommonCL
 
     Public MyTesting As Boolean
     Public EditRun As Boolean
+    Public IsOpeningQB As Boolean
+    Public BadVer As Boolean
 
 #End Region
 

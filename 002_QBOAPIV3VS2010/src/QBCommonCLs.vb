@@ -12,7 +12,6 @@ Partial Public Class QBCommonCL
 
 #Region "Members"
 
-    Public Const qbErrNotInVer As Integer = -2147220725
 
 #End Region
 

@@ -13,7 +13,6 @@ Imports QBOAPIV3VS2010.QBAPIV3Cl
 
 Partial Public Class QBCommonCL
 
-    Public Const qbErrNotInVer As Integer = -2147220725
 
 
     Public Function SalesCommonLineAddSub(ByVal pAddObj As Object, ByVal pName As String, _
