@@ -1,7 +1,8 @@
 // Stand-in for the Intuit IPP .NET SDK v3 (data service): members used by this program only.
-using System;
 using Intuit.Ipp.Core;
 using Intuit.Ipp.Data;
+using Intuit.Ipp.Exception;
+using Intuit.Ipp.Store;
 
 namespace Intuit.Ipp.DataService
 {
@@ -16,17 +17,27 @@ namespace Intuit.Ipp.DataService
 
         public T Add<T>(T entity) where T : IEntity
         {
-            throw new NotImplementedException();
+            return (T)(IEntity)RealmStore.Open(ServiceContext.RealmId).Add(Entity(entity), ServiceContext.Include);
         }
 
         public T Update<T>(T entity) where T : IEntity
         {
-            throw new NotImplementedException();
+            return (T)(IEntity)RealmStore.Open(ServiceContext.RealmId).Update(Entity(entity), ServiceContext.Include);
         }
 
         public T Delete<T>(T entity) where T : IEntity
         {
-            throw new NotImplementedException();
+            return (T)(IEntity)RealmStore.Open(ServiceContext.RealmId).Delete(Entity(entity));
+        }
+
+        private static IntuitEntity Entity(IEntity entity)
+        {
+            var intuitEntity = entity as IntuitEntity;
+            if (intuitEntity == null)
+            {
+                throw new IdsException("The entity sent is null or not an entity of the service.");
+            }
+            return intuitEntity;
         }
     }
 }

@@ -1,9 +1,10 @@
 // Stand-in for the Intuit IPP .NET SDK v3 (query service): members used by this program only.
-using System;
 using System.Collections;
 using System.Collections.Generic;
 using System.Collections.ObjectModel;
+using System.Linq;
 using Intuit.Ipp.Core;
+using Intuit.Ipp.Store;
 
 namespace Intuit.Ipp.QueryFilter
 {
@@ -20,12 +21,12 @@ namespace Intuit.Ipp.QueryFilter
 
         public ReadOnlyCollection<T> ExecuteIdsQuery(string idsQuery, QueryOperationType queryOperationType = QueryOperationType.query)
         {
-            throw new NotImplementedException();
+            return new ReadOnlyCollection<T>(RealmStore.Open(ServiceContext.RealmId).Query(idsQuery).OfType<T>().ToList());
         }
 
         public IEnumerator<T> GetEnumerator()
         {
-            throw new NotImplementedException();
+            return RealmStore.Open(ServiceContext.RealmId).FindAll(typeof(T)).OfType<T>().GetEnumerator();
         }
 
         IEnumerator IEnumerable.GetEnumerator()

@@ -7,6 +7,7 @@ namespace Intuit.Ipp.Data
     public abstract class NameBase : IntuitEntity
     {
         public bool Active { get; set; }
+        public bool ActiveSpecified { get; set; }
         public TelephoneNumber AlternatePhone { get; set; }
         public string CompanyName { get; set; }
         public ReferenceType DefaultTaxCodeRef { get; set; }
@@ -80,6 +81,8 @@ namespace Intuit.Ipp.Data
 
     public class Account : IntuitEntity
     {
+        public bool Active { get; set; }
+        public bool ActiveSpecified { get; set; }
         public string AccountSubType { get; set; }
         public AccountTypeEnum AccountType { get; set; }
         [XmlIgnore]

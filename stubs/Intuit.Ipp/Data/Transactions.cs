@@ -45,6 +45,10 @@ namespace Intuit.Ipp.Data
         public ReferenceType ARAccountRef { get; set; }
         public ReferenceType DepositToAccountRef { get; set; }
         public ReferenceType SalesRepRef { get; set; }
+        public decimal TotalAmt { get; set; }
+        public bool TotalAmtSpecified { get; set; }
+        public decimal Balance { get; set; }
+        public bool BalanceSpecified { get; set; }
     }
 
     public class Invoice : SalesTransaction
@@ -95,6 +99,8 @@ namespace Intuit.Ipp.Data
 
     public class Bill : PurchaseByVendor
     {
+        public decimal Balance { get; set; }
+        public bool BalanceSpecified { get; set; }
         public DateTime DueDate { get; set; }
         [XmlIgnore]
         public bool DueDateSpecified { get; set; }
@@ -104,6 +110,8 @@ namespace Intuit.Ipp.Data
 
     public class VendorCredit : PurchaseByVendor
     {
+        public decimal Balance { get; set; }
+        public bool BalanceSpecified { get; set; }
     }
 
     public class PurchaseOrder : PurchaseByVendor

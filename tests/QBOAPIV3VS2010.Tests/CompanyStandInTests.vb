@@ -1,0 +1,59 @@
+Imports Intuit.Ipp.Core
+Imports Intuit.Ipp.Data
+Imports Intuit.Ipp.DataService
+
+' The library's list and transaction jobs against the local company stand-in, each test in a new store and realm.
+Public Class CompanyStandInTests
+    Private ReadOnly q As New QBCommonCL()
+    Private ReadOnly storeFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "qbo-tests-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Environment.SetEnvironmentVariable("IPP_STANDIN_STORE", storeFolder)
+        Dim profile As New IIFImporterQBO.IppRealmOAuthProfile With {.realmId = "4620816365" & New Random().Next(1000, 9999), .accessToken = "token", .accessSecret = "secret"}
+        Dim ctx As ServiceContext = Nothing, ds As DataService = Nothing, reason As String = ""
+        Assert.True(QBAPIV3Cl.QBAPIHouseKeeper("", "", "", "", "", ctx, ds, True, profile, reason), reason)
+        q.theContext = ctx : q.TheDataService = ds : q.QBOpened = True
+    End Sub
+
+    <Fact>
+    Public Sub CustomerAdd_IsFoundByQuery_AndASecondAddReportsTheDuplicate()
+        Dim reason As String = "", listId As String = "", outName As String = ""
+        Assert.True(q.CustomerAddSub("Smith Co", pOutReason:=reason), reason)
+        Assert.True(q.CustomerQuerySub("Smith Co", pOutListID:=listId, pOutName:=outName, pOutReason:=reason), reason)
+        Assert.Equal("Smith Co", outName)
+        Assert.NotEqual("", listId)
+
+        Assert.False(q.CustomerAddSub("Smith Co", pOutReason:=reason))
+        Assert.Contains("Duplicate", reason)
+        Assert.True(IO.Directory.GetFiles(storeFolder).Any(Function(f) IO.File.ReadAllText(f).Contains("Smith Co")))
+    End Sub
+
+    <Fact>
+    Public Sub InvoiceWithLines_IsStoredWithItsTotal()
+        Dim reason As String = "", customer As String = "Smith Co", custId As String = ""
+        Dim inv As Invoice = Nothing, lines As New List(Of Line)
+        Assert.True(q.CustomerAddSub(customer, pOutReason:=reason), reason)
+        Assert.True(q.AccountAddSub("Service Income", AccountTypeEnum.Income, pOutReason:=reason), reason)
+        Assert.True(q.ItemServiceAddSub("Consulting", "Consulting work", "100", "Service Income", pOutReason:=reason), reason)
+
+        Assert.True(q.InvoiceAddSub(customer, pDate:="09/30/2014", pRefNo:="1001", pOutAddObj:=inv, pOutInListID:=custId, pDoTax:=False, pOutReason:=reason), reason)
+        Assert.True(q.InvoiceLineAddSub(customer, lines, pItem:="Consulting", pQty:="2", pPrice:="100", pDesc:="Work", pDoTax:=False, pOutReason:=reason), reason)
+        inv.Line = lines.ToArray()
+        q.TheDataService.Add(inv)
+
+        Dim found As List(Of Invoice) = Nothing
+        Assert.True(q.InvoiceQuerySub(pName:=customer, pRefNo:="1001", pOutInvoiceRetList:=found, pOutReason:=reason), reason)
+        Assert.Equal(200D, Assert.Single(found).TotalAmt)
+    End Sub
+
+    <Fact>
+    Public Sub CustomerMod_WithAStaleEditSequence_IsRefused()
+        Dim reason As String = "", listId As String = ""
+        Assert.True(q.CustomerAddSub("Smith Co", pOutReason:=reason), reason)
+        Assert.True(q.CustomerQuerySub("Smith Co", pOutListID:=listId, pOutReason:=reason), reason)
+
+        Assert.False(q.CustomerModSub(listId, "7", pName:="Smith Co", pNotes:="late", pOutReason:=reason))
+        Assert.Contains("Stale", reason)
+        Assert.True(q.CustomerModSub(listId, "0", pName:="Smith Co", pNotes:="on time", pOutReason:=reason), reason)
+    End Sub
+End Class
