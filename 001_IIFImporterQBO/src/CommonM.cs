@@ -14,7 +14,7 @@ using Microsoft.VisualBasic.ApplicationServices;
 
 namespace IIFImporterQBO
 {
-	internal sealed class CommonM
+	internal sealed partial class CommonM
 	{
 		public static bool MyTesting;
 		public static string[] AddrAR;

@@ -7,7 +7,7 @@ namespace IIFImporterQBO
 	using Microsoft.VisualBasic;
 	using Microsoft.VisualBasic.CompilerServices;
 	using Microsoft.Win32;
-	internal static class OSCommon
+	internal static partial class OSCommon
 	{
 		public static System.Threading.Thread ScriptsThrd = null;
 		public static string AppPath;

@@ -5,7 +5,7 @@ using System.Runtime.InteropServices;
 
 namespace IIFImporterQBO
 {
-    static class RegistryStuff
+    static partial class RegistryStuff
     {
 
         #region "======== Constants"

@@ -109,7 +109,7 @@ namespace IIFImporterQBO
 		private void cmdHelpSupport_Click(Object eventSender, EventArgs eventArgs)
 		{
 			string whereHM;
-			whereHM = "?prod=IIFImporterQBO&ver=" + CommonM.pvLevelsAR[(int)CommonM.thisPV] + "&extra=39A" + Conversions.ToString((int)CommonM.thisPV) + "203BE";
+			whereHM = "?prod=IIFImporterQBO&ver=" + (CommonM.thisPV >= 0 ? CommonM.pvLevelsAR[CommonM.thisPV] : "Trial") + "&extra=39A" + Conversions.ToString((int)CommonM.thisPV) + "203BE";
 			string operation = null, parameters = null;
 			string supportUrl = "http://www.LorveTor.example/Support.php/" + whereHM;
 			CommonM.retB = CommonM.ShellExecute(0, ref operation, ref supportUrl, ref parameters, ref OSCommon.AaaTeXEXEPath, 1);

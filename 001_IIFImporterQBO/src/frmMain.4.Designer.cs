@@ -499,7 +499,7 @@ namespace IIFImporterQBO
 			} else {
 				lblMsg.Text = "QuickBooks Already Closed";
 			}
-			Text = aIIFImporterM.OrigCaption + " " + CommonM.pvLevelsAR[CommonM.thisPV] + " Edition ";
+			Text = aIIFImporterM.OrigCaption + " " + PVLevelName() + " Edition ";
 			if (qbCommon._ippRealmOAuthProfile != null) {
 				if ((qbCommon._ippRealmOAuthProfile.realmId != null) && (Conversions.ToDouble(qbCommon._ippRealmOAuthProfile.realmId) != 0)) {
 					CommonM.retB = (int)Interaction.MsgBox("Disconnect from " + CommonM.AccntAP + " also?\r\nRequires re-connection/re-authorization either from the File, Open/Connect QuickBooks menu,\r\nor the QuickBooks Connect screen when the program is started. ", MsgBoxStyle.YesNo);
@@ -514,7 +514,7 @@ namespace IIFImporterQBO
 						SetCtls(ref bEnable);
 						qbCommon.QBClose(false);
 						lblMsg.Text += " QuickBooks Closed ";
-						Text = aIIFImporterM.OrigCaption + " " + CommonM.pvLevelsAR[CommonM.thisPV] + " Edition ";
+						Text = aIIFImporterM.OrigCaption + " " + PVLevelName() + " Edition ";
 					}
 				}
 			}

@@ -3,7 +3,7 @@ Imports Microsoft.VisualBasic.DateAndTime
 Imports Intuit.Ipp.Data
 Imports System.Runtime.InteropServices
 
-Module CommonStubNew
+Public Module CommonStubNew
     Public MyTestingGlobal As Boolean
     Public _ippRealmOAuthProfile As IppRealmOAuthProfile
 

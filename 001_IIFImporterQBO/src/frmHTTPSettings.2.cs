@@ -1,0 +1,63 @@
+using System;
+using System.IO;
+using System.Windows.Forms;
+using Microsoft.VisualBasic;
+using Microsoft.VisualBasic.CompilerServices;
+
+namespace IIFImporterQBO
+{
+public partial class frmHTTPSettings
+{
+	/// <summary>Reads the saved HTTP settings into the form once and selects tab pTabNo.</summary>
+	public bool Logical_Form_Load(short pTabNo, ref string pOutReason)
+	{
+		if (!iniRead)
+		{
+			CommonM.CreateCtlCollection(this, -3);
+			Form thisForm = this;
+			bool first = true, apply = true;
+			string[] lines = null;
+			CommonM.ReadIni(ref thisForm, ref first, ref apply, ref lines, false);
+			iniRead = true;
+		}
+		if (pTabNo < 0 || pTabNo >= ssTab1.TabCount)
+		{
+			pOutReason = "Invalid Tab No " + Conversions.ToString(pTabNo);
+			return false;
+		}
+		ssTab1.SelectedIndex = pTabNo;
+		return true;
+	}
+
+	/// <summary>Downloads pURL to pOutPath\pOutFn (default: the working folder and the URL's file name).</summary>
+	public bool HTTPDoDownload(string pURL, string pOutPath, string pOutFn, string pUser, string pPW, ref string pOutMsg)
+	{
+		string path = pOutPath.Trim();
+		if (path == "")
+			path = OSCommon.ProdPath;
+		string fn = pOutFn.Trim();
+		if (fn == "")
+		{
+			Uri uri;
+			fn = Uri.TryCreate(pURL, UriKind.Absolute, out uri) ? Path.GetFileName(uri.LocalPath) : "";
+			if (fn == "")
+				fn = "download.iif";
+		}
+		string reason = "";
+		bool ok = WebCommon.GetWebFile(pURL, CommonM.SlashAdd(ref path) + fn, pUser, CommonM.DecodePSWD(pPW), chkHTTPAsync.Checked, ref reason);
+		pOutMsg = ok ? "Downloaded " + fn : "Download failed " + reason;
+		return ok;
+	}
+
+	private void frmSettings_FormClosed(System.Object sender, FormClosedEventArgs e)
+	{
+		// FormClosing hides the form instead of closing it, so this runs only when the program ends.
+		iniRead = false;
+	}
+
+	private void lblWorkingFolder_DoubleClick(System.Object sender, System.EventArgs e)
+	{
+		CommonM.OpenFolder(OSCommon.ProdPath);
+	}
+}
+}

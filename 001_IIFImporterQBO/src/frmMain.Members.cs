@@ -1,0 +1,225 @@
+using System;
+using System.ComponentModel;
+using System.Runtime.InteropServices;
+using System.Windows.Forms;
+using IIFImporterQBO.My;
+using Microsoft.VisualBasic;
+
+namespace IIFImporterQBO
+{
+    internal partial class frmMain
+    {
+        private bool boolDone;
+        private int ScreenWidthChange;
+        private int ScreenHeightChange;
+        private int ScreenWidthRatio;
+        private int ScreenHeightRatio;
+        public System.Drawing.Size LastSize;
+        private bool az;
+        private object ba;
+        public short afName;
+        public short afAccntType;
+
+        /// <summary>
+        /// Start-up of the main window: the housekeeping (folders, INI name, countries, edition
+        /// names), the saved settings, the control arrays, the connect screen, and then the IIF
+        /// folder list. MainComplete is set last, so the handlers that wait for it stay quiet
+        /// while the settings are being put into the controls.
+        /// </summary>
+        private void frmMain_Load(object eventSender, EventArgs eventArgs)
+        {
+            string reason = "";
+            string xfr = "frmMain Load entered ";
+            short dbgLvl = 5;
+            bool dbgA = false, dbgB = true, dbgC = true;
+
+            CommonM.MainComplete = false;
+            aIIFImporterM.CommonHousekeeper();
+            CommonM.fnDebug(ref xfr, ref dbgLvl, ref dbgA, ref dbgB, ref dbgC);
+            aIIFImporterM.OrigCaption = Text;
+            cboQBCountry.Items.Clear();
+            foreach (string country in CommonM.CountryAbrAR)
+            {
+                if (!string.IsNullOrEmpty(country)) cboQBCountry.Items.Add(country);
+            }
+
+            CommonM.CreateCtlCollection(this, -3);
+            {
+                Form fm = this;
+                bool setChangeFlag = true; bool readFlag = true;
+                string[] argfileSuffixes = null;
+                CommonM.ReadIni(ref fm, ref setChangeFlag, ref readFlag, ref argfileSuffixes, false);
+            }
+            DesignerExtension();
+
+            // The base settings hold the connect screen's countdown and other options that the
+            // main window reads, so they are read before the connect screen is shown.
+            MyProject.Forms.frmSettingsBase.Logical_Form_Load();
+
+            if (cboQBCountry.Text == "") cboQBCountry.Text = qbCommon.qbCountry;
+
+            lblCopyRight.Text = MyProject.Application.Info.Copyright;
+            lblWorkingFolder.Text = OSCommon.ProdPath;
+            if (labIIFFolder.Text == "") labIIFFolder.Text = OSCommon.ProdPath;
+            if (txtPattern.Text == "") txtPattern.Text = "*.iif";
+            filIIF.Pattern = txtPattern.Text;
+            filIIF.Path = labIIFFolder.Text;
+            lblNavigateFolderName.Text = labIIFFolder.Text;
+            lblNavigateFileName.Text = "";
+            SetExportMode(!chkNormalMode.Checked);
+
+            // The connect screen closes itself when its countdown ends or Continue is pressed.
+            MyProject.Forms.frmQBConnectDist.ShowDialog();
+
+            PopulateCBOCompanyCurr(ref reason);
+            Text = aIIFImporterM.OrigCaption + " " + PVLevelName() + " Edition " + qbCommon.QBCompanyName;
+            lblMsg.Text = "";
+            CommonM.MainComplete = true;
+
+            xfr = "frmMain Load exit " + filIIF.Path;
+            CommonM.fnDebug(ref xfr, ref dbgLvl, ref dbgA, ref dbgB, ref dbgC);
+        }
+
+        /// <summary>
+        /// The edition name for the caption. While the edition is not set (thisPV is still the
+        /// start-up sentinel) the trial is named instead; thisPV itself is left as it is.
+        /// </summary>
+        private static string PVLevelName()
+        {
+            if (CommonM.thisPV >= 0 && CommonM.thisPV <= Information.UBound(CommonM.pvLevelsAR))
+                return CommonM.pvLevelsAR[CommonM.thisPV];
+            return CommonM.pvTrial ? "Trial" : "";
+        }
+
+        /// <summary>
+        /// False while work runs: the wait cursor shows and the commands that start work are
+        /// disabled, Stop is enabled. True puts them back.
+        /// </summary>
+        public void SetCtls(ref bool pTF)
+        {
+            Cursor = pTF ? Cursors.Default : Cursors.WaitCursor;
+            cmdGO.Enabled = pTF;
+            mnuGo.Enabled = pTF;
+            cmdBrowse.Enabled = pTF;
+            cmdNavigateGo.Enabled = pTF;
+            cmdNavigateBrowse.Enabled = pTF;
+            cmdSaveSettings.Enabled = pTF;
+            cmdClose.Enabled = pTF;
+            cmdQuit.Enabled = pTF;
+            cmdFTPDownloadAndImport.Enabled = pTF;
+            cmdFTPDownloadOnly.Enabled = pTF;
+            cmdProcessFoldersFile.Enabled = pTF;
+            cmdStop.Enabled = !pTF;
+        }
+
+        /// <summary>
+        /// True when pValue is a number from pMin to pMax; otherwise pOutReason says why.
+        /// </summary>
+        public bool CheckNumerics(ref string pValue, ref int pMin, ref int pMax, ref bool pAllowBlank, ref bool pAllowDecimals, ref bool pTrim, ref string pOutReason)
+        {
+            if (pTrim) pValue = pValue.Trim();
+            if (pValue == "") { if (!pAllowBlank) pOutReason = "a value is required"; return pAllowBlank; }
+            if (!Information.IsNumeric(pValue)) { pOutReason = pValue + " is not a number"; return false; }
+            double v = Conversion.Val(pValue);
+            if (!pAllowDecimals && v != Math.Floor(v)) { pOutReason = pValue + " is not a whole number"; return false; }
+            if (v < pMin || v > pMax) { pOutReason = pValue + " is not from " + pMin + " to " + pMax; return false; }
+            return true;
+        }
+
+        private void txtPattern_TextChanged(object sender, EventArgs e)
+        {
+            if (txtPattern.Text != "") filIIF.Pattern = txtPattern.Text;
+        }
+
+        // ---- Import (J1): the import engine is written in its own issue.
+        public bool PreDoIt([Optional, DefaultParameterValue("")] ref string pOutReason)
+        {
+            return false;
+        }
+
+        public void DoCommonDefHdr(ref short[] pNdxAR, ref string[] pOutFlds, ref short pNdx, ref string pOutReason)
+        {
+        }
+
+        private void chkCFUseDictionaryFile_CheckStateChanged(object sender, EventArgs e)
+        {
+        }
+
+        private void txtCFDictFile_Validating(object sender, CancelEventArgs e)
+        {
+        }
+
+        private void chkOnlineEdition_CheckStateChanged(object sender, EventArgs e)
+        {
+        }
+
+        private void filIIF_Click(object sender, EventArgs e)
+        {
+        }
+
+        private void DoDispFolderBrowse(string pFolder, ref string pOutReason)
+        {
+        }
+
+        // ---- FTP download and import (J2).
+        private void cmdFTPDownloadAndImport_Click(object sender, EventArgs e)
+        {
+        }
+
+        // ---- Batch companies/folders file (J6).
+        public bool ProcessFoldersFile([Optional, DefaultParameterValue("")] ref string pOutReason)
+        {
+            return false;
+        }
+
+        // ---- Credit memos (J8) and the credit-memo item list (J28).
+        public bool DoScanCMs([Optional, DefaultParameterValue("")] ref string pOutReason)
+        {
+            return false;
+        }
+
+        private void cmdScanCMs_Click(object sender, EventArgs e)
+        {
+        }
+
+        private void cmdRefresh_Click(object sender, EventArgs e)
+        {
+        }
+
+        // ---- Companies (J11, J12).
+        public void QBOEAddCompany([Optional, DefaultParameterValue("")] ref string pOutReason)
+        {
+        }
+
+        public bool DoMontiorMultiCompanies(ref string pNewCompany, [Optional, DefaultParameterValue("")] ref string pOutReason)
+        {
+            return false;
+        }
+
+        // ---- Settings save (J15).
+        public void WriteCTLFile([Optional, DefaultParameterValue("")] ref string pOutReason)
+        {
+        }
+
+        // ---- Help, web links, support files and folders (J25, J26, J27).
+        private void GoToSupportWebSiteToolStripMenuItem_Click(object sender, EventArgs e)
+        {
+        }
+
+        private void GtoToContactUsToolStripMenuItem_Click(object sender, EventArgs e)
+        {
+        }
+
+        private void mnuHelpSeeLog_Click(object sender, EventArgs e)
+        {
+        }
+
+        private void lblWorkingFolder_DoubleClick(object sender, EventArgs e)
+        {
+        }
+
+        private void labIIFFolder_DoubleClick(object sender, EventArgs e)
+        {
+        }
+    }
+}
