@@ -5,7 +5,7 @@ using Microsoft.VisualBasic.CompilerServices;
 namespace IIFImporterQBO
 {
     [StandardModule]
-    internal sealed class CommonHeaderM
+    internal sealed partial class CommonHeaderM
     {
         public static short pgmfBCountry;
         public static short pgmfBState;

@@ -139,13 +139,14 @@ namespace IIFImporterQBO
 			}
 		}
 
-		/// <summary>Opens a folder in the system's file manager (the "explore folder" links).</summary>
+		/// <summary>Opens a folder in the system's file manager through the shell (the "explore folder" links).</summary>
 		public static void OpenFolder(string pFolder)
 		{
 			try
 			{
+				string verb = "explore", none = "", folder = pFolder;
 				if (!string.IsNullOrEmpty(pFolder) && Directory.Exists(pFolder))
-					System.Diagnostics.Process.Start(pFolder);
+					retB = ShellExecute(0, ref verb, ref folder, ref none, ref folder, SW_SHOWNORMAL);
 				else
 					Interaction.MsgBox("Folder not found " + pFolder, MsgBoxStyle.OkOnly, "IIFImporterQBO");
 			}
@@ -252,7 +253,9 @@ namespace IIFImporterQBO
 		{
 			if (c is CheckBox) return Conversions.ToString((int)((CheckBox)c).CheckState);
 			if (c is RadioButton) return Conversions.ToString(((RadioButton)c).Checked);
-			if (c is TextBox) return ((TextBox)c).ReadOnly ? null : ((TextBox)c).Text.Replace("\r\n", NLc);
+			if (c is TextBox) return ((TextBox)c).ReadOnly ? null : ((TextBox)c).Multiline ? ((TextBox)c).Text.Replace("\r\n", NLc) : ((TextBox)c).Text;
+			// "lab" labels (labIIFFolder) hold a chosen setting; "lbl" labels only show text.
+			if (c is Label && IsSettingLabel(c)) return c.Text;
 			if (c is ComboBox) return ((ComboBox)c).Text;
 			if (c is NumericUpDown) return Conversions.ToString(((NumericUpDown)c).Value);
 			if (c is DateTimePicker) return ((DateTimePicker)c).Value.ToString("yyyy-MM-dd HH:mm:ss");
@@ -266,13 +269,19 @@ namespace IIFImporterQBO
 			return null;
 		}
 
+		private static bool IsSettingLabel(Control c)
+		{
+			return c.Name.Length > 3 && c.Name.StartsWith("lab") && char.IsUpper(c.Name[3]);
+		}
+
 		private static void CtlIniApply(Control c, string v)
 		{
 			try
 			{
 				if (c is CheckBox) ((CheckBox)c).CheckState = (CheckState)Conversions.ToInteger(v);
 				else if (c is RadioButton) ((RadioButton)c).Checked = Conversions.ToBoolean(v);
-				else if (c is TextBox) { if (!((TextBox)c).ReadOnly) ((TextBox)c).Text = v.Replace(NLc, "\r\n"); }
+				else if (c is TextBox) { if (!((TextBox)c).ReadOnly) ((TextBox)c).Text = ((TextBox)c).Multiline ? v.Replace(NLc, "\r\n") : v; }
+				else if (c is Label) { if (IsSettingLabel(c)) c.Text = v; }
 				else if (c is ComboBox)
 				{
 					ComboBox cbo = (ComboBox)c;
@@ -365,16 +374,42 @@ namespace IIFImporterQBO
 			}
 		}
 
+		/// <summary>Names of the forms written by the current SaveSettings run.</summary>
+		private static readonly List<string> iniFormsSaved = new List<string>();
+
 		/// <summary>
-		/// Writes the form's settings as its section of the INI file (or of pFFn). A form whose
-		/// settings were never read keeps its saved section. pJustDump writes the form even so.
+		/// Writes the form's settings as its section of the INI file (or of pFFn). SaveSettings
+		/// sets pFirst for its first form (frmMain) and pLast for its last (frmSettings); the last
+		/// call also writes the other forms whose settings were read (frmListMappings,
+		/// frmImportResults), which SaveSettings does not name.
 		/// </summary>
-		public static void SaveSettingsDoIt(ref Form pForm, ref bool pFirst, ref bool pDoSettings, bool pJustDump, string pFFn)
+		public static void SaveSettingsDoIt(ref Form pForm, ref bool pFirst, ref bool pLast, bool pJustDump, string pFFn)
+		{
+			if (pFirst)
+				iniFormsSaved.Clear();
+			WriteIniSection(pForm, pJustDump, pFFn);
+			if (!pLast)
+				return;
+			foreach (Form f in iniFormsRead.ToArray())
+			{
+				if (f.IsDisposed)
+					iniFormsRead.Remove(f);
+				else if (!iniFormsSaved.Contains(f.Name) && !(f is frmFTPSettings) && !(f is frmHTTPSettings))
+					WriteIniSection(f, false, pFFn); // the FTP/HTTP forms keep SaveSettings' edition gate
+			}
+		}
+
+		/// <summary>
+		/// Writes one form's section. A form whose settings were never read keeps its saved
+		/// section. pJustDump writes the form even so.
+		/// </summary>
+		private static void WriteIniSection(Form pForm, bool pJustDump, string pFFn)
 		{
 			if (pForm == null)
 				return;
 			if (!pJustDump && !iniFormsRead.Contains(pForm))
 				return;
+			iniFormsSaved.Add(pForm.Name);
 			string ffn = string.IsNullOrEmpty(pFFn) ? iniFFn : pFFn;
 			if (string.IsNullOrEmpty(ffn))
 				return;

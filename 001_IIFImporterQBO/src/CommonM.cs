@@ -327,7 +327,7 @@ namespace IIFImporterQBO
         public const short SW_SHOWNORMAL = 1;
 
         [System.Runtime.InteropServices.DllImport("shell32.dll", EntryPoint = "ShellExecuteA", ExactSpelling = true, CharSet = System.Runtime.InteropServices.CharSet.Ansi, SetLastError = true)]
-        public static extern int ShellExecute(int hwnd, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)] ref string lpOperation, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)] ref string lpFile, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)] ref string lpParameters, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)] ref string lpDirectory, int nShowCmd);
+        private static extern int ShellExecuteA(int hwnd, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)] ref string lpOperation, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)] ref string lpFile, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)] ref string lpParameters, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)] ref string lpDirectory, int nShowCmd);
 
 
         [System.Runtime.InteropServices.DllImport("user32", EntryPoint = "SetWindowPos", ExactSpelling = true, CharSet = System.Runtime.InteropServices.CharSet.Ansi, SetLastError = true)]
@@ -1129,7 +1129,7 @@ namespace IIFImporterQBO
             
                   
 			{
-				string pPathName = My.MyProject.Application.Info.DirectoryPath + ((char) 92) + My.MyProject.Application.Info.AssemblyName + ".exe";
+				string pPathName = My.MyProject.Application.Info.DirectoryPath + Path.DirectorySeparatorChar + My.MyProject.Application.Info.AssemblyName + ".exe";
                 
                 
 				string pS = "Restart Me " + pPathName;
@@ -1200,7 +1200,7 @@ namespace IIFImporterQBO
 			{
                 string[] Array1 = Strings.Split(result, ((char) 92).ToString(), -1, CompareMethod.Binary);
 
-				if (Information.UBound((System.Array) Array1, 1) == 0)
+				if (Information.UBound((System.Array) Array1, 1) == 0 && Strings.InStr(result, "/") == 0)
 				{
 					result = OSCommon.ProdPath + result;
 				}

@@ -13,14 +13,17 @@ namespace IIFImporterQBO {
         public static bool ItemNonInventoryModSubIIF() { return default; }
         public static bool ItemOtherChargeAddSubIIF(ref short[] pNdxAR, ref object pFlds, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pName, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pParent, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pDesc, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pPrice, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pAccnt, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pAccntCogs, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pAccntAsset, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pOutReason)
         {
-            bool retB = default; // done nothing
-            return retB;
+            // The item's own columns come in pName..pAccntAsset; pNdxAR/pFlds are the row they were read from.
+            return ItemAddFromIIF(Intuit.Ipp.Data.ItemTypeEnum.OtherCharge, pName, pParent, pDesc, pPrice, pAccnt, pAccntCogs, pAccntAsset, ref pOutReason);
         }
         public static bool ItemInventoryAssemblyAddSubIIF(ref short[] pNdxAR, ref string[] pFlds, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pName, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pDesc, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pPrice, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pAccnt, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pAccntExpense, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pAccntAsset, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pMPN, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pOutReason)
         {
-            bool retB = default;
-
-            return retB;
+            string parent = "", tax = "", cost = "", qty = "";
+            bool found = false;
+            string reason = "";
+            CommonM.GetIfThere(ref cost, pNdxAR, CommonHeaderM.pgmFCost, pFlds, false, 0, ref found, true, ref reason);
+            CommonM.GetIfThere(ref qty, pNdxAR, CommonHeaderM.fQNTYVAL, pFlds, false, 0, ref found, true, ref reason);
+            return qbCommon.aQBCom.ItemInventoryAssemblyAddSub(ref pName, ref parent, ref pDesc, ref pPrice, ref pAccnt, ref pAccntExpense, ref pAccntAsset, ref tax, ref cost, ref qty, ref pOutReason);
         }
         public static bool ItemInventoryAssemblyModSubIIF(ref short[] pNdxAR, ref object pFlds, ref string pListID, ref string pEditSequence, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] string pClearInGroupStr, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue(false)] bool pDoNow, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pOutReason)
         {
@@ -30,8 +33,8 @@ namespace IIFImporterQBO {
         public static bool ItemInventoryModSubIIF(ref short[] pNdxAR, ref object pFlds, ref string pListID, ref string pEditSequence) { return default; }
         public static bool ItemGroupAddSubIIF(ref short[] pNdxAR, ref string[] pFlds, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pName, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pDesc, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pPrice, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pAccnt, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pAccntExpense, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pOutReason)
         {
-            bool retB = default; // done nothing
-            return retB;
+            string parent = "", asset = "";
+            return ItemAddFromIIF(Intuit.Ipp.Data.ItemTypeEnum.Group, pName, parent, pDesc, pPrice, pAccnt, pAccntExpense, asset, ref pOutReason);
         }
         public static bool ItemGroupLineAddSubIIF(ref short[] pNdxAR, ref string[] pFlds, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pName, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pDesc, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pPrice, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pAccnt, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pAccntExpense, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pOutReason)
         {
@@ -62,10 +65,10 @@ namespace IIFImporterQBO {
             bool retB = default;
             return retB;
         }
-        public static bool ItemSalesTaxAddSubIIF(ref short[] pNdxAR, ref object pFlds) { return default; }
-        public static bool ItemPaymentAddSubIIF(ref short[] pNdxAR, ref object pFlds) { return default; }
+        public static bool ItemSalesTaxAddSubIIF(ref short[] pNdxAR, ref object pFlds) { return ItemAddFromIIF(Intuit.Ipp.Data.ItemTypeEnum.Tax, pNdxAR, (string[])pFlds); }
+        public static bool ItemPaymentAddSubIIF(ref short[] pNdxAR, ref object pFlds) { return ItemAddFromIIF(Intuit.Ipp.Data.ItemTypeEnum.Payment, pNdxAR, (string[])pFlds); }
         public static bool ItemPaymentModSubIIF(ref short[] pNdxAR, ref object pFlds, ref object pListID, ref object pEditSequence) { return default; }
-        public static bool ItemSubTotalAddSubIIF(ref short[] pNdxAR, ref object pFlds) { return default; }
+        public static bool ItemSubTotalAddSubIIF(ref short[] pNdxAR, ref object pFlds) { return ItemAddFromIIF(Intuit.Ipp.Data.ItemTypeEnum.Subtotal, pNdxAR, (string[])pFlds); }
 
         /// <summary>
         /// Sets the tax vendor name, the description and the tax rate on a sales-tax item. It does
@@ -415,7 +418,12 @@ namespace IIFImporterQBO {
             Microsoft.VisualBasic.FileSystem.FileClose(7);
         }
         public static bool ItemDiscountAddSubIIF(ref short[] pNdxAR, ref object pFlds, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref object pName, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref object pParent, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref object pp, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref object pDesc, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref object pPrice, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref object pAccnt) {
-            bool retB = default;
+            string reason = "";
+            string name = Microsoft.VisualBasic.CompilerServices.Conversions.ToString(pName), desc = Microsoft.VisualBasic.CompilerServices.Conversions.ToString(pDesc);
+            string price = Microsoft.VisualBasic.CompilerServices.Conversions.ToString(pPrice), accnt = Microsoft.VisualBasic.CompilerServices.Conversions.ToString(pAccnt);
+            string expense = "", parent = Microsoft.VisualBasic.CompilerServices.Conversions.ToString(pParent), tax = "", cost = "";
+            bool retB = qbCommon.aQBCom.ItemDiscountAddSub(ref name, ref desc, ref price, ref accnt, ref expense, ref parent, ref tax, ref cost, ref reason);
+            CommonM.Msg = reason;
             return retB;
         }
         public static bool ItemDiscountModSubIIF(ref short[] pNdxAR, ref object pFlds, ref object pListID, ref object pEditSequence) {

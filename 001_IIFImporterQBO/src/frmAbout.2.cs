@@ -35,6 +35,7 @@ namespace IIFImporterQBO
 			foreach (Microsoft.VisualBasic.Compatibility.VB6.FileListBox f in filErrDebug)
 				f.Path = OSCommon.ProdPath;
 			filAuth.Path = OSCommon.ProdPath;
+			fraBase[1].Enabled = true;
 			if (TabNo >= 0 && TabNo < SSTab1.TabCount)
 				SSTab1.SelectedIndex = TabNo;
 		}
@@ -56,22 +57,14 @@ namespace IIFImporterQBO
 			int root = HKEY_LOCAL_MACHINE;
 			string key = gREGKEYSYSINFO;
 			string value = gREGVALSYSINFO;
-			try
+			if (!GetKeyValue(ref root, ref key, ref value, ref sysInfoPath))
 			{
-				if (!GetKeyValue(ref root, ref key, ref value, ref sysInfoPath))
-				{
-					key = gREGKEYSYSINFOLOC;
-					value = gREGVALSYSINFOLOC;
-					if (GetKeyValue(ref root, ref key, ref value, ref sysInfoPath) && FileSystem.Dir(sysInfoPath + "\\MSINFO32.EXE") != "")
-						sysInfoPath = sysInfoPath + "\\MSINFO32.EXE";
-					else
-						sysInfoPath = "";
-				}
-			}
-			catch (Exception)
-			{
-				// No Windows registry (advapi32) here.
-				sysInfoPath = "";
+				key = gREGKEYSYSINFOLOC;
+				value = gREGVALSYSINFOLOC;
+				if (GetKeyValue(ref root, ref key, ref value, ref sysInfoPath) && FileSystem.Dir(sysInfoPath + "\\MSINFO32.EXE") != "")
+					sysInfoPath = sysInfoPath + "\\MSINFO32.EXE";
+				else
+					sysInfoPath = "";
 			}
 			if (sysInfoPath == "")
 			{

@@ -1579,16 +1579,16 @@ namespace IIFImporterQBO
 
 			Control firstCtl = this._lstImportResults_0;
 			object ctlArray = lstImportResults;
-			// This builds the seven-entry list array from _lstImportResults_0. firstCtl and
+			// This builds the eight-entry list array from _lstImportResults_0. firstCtl and
 			// ctlArray are passed by ref, so both are read back and stored again after the call.
-			CommonM.MakeCtlArray(ref firstCtl, ref ctlArray, 7, this);
+			CommonM.MakeCtlArray(ref firstCtl, ref ctlArray, 8, this);
 			lstImportResults = (List<ListBox>)ctlArray;
 			this._lstImportResults_0 = (ListBox)firstCtl;
 			firstCtl = this._cmdClear_0;
 			ctlArray = cmdClear;
 			// The button array is built the same way with the same count, so cmdClear[n] and
 			// lstImportResults[n] share the index n. The clear handler relies on that pairing.
-			CommonM.MakeCtlArray(ref firstCtl, ref ctlArray, 7, this);
+			CommonM.MakeCtlArray(ref firstCtl, ref ctlArray, 8, this);
 			cmdClear = (List<Button>)ctlArray;
 			this._cmdClear_0 = (Button)firstCtl;
 			//I do not know why, but this is needed to do clear         

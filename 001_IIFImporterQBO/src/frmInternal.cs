@@ -107,8 +107,7 @@ namespace IIFImporterQBO
         private Button _cmdEnd;
 
         /// <summary>
-        /// No handler is attached here. cmdEnd is labelled "Close Save Settings", but clicking it
-        /// does nothing in this code.
+        /// cmdEnd is labelled "Close Save Settings"; its Click runs cmdClose_Click.
         /// </summary>
         public virtual Button cmdEnd
         {
@@ -117,6 +116,10 @@ namespace IIFImporterQBO
             set
             {
                 _cmdEnd = value;
+                if (_cmdEnd != null)
+                {
+                    _cmdEnd.Click += (sender, e) => cmdClose_Click();
+                }
             }
         }
 
@@ -1743,8 +1746,8 @@ namespace IIFImporterQBO
         }
 
         /// <summary>
-        /// Same save as cmdSaveSettings_Click, but it hides the form afterwards. It takes no event
-        /// arguments, so nothing in the shown code calls it.
+        /// Same save as cmdSaveSettings_Click, but it hides the form afterwards. The cmdEnd button
+        /// ("Close Save Settings") calls it.
         /// </summary>
         private void cmdClose_Click()
         {

@@ -38,6 +38,11 @@ namespace IIFImporterQBO
         private System.Windows.Forms.ComboBox __cboRepAccnt_4;
         private System.Windows.Forms.ComboBox __cboRepAccnt_5;
         private System.Windows.Forms.ComboBox __cboRepAccnt_6;
+        private System.Windows.Forms.ComboBox __cboRepAccnt_7;
+        private System.Windows.Forms.ComboBox __cboRepAccnt_8;
+        private System.Windows.Forms.ComboBox __cboRepAccnt_9;
+        private System.Windows.Forms.ComboBox __cboRepAccnt_10;
+        private System.Windows.Forms.ComboBox __cboRepAccnt_11;
         private System.Windows.Forms.ComboBox __cboRepVendor_0;
         private System.Windows.Forms.ComboBox __cboRepVendor_1;
         private System.Windows.Forms.ComboBox __cboRepVendor_10;
@@ -76,6 +81,12 @@ namespace IIFImporterQBO
         private System.Windows.Forms.TextBox __txtRepListAccnt_3;
         private System.Windows.Forms.TextBox __txtRepListAccnt_4;
         private System.Windows.Forms.TextBox __txtRepListAccnt_5;
+        private System.Windows.Forms.TextBox __txtRepListAccnt_6;
+        private System.Windows.Forms.TextBox __txtRepListAccnt_7;
+        private System.Windows.Forms.TextBox __txtRepListAccnt_8;
+        private System.Windows.Forms.TextBox __txtRepListAccnt_9;
+        private System.Windows.Forms.TextBox __txtRepListAccnt_10;
+        private System.Windows.Forms.TextBox __txtRepListAccnt_11;
         private System.Windows.Forms.TextBox __txtRepListVendor_0;
         private System.Windows.Forms.TextBox __txtRepListVendor_1;
         private System.Windows.Forms.TextBox __txtRepListVendor_10;
@@ -130,10 +141,25 @@ namespace IIFImporterQBO
 
         /// <summary>
         /// Replaces the IIF header names of list pListName ("A" accounts) that have a mapping on
-        /// this form. Written with the list-mappings job.
+        /// this form ("V" the vendor list).
         /// </summary>
         public void ReplaceListHeader(ref string pListName, ref string[] pFlds)
         {
+            List<System.Windows.Forms.TextBox> froms = pListName == "A" ? txtRepListAccnt : txtRepListVendor;
+            List<System.Windows.Forms.ComboBox> tos = pListName == "A" ? cboRepAccnt : cboRepVendor;
+            for (int i = 0; i < froms.Count && i < tos.Count; i++)
+            {
+                string from = froms[i].Text.Trim().ToUpper();
+                string to = tos[i].Text.Trim();
+                if (from == "" || to == "")
+                    continue;
+                // Column 0 holds the record type (!ACCNT), so it is never replaced.
+                for (int T = 1; T < pFlds.Length; T++)
+                {
+                    if ((pFlds[T] ?? "").Trim().ToUpper() == from)
+                        pFlds[T] = to;
+                }
+            }
         }
 
         [System.Diagnostics.DebuggerStepThrough()]
@@ -148,6 +174,11 @@ namespace IIFImporterQBO
             this._cboRepAccnt_4 = new System.Windows.Forms.ComboBox();
             this._cboRepAccnt_5 = new System.Windows.Forms.ComboBox();
             this._cboRepAccnt_6 = new System.Windows.Forms.ComboBox();
+            this.__cboRepAccnt_7 = new System.Windows.Forms.ComboBox();
+            this.__cboRepAccnt_8 = new System.Windows.Forms.ComboBox();
+            this.__cboRepAccnt_9 = new System.Windows.Forms.ComboBox();
+            this.__cboRepAccnt_10 = new System.Windows.Forms.ComboBox();
+            this.__cboRepAccnt_11 = new System.Windows.Forms.ComboBox();
             this._cboRepAccntType_0 = new System.Windows.Forms.ComboBox();
             this._cboRepVendor_0 = new System.Windows.Forms.ComboBox();
             this._cboRepVendor_1 = new System.Windows.Forms.ComboBox();
@@ -187,6 +218,12 @@ namespace IIFImporterQBO
             this._txtRepListAccnt_3 = new System.Windows.Forms.TextBox();
             this._txtRepListAccnt_4 = new System.Windows.Forms.TextBox();
             this._txtRepListAccnt_5 = new System.Windows.Forms.TextBox();
+            this.__txtRepListAccnt_6 = new System.Windows.Forms.TextBox();
+            this.__txtRepListAccnt_7 = new System.Windows.Forms.TextBox();
+            this.__txtRepListAccnt_8 = new System.Windows.Forms.TextBox();
+            this.__txtRepListAccnt_9 = new System.Windows.Forms.TextBox();
+            this.__txtRepListAccnt_10 = new System.Windows.Forms.TextBox();
+            this.__txtRepListAccnt_11 = new System.Windows.Forms.TextBox();
             this._txtRepListAccntType_0 = new System.Windows.Forms.TextBox();
             this._txtRepListVendor_0 = new System.Windows.Forms.TextBox();
             this._txtRepListVendor_1 = new System.Windows.Forms.TextBox();
@@ -781,7 +818,18 @@ namespace IIFImporterQBO
             this._fraBase_1.Controls.Add(this._cboRepAccnt_4);
             this._fraBase_1.Controls.Add(this._txtRepListAccnt_5);
             this._fraBase_1.Controls.Add(this._cboRepAccnt_5);
+            this._fraBase_1.Controls.Add(this.__txtRepListAccnt_6);
             this._fraBase_1.Controls.Add(this._cboRepAccnt_6);
+            this._fraBase_1.Controls.Add(this.__txtRepListAccnt_7);
+            this._fraBase_1.Controls.Add(this.__cboRepAccnt_7);
+            this._fraBase_1.Controls.Add(this.__txtRepListAccnt_8);
+            this._fraBase_1.Controls.Add(this.__cboRepAccnt_8);
+            this._fraBase_1.Controls.Add(this.__txtRepListAccnt_9);
+            this._fraBase_1.Controls.Add(this.__cboRepAccnt_9);
+            this._fraBase_1.Controls.Add(this.__txtRepListAccnt_10);
+            this._fraBase_1.Controls.Add(this.__cboRepAccnt_10);
+            this._fraBase_1.Controls.Add(this.__txtRepListAccnt_11);
+            this._fraBase_1.Controls.Add(this.__cboRepAccnt_11);
             //
             // chkRepActiveAccnt
             //
@@ -911,6 +959,94 @@ namespace IIFImporterQBO
             this._cboRepAccnt_6.Name = "_cboRepAccnt_6";
             this._cboRepAccnt_6.TabIndex = 69;
             this._cboRepAccnt_6.Tag = "_cboRepAccnt_6";
+            //
+            // _txtRepListAccnt_6
+            //
+            this.__txtRepListAccnt_6.Location = new System.Drawing.Point(8, 222);
+            this.__txtRepListAccnt_6.Size = new System.Drawing.Size(150, 20);
+            this.__txtRepListAccnt_6.Name = "_txtRepListAccnt_6";
+            this.__txtRepListAccnt_6.TabIndex = 100;
+            this.__txtRepListAccnt_6.Tag = "_txtRepListAccnt_6";
+            //
+            // _txtRepListAccnt_7
+            //
+            this.__txtRepListAccnt_7.Location = new System.Drawing.Point(8, 248);
+            this.__txtRepListAccnt_7.Size = new System.Drawing.Size(150, 20);
+            this.__txtRepListAccnt_7.Name = "_txtRepListAccnt_7";
+            this.__txtRepListAccnt_7.TabIndex = 101;
+            this.__txtRepListAccnt_7.Tag = "_txtRepListAccnt_7";
+            //
+            // _cboRepAccnt_7
+            //
+            this.__cboRepAccnt_7.Location = new System.Drawing.Point(164, 248);
+            this.__cboRepAccnt_7.Size = new System.Drawing.Size(160, 21);
+            this.__cboRepAccnt_7.Name = "_cboRepAccnt_7";
+            this.__cboRepAccnt_7.TabIndex = 102;
+            this.__cboRepAccnt_7.Tag = "_cboRepAccnt_7";
+            //
+            // _txtRepListAccnt_8
+            //
+            this.__txtRepListAccnt_8.Location = new System.Drawing.Point(8, 274);
+            this.__txtRepListAccnt_8.Size = new System.Drawing.Size(150, 20);
+            this.__txtRepListAccnt_8.Name = "_txtRepListAccnt_8";
+            this.__txtRepListAccnt_8.TabIndex = 103;
+            this.__txtRepListAccnt_8.Tag = "_txtRepListAccnt_8";
+            //
+            // _cboRepAccnt_8
+            //
+            this.__cboRepAccnt_8.Location = new System.Drawing.Point(164, 274);
+            this.__cboRepAccnt_8.Size = new System.Drawing.Size(160, 21);
+            this.__cboRepAccnt_8.Name = "_cboRepAccnt_8";
+            this.__cboRepAccnt_8.TabIndex = 104;
+            this.__cboRepAccnt_8.Tag = "_cboRepAccnt_8";
+            //
+            // _txtRepListAccnt_9
+            //
+            this.__txtRepListAccnt_9.Location = new System.Drawing.Point(8, 300);
+            this.__txtRepListAccnt_9.Size = new System.Drawing.Size(150, 20);
+            this.__txtRepListAccnt_9.Name = "_txtRepListAccnt_9";
+            this.__txtRepListAccnt_9.TabIndex = 105;
+            this.__txtRepListAccnt_9.Tag = "_txtRepListAccnt_9";
+            //
+            // _cboRepAccnt_9
+            //
+            this.__cboRepAccnt_9.Location = new System.Drawing.Point(164, 300);
+            this.__cboRepAccnt_9.Size = new System.Drawing.Size(160, 21);
+            this.__cboRepAccnt_9.Name = "_cboRepAccnt_9";
+            this.__cboRepAccnt_9.TabIndex = 106;
+            this.__cboRepAccnt_9.Tag = "_cboRepAccnt_9";
+            //
+            // _txtRepListAccnt_10
+            //
+            this.__txtRepListAccnt_10.Location = new System.Drawing.Point(8, 326);
+            this.__txtRepListAccnt_10.Size = new System.Drawing.Size(150, 20);
+            this.__txtRepListAccnt_10.Name = "_txtRepListAccnt_10";
+            this.__txtRepListAccnt_10.TabIndex = 107;
+            this.__txtRepListAccnt_10.Tag = "_txtRepListAccnt_10";
+            //
+            // _cboRepAccnt_10
+            //
+            this.__cboRepAccnt_10.Location = new System.Drawing.Point(164, 326);
+            this.__cboRepAccnt_10.Size = new System.Drawing.Size(160, 21);
+            this.__cboRepAccnt_10.Name = "_cboRepAccnt_10";
+            this.__cboRepAccnt_10.TabIndex = 108;
+            this.__cboRepAccnt_10.Tag = "_cboRepAccnt_10";
+            //
+            // _txtRepListAccnt_11
+            //
+            this.__txtRepListAccnt_11.Location = new System.Drawing.Point(8, 352);
+            this.__txtRepListAccnt_11.Size = new System.Drawing.Size(150, 20);
+            this.__txtRepListAccnt_11.Name = "_txtRepListAccnt_11";
+            this.__txtRepListAccnt_11.TabIndex = 109;
+            this.__txtRepListAccnt_11.Tag = "_txtRepListAccnt_11";
+            //
+            // _cboRepAccnt_11
+            //
+            this.__cboRepAccnt_11.Location = new System.Drawing.Point(164, 352);
+            this.__cboRepAccnt_11.Size = new System.Drawing.Size(160, 21);
+            this.__cboRepAccnt_11.Name = "_cboRepAccnt_11";
+            this.__cboRepAccnt_11.TabIndex = 110;
+            this.__cboRepAccnt_11.Tag = "_cboRepAccnt_11";
             //
             // _SSTab1_TabPage2
             //

@@ -30,7 +30,7 @@ namespace IIFImporterQBO
 			Control argCtl1 = _cboRepAccntType_0; object argobjC1 = cboRepAccntType;
 			CommonM.MakeCtlArray(ref argCtl1, ref argobjC1, 20, this); cboRepAccntType = (List<ComboBox>)argobjC1; _cboRepAccntType_0 = (ComboBox)argCtl1;
 			Control argCtl2 = _cboRepVendor_0; object argobjC2 = cboRepVendor;
-			CommonM.MakeCtlArray(ref argCtl2, ref argobjC2, 20, this); cboRepVendor = (List<ComboBox>)argobjC2; _cboRepVendor_0 = (ComboBox)argCtl2;
+			CommonM.MakeCtlArray(ref argCtl2, ref argobjC2, 24, this); cboRepVendor = (List<ComboBox>)argobjC2; _cboRepVendor_0 = (ComboBox)argCtl2;
 			Control argCtl3 = _cboRepAccnt_0; object argobjC3 = cboRepAccnt;
 			CommonM.MakeCtlArray(ref argCtl3, ref argobjC3, 12, this); cboRepAccnt = (List<ComboBox>)argobjC3; _cboRepAccnt_0 = (ComboBox)argCtl3;
 
@@ -38,8 +38,8 @@ namespace IIFImporterQBO
 			CommonM.MakeCtlArray(ref argCtl4, ref argobjC4, 12, this); txtRepListAccnt = (List<TextBox>)argobjC4; _txtRepListAccnt_0 = (TextBox)argCtl4;
 			Control argCtl5 = _txtRepListAccntType_0; object argobjC5 = txtRepListAccntType;
 			CommonM.MakeCtlArray(ref argCtl5, ref argobjC5, 12, this); txtRepListAccntType = (List<TextBox>)argobjC5; _txtRepListAccntType_0 = (TextBox)argCtl5;
-			Control argCtl6 = _txtRepListAccntType_0; object argobjC6 = txtRepListVendor;
-			CommonM.MakeCtlArray(ref argCtl6, ref argobjC6, 20, this); txtRepListVendor = (List<TextBox>)argobjC6; _txtRepListAccntType_0 = (TextBox)argCtl6;
+			Control argCtl6 = _txtRepListVendor_0; object argobjC6 = txtRepListVendor;
+			CommonM.MakeCtlArray(ref argCtl6, ref argobjC6, 24, this); txtRepListVendor = (List<TextBox>)argobjC6; _txtRepListVendor_0 = (TextBox)argCtl6;
 
 			// Handlers are attached only after the vendor text list is filled, because AddHandlers
 			// walks that list.
@@ -80,14 +80,15 @@ namespace IIFImporterQBO
 			Form argfrm = null; bool argbOption = false; string argsIni = ""; string argsEntireSectionToSave = ""; string argsResult = "";
 			CommonM.SaveSettings(ref argfrm, ref argbOption, ref argsIni, argsEntireSectionToSave, true, true, ref argsResult);
 			// The form is hidden rather than closed, so this instance and its iniRead flag stay
-			// alive for the next show.
-			this.Hide();
+			// alive for the next show. Shown with ShowDialog, the dialog result ends the dialog
+			// (under Mono Hide alone leaves the main window disabled).
+			if (Modal) DialogResult = DialogResult.Cancel; else this.Hide();
 		}
 
 		private void cmdQuit_Click(System.Object eventSender, System.EventArgs eventArgs)
 		{
 			// Hides without saving, so any unsaved edits remain only in the controls.
-			this.Hide();
+			if (Modal) DialogResult = DialogResult.Cancel; else this.Hide();
 		}
 
 		private void cmdSaveSettings_Click(System.Object eventSender, System.EventArgs eventArgs)

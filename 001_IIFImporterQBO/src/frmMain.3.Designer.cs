@@ -299,17 +299,14 @@ namespace IIFImporterQBO
             [MethodImpl(MethodImplOptions.Synchronized)]
             set
             {
-                EventHandler handler = new EventHandler(this.CloseToolStripMenuItem_Click_1);
                 EventHandler handler2 = new EventHandler(this.CloseToolStripMenuItem_Click);
                 if (this._CloseToolStripMenuItem != null)
                 {
-                    this._CloseToolStripMenuItem.Click -= handler;
                     this._CloseToolStripMenuItem.Click -= handler2;
                 }
                 this._CloseToolStripMenuItem = value;
                 if (this._CloseToolStripMenuItem != null)
                 {
-                    this._CloseToolStripMenuItem.Click += handler;
                     this._CloseToolStripMenuItem.Click += handler2;
                 }
             }

@@ -518,6 +518,8 @@ namespace IIFImporterQBO
 					}
 				}
 			}
+			if (qbCommon.QBOpened)
+				qbCommon.QBClose(false);
 			bEnable = true;
 			SetCtls(ref bEnable);
         }

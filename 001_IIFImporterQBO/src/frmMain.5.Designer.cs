@@ -9,6 +9,9 @@ namespace IIFImporterQBO
 	{
         public object CheckCountryChange()
         {
+            // One choice raises both TextChanged and SelectedIndexChanged: ask once per country.
+            if (cboQBCountry.Text == countryAsked) return null;
+            countryAsked = cboQBCountry.Text;
 
             CommonM.Msg = "Changing of qbCountry  requires a restart with saving the current settings. Do it now?";
             CommonM.retB = (int)Interaction.MsgBox(CommonM.Msg, Constants.vbYesNo, null);
@@ -267,7 +270,7 @@ namespace IIFImporterQBO
                 filIIF.Pattern = "*." + TypAr[i];
                 for (i = Strings.Len(CommonM.Fn); i >= 1; i += -1)
                 {
-                    if (Strings.Mid(CommonM.Fn, i, 1) == "\\")
+                    if (Strings.Mid(CommonM.Fn, i, 1) == "\\" || Strings.Mid(CommonM.Fn, i, 1) == "/")
                     {
                         break;
                     }
@@ -290,7 +293,7 @@ namespace IIFImporterQBO
                 bool argbNoStamp3 = false;
                 bool argbOutputOnly3 = true;
                 CommonM.fnDebug(ref sMsg, ref argLevel, ref argbNoCRLF3, ref argbNoStamp3, ref argbOutputOnly3);
-                if (Strings.Right(CommonM.Pth, 1) != "\\")
+                if (Strings.Right(CommonM.Pth, 1) != "\\" && Strings.Right(CommonM.Pth, 1) != "/")
                 {
                     CommonM.Pth = CommonM.Pth + "\\";
                 }

@@ -55,6 +55,10 @@ namespace IIFImporterQBO
             // The base settings hold the connect screen's countdown and other options that the
             // main window reads, so they are read before the connect screen is shown.
             MyProject.Forms.frmSettingsBase.Logical_Form_Load();
+            // The internal options and the list mappings are used by the import, so they are read
+            // now too, not only when their dialogs are opened.
+            MyProject.Forms.frmInternal.Logical_Form_Load();
+            MyProject.Forms.frmListMappings.Logical_Form_Load();
 
             if (cboQBCountry.Text == "") cboQBCountry.Text = qbCommon.qbCountry;
 
@@ -131,16 +135,6 @@ namespace IIFImporterQBO
             if (txtPattern.Text != "") filIIF.Pattern = txtPattern.Text;
         }
 
-        // ---- Import (J1): the import engine is written in its own issue.
-        public bool PreDoIt([Optional, DefaultParameterValue("")] ref string pOutReason)
-        {
-            return false;
-        }
-
-        public void DoCommonDefHdr(ref short[] pNdxAR, ref string[] pOutFlds, ref short pNdx, ref string pOutReason)
-        {
-        }
-
         private void chkCFUseDictionaryFile_CheckStateChanged(object sender, EventArgs e)
         {
         }
@@ -150,14 +144,6 @@ namespace IIFImporterQBO
         }
 
         private void chkOnlineEdition_CheckStateChanged(object sender, EventArgs e)
-        {
-        }
-
-        private void filIIF_Click(object sender, EventArgs e)
-        {
-        }
-
-        private void DoDispFolderBrowse(string pFolder, ref string pOutReason)
         {
         }
 
@@ -194,32 +180,6 @@ namespace IIFImporterQBO
         public bool DoMontiorMultiCompanies(ref string pNewCompany, [Optional, DefaultParameterValue("")] ref string pOutReason)
         {
             return false;
-        }
-
-        // ---- Settings save (J15).
-        public void WriteCTLFile([Optional, DefaultParameterValue("")] ref string pOutReason)
-        {
-        }
-
-        // ---- Help, web links, support files and folders (J25, J26, J27).
-        private void GoToSupportWebSiteToolStripMenuItem_Click(object sender, EventArgs e)
-        {
-        }
-
-        private void GtoToContactUsToolStripMenuItem_Click(object sender, EventArgs e)
-        {
-        }
-
-        private void mnuHelpSeeLog_Click(object sender, EventArgs e)
-        {
-        }
-
-        private void lblWorkingFolder_DoubleClick(object sender, EventArgs e)
-        {
-        }
-
-        private void labIIFFolder_DoubleClick(object sender, EventArgs e)
-        {
         }
     }
 }

@@ -670,7 +670,16 @@ namespace IIFImporterQBO
 			[MethodImpl(MethodImplOptions.Synchronized)]
 			set
 			{
+				EventHandler eventHandler = manageConnection_Click;
+				if (_cmdManageConnection != null)
+				{
+					_cmdManageConnection.Click -= eventHandler;
+				}
 				_cmdManageConnection = value;
+				if (_cmdManageConnection != null)
+				{
+					_cmdManageConnection.Click += eventHandler;
+				}
 			}
 		}
 

@@ -1,5 +1,4 @@
 using System;
-using System.Net;
 using System.Windows.Forms;
 using Microsoft.VisualBasic;
 
@@ -19,37 +18,33 @@ namespace IIFImporterQBO
 		}
 
 		/// <summary>
-		/// Asks the registration server (pURL) for this company's registration page; the page is
-		/// kept in RegisterHTMLPage. False (with the reason in pOutMsg) when the server cannot be reached.
+		/// Asks the registration server (pURL, stood in by VendorServer.RegistrationServer) to register
+		/// this company; its answer is kept in RegisterHTMLPage. False (with the reason in pOutMsg)
+		/// when the server gives no answer.
 		/// </summary>
-		private bool GetWebRegistration(string pURL, string pQuery, ref string pOutPath, ref string pOutAppVer, ref string pOutMsg)
+		public bool GetWebRegistration(string pURL, string pQuery, ref string pOutPath, ref string pOutAppVer, ref string pOutMsg)
 		{
-			try
+			string q = "?prodid=IIFOE1&company=" + Uri.EscapeDataString(txtCompanyName.Text) + "&phone=" + Uri.EscapeDataString(txtCompanyPhone.Text) + "&postcode=" + Uri.EscapeDataString(txtCompanyPostalCode.Text) + "&ver=" + Uri.EscapeDataString(CommonM.AppVer) + pQuery;
+			RegisterHTMLPage = VendorServer.RegistrationServer.Register(pURL + q);
+			pOutAppVer = CommonM.AppVer;
+			pOutPath = pURL;
+			if (RegisterHTMLPage == "")
 			{
-				using (WebClient client = new WebClient())
-				{
-					string q = "?prodid=IIFOE1&company=" + Uri.EscapeDataString(txtCompanyName.Text) + "&phone=" + Uri.EscapeDataString(txtCompanyPhone.Text) + "&postcode=" + Uri.EscapeDataString(txtCompanyPostalCode.Text) + "&ver=" + Uri.EscapeDataString(CommonM.AppVer) + pQuery;
-					RegisterHTMLPage = client.DownloadString(pURL + q);
-				}
-				pOutAppVer = CommonM.AppVer;
-				pOutPath = pURL;
-				return true;
-			}
-			catch (Exception ex)
-			{
-				pOutMsg = "The registration server cannot be reached: " + ex.Message;
+				pOutMsg = "The registration server did not answer";
 				lblMsg.Text = pOutMsg;
 				return false;
 			}
+			return true;
 		}
 
 		/// <summary>
-		/// Completes a registration from the server's answer. The answer carries no registration
-		/// code this program can accept, so the program stays as it is (trial or edition).
+		/// Completes a registration from the server's answer (RegisterHTMLPage). An answer without a
+		/// registration code is a refusal: pOutMsg is the answer and the program stays as it is
+		/// (trial or edition).
 		/// </summary>
 		public bool DoRegistration(ref string pPath, bool pSilent, ref string pOutMsg)
 		{
-			pOutMsg = "No registration code was received; enter the code you were sent and press OK.";
+			pOutMsg = RegisterHTMLPage;
 			return false;
 		}
 	}

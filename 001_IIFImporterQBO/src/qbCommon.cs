@@ -101,18 +101,33 @@ namespace IIFImporterQBO
 
         // ---- calls into the library with the program's own argument lists ----
 
+        /// <summary>The saved profile's file name and folder, as the library reads and writes it (QBClose clears the name).</summary>
+        public static void ProfileFileSetUp()
+        {
+            if (OAuthProfileFn == "")
+                OAuthProfileFn = "IIFImporterQBO.OAuth";
+            aQBCom.ProdPath = OSCommon.ProdPath;
+            CommonStubNew.ProdPathGlobal = OSCommon.ProdPath;
+        }
+
         /// <summary>Opens the company (QBCommonCL.QBOpen); pHow is not used by the online edition.</summary>
         public static bool QBOpen(string pHow, ref string pHowOpen, ref bool pCloseIfNoQB, ref bool pUnAttended, ref string pCompFile, ref bool pQuick, bool pClear, ref string pOutReason)
         {
+            ProfileFileSetUp();
             return aQBCom.QBOpen(ref pHowOpen, ref pCloseIfNoQB, ref pUnAttended, ref pCompFile, ref pQuick, pClear, "XML", ref pOutReason);
         }
 
-        /// <summary>Opens the company from the saved profile, as the connect screen needs it.</summary>
+        /// <summary>
+        /// Opens the company from the saved profile for the connect screen: true once the service
+        /// session is made, even when the company could not be read; the screen tells those apart
+        /// by the company name and pOutReason.
+        /// </summary>
         public static object QBOpenIt(bool pCloseIfNoQB, bool pUnAttended, bool pQuick, bool pClear, ref string pOutReason)
         {
             string howOpen = "";
             string compFile = "";
-            return aQBCom.QBOpen(ref howOpen, ref pCloseIfNoQB, ref pUnAttended, ref compFile, ref pQuick, pClear, "XML", ref pOutReason);
+            ProfileFileSetUp();
+            return aQBCom.QBOpen(ref howOpen, ref pCloseIfNoQB, ref pUnAttended, ref compFile, ref pQuick, pClear, "XML", ref pOutReason) || aQBCom.theContext != null;
         }
 
         /// <summary>Closes the company (QBCommonCL.QBClose); true when it is closed afterwards.</summary>
@@ -128,19 +143,11 @@ namespace IIFImporterQBO
             return aQBCom.qbDoRequest(pID, pGetLines, pRequestMsgSet, pResponseMsgSet, pClearDoing, ref pReportErr, ref pCollection, pRetry, ref pIgnoreNotInList, pReportStandErr, pXML, ref pOutTxnID, ref pOutEditSequence, pRepSpecCharsB4Do, false, false, ref pOutReason);
         }
 
-        /// <summary>Takes the company name and country from a Company the service returned.</summary>
+        /// <summary>Takes the company name and address from a Company the service returned (QBCommonCL.ParseCompanyRet).</summary>
         public static object ParseCompanyRet(ref Intuit.Ipp.Data.Company pCompanyRet, ref string pCountry, ref string pOutReason)
         {
-            if (pCompanyRet == null)
-            {
-                pOutReason = "No company returned";
-                return false;
-            }
-            if (pCompanyRet.CompanyName != null)
-                QBCompanyName = pCompanyRet.CompanyName;
-            if (pCompanyRet.CompanyAddr != null && !string.IsNullOrEmpty(pCompanyRet.CompanyAddr.Country))
-                pCountry = pCompanyRet.CompanyAddr.Country;
-            return true;
+            aQBCom.ParseCompanyRet(ref pCompanyRet, ref pCountry, ref pOutReason);
+            return pCompanyRet != null;
         }
 
         public static void saveProfileToDisk(string pFFn, bool pDontSaveNameBol, ref string pOutOAuthFn, ref string pOutReason)

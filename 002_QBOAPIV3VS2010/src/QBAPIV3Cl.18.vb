@@ -506,6 +506,7 @@ L1:     CommonStubNew.Ern = Err.Number
 
         DoErrorsNoReturn(CommonStubNew.Msg, "CRITICAL" & vbTab & CommonStubNew.Msg, "Hit YES to continue, NO to terminate", 4, 7, False, False, True, 1, True, Nothing)
         DidOK = False
+        pOutReason = CommonStubNew.Msg
         Resume L0
     End Function
 End Class

@@ -420,7 +420,7 @@ EH:
         ElseIf pTypX = "EQ" Or pTypX = "EQUITY" Then
             Return Intuit.Ipp.Data.AccountTypeEnum.Equity
 
-        ElseIf pTypX = "FixedAsset".ToUpper Or pTypX = "FA" Then
+        ElseIf pTypX = "FixedAsset".ToUpper Or pTypX = "FA" Or pTypX = "FIXASSET" Then
             Return Intuit.Ipp.Data.AccountTypeEnum.FixedAsset
 
         ElseIf pTypX = "LTLIAB" Or pTypX = "LongTermLiability".ToUpper Or pTypX = "LTL" Then

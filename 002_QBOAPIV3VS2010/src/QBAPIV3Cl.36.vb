@@ -364,7 +364,7 @@ Partial Public Class QBAPIV3Cl
 
         OAuthProfileFFn = CommonStubNew.TheFFn
 
-        Using stream As FileStream = File.OpenWrite(CommonStubNew.TheFFn)
+        Using stream As FileStream = File.Create(CommonStubNew.TheFFn)
 
             Dim serializer As XmlSerializer = New XmlSerializer(_ippRealmOAuthProfile.GetType())
 

@@ -134,9 +134,10 @@ Partial Public Class QBCommonCL
             If Not QBAPIV3Cl.QBAPIHouseKeeper(strRealm, sAccessToken, sAccessTokenSecret, _
                         sConsumerKey, sConsumerKeySecret, _
                         context, ds, _
-            Not ThisIsAWebApp, Nothing, pOutReason) Then
+            Not ThisIsAWebApp, _IppRealmOAuthProfile, pOutReason) Then
                 Exit Function
             End If
+            theContext = context : TheDataService = ds
 
         End If
 
@@ -171,7 +172,7 @@ Partial Public Class QBCommonCL
                 cAppName = "LorveTor's " & cAppName
             End If
             fnDebug("QuickBooks Open issuing Open Connection2 " & cAppName & "," & ENConnection & ", " & "YOUR_APP_ID" & "/" & "AaaTeXSSI", 5, False, True, True, False, False)
-            QBSessionManager.OpenConnection2("", cAppName, ENConnection)
+            If QBSessionManager IsNot Nothing Then QBSessionManager.OpenConnection2("", cAppName, ENConnection)
 
             fnDebug("QuickBooks Open Back from Open Connection2 " & cAppName & "," & ENConnection, 5, False, True, True, False, False)
 
@@ -200,7 +201,7 @@ Partial Public Class QBCommonCL
             fnDebug("QuickBooks Open Doing Create Msg Set Request --- (" & s2 & ", " & CStr(OSVer1) & "," & CStr(OSVer2) & ") for country=" & s2, 5, False, True, True, False, False)
 
 
-            Dim requestMsgSet As Object = QBSessionManager.CreateMsgSetRequest(s2, OSVer1, OSVer2)
+            Dim requestMsgSet As Object = If(QBSessionManager Is Nothing, Nothing, QBSessionManager.CreateMsgSetRequest(s2, OSVer1, OSVer2))
 
             If pQuick Then
                 QBOpened = True
@@ -208,8 +209,8 @@ Partial Public Class QBCommonCL
                 GoTo FinishUp
             End If
 
-            requestMsgSet.AppendHostQueryRq()
-            WhichQBVerReq = QBSessionManager.DoRequests(requestMsgSet)
+            If requestMsgSet IsNot Nothing Then requestMsgSet.AppendHostQueryRq()
+            If requestMsgSet IsNot Nothing Then WhichQBVerReq = QBSessionManager.DoRequests(requestMsgSet)
             If DoingQBOE Then
                 qbMaj = qbXMLMaxVerMajor
                 qbMin = qbXMLMaxVerMinor
@@ -304,11 +305,11 @@ SkipGoodVersionTest2:
             End If
 
             InvoiceAdd = New Invoice
-            s9 = QBGetMaxLen(InvoiceAdd.DocNumber.Length, "")
+            s9 = QBGetMaxLen(Len(InvoiceAdd.DocNumber), "")
             iDocNumMaxLen = Val(s9)
             QBAPIV3Cl.CustomerAdd = New Customer
 
-            NameMaxLen = QBGetMaxLen(QBAPIV3Cl.CustomerAdd.DisplayName.Length, "")
+            NameMaxLen = QBGetMaxLen(Len(QBAPIV3Cl.CustomerAdd.DisplayName), "")
 
             If NameMaxLen < 1 Then
 

@@ -265,7 +265,7 @@ ErrHandler:
     pOutReason = Msg
     DoErrorsNoReturn(Msg, "ERROR" & vbTab & vbTab & vbTab & vbTab & Msg, "Hit YES to continue, NO to terminate", 4, 7, False, False, True, 1, True, Nothing)
   End Sub
-  Private Sub ParseCompanyRet(ByRef pCompanyRet As Company, ByRef Country As String, Optional ByRef pOutReason As String = "")
+  Public Sub ParseCompanyRet(ByRef pCompanyRet As Company, ByRef Country As String, Optional ByRef pOutReason As String = "")
 
     Const cAppCode As String = "PCR"
     fnDebug("Parse Company Ret Entered ", 5, False, True, True, False, False)

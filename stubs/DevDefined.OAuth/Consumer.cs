@@ -24,6 +24,9 @@ namespace DevDefined.OAuth.Consumer
         IOAuthConsumerContext ConsumerContext { get; set; }
         IToken AccessToken { get; set; }
         IConsumerRequest Request();
+        IToken GetRequestToken();
+        string GetUserAuthorizationUrlForToken(IToken token, string callbackUrl);
+        IToken ExchangeRequestTokenForAccessToken(IToken requestToken, string verificationCode);
     }
 
     public class OAuthSession : IOAuthSession
@@ -46,6 +49,21 @@ namespace DevDefined.OAuth.Consumer
         {
             return new ConsumerRequest(this);
         }
+
+        public IToken GetRequestToken()
+        {
+            return SignInService.IssueRequestToken(ConsumerContext.ConsumerKey);
+        }
+
+        public string GetUserAuthorizationUrlForToken(IToken token, string callbackUrl)
+        {
+            return SignInService.Authorize(token, callbackUrl);
+        }
+
+        public IToken ExchangeRequestTokenForAccessToken(IToken requestToken, string verificationCode)
+        {
+            return SignInService.IssueAccessToken(requestToken, verificationCode);
+        }
     }
 
     public interface IConsumerRequest
@@ -56,7 +74,7 @@ namespace DevDefined.OAuth.Consumer
         string ReadBody();
     }
 
-    // Holds what the caller set up. There is no remote OAuth endpoint behind this stand-in, so the body read is empty.
+    // Holds what the caller set up; the body read is the local sign-in service's answer to the platform call.
     public class ConsumerRequest : IConsumerRequest
     {
         public ConsumerRequest(IOAuthSession session)
@@ -89,7 +107,7 @@ namespace DevDefined.OAuth.Consumer
 
         public string ReadBody()
         {
-            return string.Empty;
+            return SignInService.Platform(Url, Token);
         }
     }
 }

@@ -17,17 +17,17 @@ namespace Intuit.Ipp.DataService
 
         public T Add<T>(T entity) where T : IEntity
         {
-            return (T)(IEntity)RealmStore.Open(ServiceContext.RealmId).Add(Entity(entity), ServiceContext.Include);
+            return (T)(IEntity)RealmStore.Open(ServiceContext).Add(Entity(entity), ServiceContext.Include);
         }
 
         public T Update<T>(T entity) where T : IEntity
         {
-            return (T)(IEntity)RealmStore.Open(ServiceContext.RealmId).Update(Entity(entity), ServiceContext.Include);
+            return (T)(IEntity)RealmStore.Open(ServiceContext).Update(Entity(entity), ServiceContext.Include);
         }
 
         public T Delete<T>(T entity) where T : IEntity
         {
-            return (T)(IEntity)RealmStore.Open(ServiceContext.RealmId).Delete(Entity(entity));
+            return (T)(IEntity)RealmStore.Open(ServiceContext).Delete(Entity(entity));
         }
 
         private static IntuitEntity Entity(IEntity entity)

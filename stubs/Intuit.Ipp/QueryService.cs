@@ -21,12 +21,12 @@ namespace Intuit.Ipp.QueryFilter
 
         public ReadOnlyCollection<T> ExecuteIdsQuery(string idsQuery, QueryOperationType queryOperationType = QueryOperationType.query)
         {
-            return new ReadOnlyCollection<T>(RealmStore.Open(ServiceContext.RealmId).Query(idsQuery).OfType<T>().ToList());
+            return new ReadOnlyCollection<T>(RealmStore.Open(ServiceContext).Query(idsQuery).OfType<T>().ToList());
         }
 
         public IEnumerator<T> GetEnumerator()
         {
-            return RealmStore.Open(ServiceContext.RealmId).FindAll(typeof(T)).OfType<T>().GetEnumerator();
+            return RealmStore.Open(ServiceContext).FindAll(typeof(T)).OfType<T>().GetEnumerator();
         }
 
         IEnumerator IEnumerable.GetEnumerator()

@@ -63,6 +63,18 @@ namespace Intuit.Ipp.Store
             return string.IsNullOrEmpty(value) ? fallback : value;
         }
 
+        // A token that the sign-in stand-in (DevDefined.OAuth) lists as revoked (disconnected or renewed) is refused, as the service does.
+        internal static RealmStore Open(Intuit.Ipp.Core.ServiceContext context)
+        {
+            var validator = context.RequestValidator as Intuit.Ipp.Security.OAuthRequestValidator;
+            string tokens = Path.Combine(Folder, "signin-tokens.txt");
+            if (validator != null && File.Exists(tokens) && File.ReadLines(tokens).Any(l => l.StartsWith("revoked\t" + validator.AccessToken + "\t")))
+            {
+                throw new IdsException("Unauthorized-401");
+            }
+            return Open(context.RealmId);
+        }
+
         internal static RealmStore Open(string realmId)
         {
             if (string.IsNullOrEmpty(realmId))

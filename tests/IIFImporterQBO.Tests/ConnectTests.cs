@@ -1,0 +1,118 @@
+using System;
+using System.IO;
+using System.Reflection;
+using Xunit;
+
+namespace IIFImporterQBO.Tests
+{
+    // Connect, open, disconnect (J9, J10) through the connect screen's own methods, with the sign-in and company stand-ins
+    // in a fresh folder and realm each test.
+    public class ConnectTests : IDisposable
+    {
+        private readonly string folder = Path.Combine(Path.GetTempPath(), "connect-tests-" + Guid.NewGuid().ToString("N"));
+
+        public ConnectTests()
+        {
+            Directory.CreateDirectory(folder);
+            Environment.SetEnvironmentVariable("IPP_STANDIN_STORE", folder);
+            Environment.SetEnvironmentVariable("IPP_STANDIN_REALM", "4620816365" + new Random().Next(1000, 9999));
+            Environment.SetEnvironmentVariable("IPP_STANDIN_COMPANY", "Harbour Lights Ltd");
+            aIIFImporterM.FormSettingsBase.chkDontUseScriptAutoAns.Checked = true;
+            qbCommon.QBClose(false);
+            qbCommon.aQBCom.CompanyRetList = null;
+            OSCommon.ProdPath = folder + Path.DirectorySeparatorChar;
+        }
+
+        public void Dispose()
+        {
+            qbCommon.QBClose(false);
+            Environment.SetEnvironmentVariable("IPP_STANDIN_REALM", null);
+            Environment.SetEnvironmentVariable("IPP_STANDIN_COMPANY", null);
+        }
+
+        private static bool Connect(frmQBConnectDist form, string how)
+        {
+            object[] args = { how, "" };
+            bool done = (bool)typeof(frmQBConnectDist).GetMethod("DoConnDisconn", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(form, args);
+            Assert.True(done, (string)args[1]);
+            return done;
+        }
+
+        private string ProfileFile
+        {
+            get { return Path.Combine(folder, "IIFImporterQBO.OAuth"); }
+        }
+
+        [Fact]
+        public void Connect_SavesTheProfile_AndTheNextStartOpensTheCompanyFromIt()
+        {
+            var form = new frmQBConnectDist();
+            Connect(form, "");
+
+            Assert.True(File.Exists(ProfileFile));
+            Assert.True(qbCommon.QBOpened);
+            Assert.Equal("Harbour Lights Ltd", qbCommon.QBCompanyName);
+            Assert.Contains("Company Name=Harbour Lights Ltd", form.Text);
+            Assert.True(qbCommon._ippRealmOAuthProfile.expirationDateTime > DateTime.Now.AddMonths(5));
+
+            qbCommon.QBClose(false);
+            string reason = "";
+            var next = new frmQBConnectDist();
+            Assert.True(next.Logical_Form_Load(false, false, false, ref reason), reason);
+            Assert.True(qbCommon.QBOpened);
+            Assert.Equal("Harbour Lights Ltd", qbCommon.QBCompanyName);
+            Assert.Equal(Environment.GetEnvironmentVariable("IPP_STANDIN_REALM"), qbCommon._ippRealmOAuthProfile.realmId);
+        }
+
+        [Fact]
+        public void Disconnect_ClosesTheCompany_AndRemovesTheProfile()
+        {
+            var form = new frmQBConnectDist();
+            Connect(form, "");
+
+            string reason = "";
+            Assert.True(form.Logical_Form_Load(false, false, true, ref reason), reason);
+
+            Assert.False(File.Exists(ProfileFile));
+            Assert.False(qbCommon.QBOpened);
+            Assert.Null(qbCommon._ippRealmOAuthProfile);
+        }
+
+        [Fact]
+        public void ExpiredAuthorization_IsForgotten_AndTheScreenAsksToConnectAgain()
+        {
+            Connect(new frmQBConnectDist(), "");
+            qbCommon._ippRealmOAuthProfile.expirationDateTime = DateTime.Now.AddDays(-1);
+            string fn = "", reason = "";
+            qbCommon.saveProfileToDisk("", false, ref fn, ref reason);
+            qbCommon.QBClose(false);
+
+            var form = new frmQBConnectDist();
+            Assert.True(form.Logical_Form_Load(false, false, false, ref reason), reason);
+
+            Assert.False(File.Exists(ProfileFile));
+            Assert.False(qbCommon.QBOpened);
+            Assert.Contains("expired", form.lblMsg.Text);
+        }
+
+        [Fact]
+        public void AuthorizationInItsLastMonth_IsRenewed_WhenTheCompanyIsOpened()
+        {
+            Connect(new frmQBConnectDist(), "");
+            string oldToken = qbCommon._ippRealmOAuthProfile.accessToken;
+            qbCommon._ippRealmOAuthProfile.expirationDateTime = DateTime.Now.AddDays(10);
+            string fn = "", reason = "";
+            qbCommon.saveProfileToDisk("", false, ref fn, ref reason);
+            qbCommon.QBClose(false);
+
+            Assert.True(new frmQBConnectDist().Logical_Form_Load(false, false, false, ref reason), reason);
+
+            Assert.NotEqual(oldToken, qbCommon._ippRealmOAuthProfile.accessToken);
+            Assert.True(qbCommon._ippRealmOAuthProfile.expirationDateTime > DateTime.Now.AddMonths(5));
+            Assert.Equal("Harbour Lights Ltd", qbCommon.QBCompanyName);
+            qbCommon.QBClose(false);
+            Assert.True(new frmQBConnectDist().Logical_Form_Load(false, false, false, ref reason), reason);
+            Assert.NotEqual(oldToken, qbCommon._ippRealmOAuthProfile.accessToken);
+        }
+    }
+}
