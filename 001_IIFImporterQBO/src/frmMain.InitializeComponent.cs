@@ -2900,6 +2900,7 @@ namespace IIFImporterQBO
             this.chkDoAllLists.TabIndex = 189;
             this.chkDoAllLists.Text = "Do All Lists";
             this.chkDoAllLists.Tag = "chkDoAllLists";
+            this.chkDoAllLists.Checked = true;
             //
             // chkDoAllTrans
             //
@@ -2909,6 +2910,7 @@ namespace IIFImporterQBO
             this.chkDoAllTrans.TabIndex = 190;
             this.chkDoAllTrans.Text = "Do All Trans";
             this.chkDoAllTrans.Tag = "chkDoAllTrans";
+            this.chkDoAllTrans.Checked = true;
             //
             // chkAddParents
             //
