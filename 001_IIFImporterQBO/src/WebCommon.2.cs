@@ -51,7 +51,10 @@ namespace IIFImporterQBO
             else if (e.Error != null)
                 text = "Downloading " + HTTPURLRinUse + " failed " + e.Error.Message;
             else
-                text = "Downloaded " + FileBegingDownloaded;
+            {
+                string reason = "";
+                text = GoodFileDownload(FileBegingDownloaded, "", true, ref reason) ? "Downloaded " + FileBegingDownloaded : "Downloading " + HTTPURLRinUse + " failed " + reason;
+            }
             MyProject.Forms.frmMain.lblMsg.Text = text;
             MyProject.Forms.frmHTTPSettings.lblMsg.Text = text;
         }

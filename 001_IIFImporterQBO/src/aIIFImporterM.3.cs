@@ -214,23 +214,6 @@ namespace IIFImporterQBO {
                 Microsoft.VisualBasic.CompilerServices.ProjectData.ClearProjectError();
             }
         }
-        public static bool BillPaymentCheckAddSub([System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue(false)] ref bool pAutoApply, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pAmtStr)
-        {
-            bool retB = default;
-            return retB;
-        }
-
-        public static bool BillPaymentCreditCardAddSub([System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue(false)] ref object pAutoApply)
-        {
-            bool retB = default;
-            return retB;
-        }
-
-        public static bool DoVCApplies(ref object pAmt, ref Intuit.Ipp.Data.BillPayment pBillPaymentAdd) {
-            bool retB = default;
-            return retB;
-        }
-
         /// <summary>
         /// Builds an invoice modify request through late-bound message-set calls. The sales rep is
         /// given as initials looked up from the rep name, and the terms and sync token are set only

@@ -23,6 +23,8 @@ namespace IIFImporterQBO
 		{
 			if (!iniRead)
 			{
+				if (cboFTPSelectRule.Items.Count == 0)
+					cboFTPSelectRule.Items.AddRange(new object[] { "None", FTPRuleMWFcon });
 				CommonM.CreateCtlCollection(this, -3);
 				Form thisForm = this;
 				bool first = true, apply = true;
@@ -33,6 +35,9 @@ namespace IIFImporterQBO
 				bool hideTesting = true, b2 = false, b3 = false;
 				string internalTip = "internal use";
 				CommonM.SetPVEnables(ref thisForm, ToolTip1, ref testingTip, ref hideTesting, ref b2, ref b3, ref internalTip);
+				// The remote file box sits on a page shown only while testing: a file picked in the list is the one the
+				// Download Test, Upload, Rename and Delete buttons use.
+				lstFTPFileIn.SelectedIndexChanged += (s, ev) => { if (lstFTPFileIn.SelectedIndex >= 0) txtFTPRemoteFFn.Text = RemotePathOf(Conversions.ToString(lstFTPFileIn.SelectedItem)); };
 			}
 			return true;
 		}
@@ -41,7 +46,7 @@ namespace IIFImporterQBO
 		{
 			CommonM.iniChanged = true;
 			CommonM.WriteIni();
-			Hide();
+			if (Modal) DialogResult = DialogResult.Cancel; else Hide();
 		}
 
 		private FTPClassFor NewFTP(string pURL) { return new FTPClassFor(this, pURL); }
@@ -67,39 +72,197 @@ namespace IIFImporterQBO
 			return folder == "" ? url : url + "/" + folder;
 		}
 
+		/// <summary>A name in the remote folder as a path under the FTP URL.</summary>
+		private string RemotePathOf(string pFn)
+		{
+			string folder = txtFTPRemotePath.Text.Trim().Trim('/');
+			return folder == "" ? pFn : folder + "/" + pFn;
+		}
+
+		/// <summary>The date a file name stands for (name = date, e.g. 2011-01-31.iif).</summary>
+		private static bool NameDate(string pFn, out DateTime pDate)
+		{
+			string name = Path.GetFileNameWithoutExtension(pFn ?? "");
+			pDate = Information.IsDate(name) ? Conversions.ToDate(name) : DateTime.MinValue;
+			return pDate != DateTime.MinValue;
+		}
+
 		/// <summary>
-		/// Downloads every file of the remote folder with the selected extension into the IIF
-		/// folder of the main form and lists them (checked) in lstFTPFileIn.
+		/// The remote files the selection criteria pick, in name order: the extension, then Get All, after the last
+		/// file name, after the date the last file name stands for, after the last file's date, after the file date
+		/// last downloaded or after the date time of the last download; the Mon Wed Fri rule then keeps only the
+		/// number of files GetRuleMWFNoOfFiles gives for the last file's date.
+		/// </summary>
+		private List<string> SelectFiles(List<string> pNames, ref string pOutReason)
+		{
+			string ext = txtFTPSourceSelectionExtension.Text.Trim().TrimStart('*').TrimStart('.');
+			string lastFn = txtFTPLastFn.Text.Trim();
+			DateTime lastDate;
+			string reason = "";
+			var list = new List<string>();
+			foreach (string fn in pNames)
+			{
+				if (ext == "" || fn.EndsWith("." + ext, StringComparison.OrdinalIgnoreCase))
+					list.Add(fn);
+			}
+			list.Sort(StringComparer.OrdinalIgnoreCase);
+			if (optFTPSourceSelectionFromNameLast.Checked && lastFn != "")
+				list = list.FindAll(fn => string.Compare(fn, lastFn, StringComparison.OrdinalIgnoreCase) > 0);
+			else if (optFTPSourceSelectionFromNameIsDate.Checked && NameDate(lastFn, out lastDate))
+				list = list.FindAll(fn => NameDate(fn, out DateTime d) && d > lastDate);
+			else if (optFTPSourceSelectionFromFileDate.Checked || optFTPSourceSelectionFromFileDateLast.Checked || optFTPSourceSelectionFromDateLast.Checked)
+			{
+				if (optFTPSourceSelectionFromDateLast.Checked)
+					lastDate = dtpFTPSourceSelectionFromDateLast.Value;
+				else if (optFTPSourceSelectionFromFileDate.Checked && lastFn != "")
+				{
+					// The last file may have been renamed or moved since: then the last file date downloaded stands.
+					lastDate = FTP.GetFileDate(lastFn, ref reason);
+					if (lastDate == DateTime.MinValue)
+						lastDate = dtpFTPLastFile.Value;
+				}
+				else
+					lastDate = dtpFTPLastFile.Value;
+				list = list.FindAll(fn => FTP.GetFileDate(fn, ref reason) > lastDate);
+			}
+			if (cboFTPSelectRule.Text == FTPRuleMWFcon)
+			{
+				if (!NameDate(lastFn, out lastDate))
+					lastDate = dtpFTPLastFile.Value;
+				short n = GetRuleMWFNoOfFiles(lastDate, false, ref reason);
+				if (reason != null && reason != "")
+					pOutReason = pOutReason + reason + " ";
+				if (list.Count > n)
+					list.RemoveRange(n, list.Count - n);
+			}
+			return list;
+		}
+
+		/// <summary>
+		/// The source disposition of one downloaded remote file: renamed (.done, prefix, prefix and date time,
+		/// name_date_time, another extension), deleted or moved to the remote folder txtDispMoveFileFolder.
+		/// </summary>
+		private bool DoFTPDispositionFile(string pFn, ref string pOutReason)
+		{
+			string reason = "";
+			string newFn = null;
+			bool overwrite = chkFTPOverwrite.Checked;
+			string dateTime = DateAndTime.Now.ToString("yyyyMMdd_HHmmss");
+			if (optFTPDispRenameFileDone.Checked)
+				newFn = pFn + ".done";
+			else if (optFTPDispRenameFileWithPrefix.Checked)
+				newFn = txtFTPDispRenameFileWithPrefix.Text.Trim() + pFn;
+			else if (optFTPDispRenameFileWithPrefixDT.Checked)
+				newFn = txtFTPDispRenameFileWithPrefix.Text.Trim() + dateTime + "_" + pFn;
+			else if (optFTPDispRenameFile.Checked)
+				newFn = Path.GetFileNameWithoutExtension(pFn) + "_" + dateTime + Path.GetExtension(pFn);
+			else if (optFTPDispRenameFileTo.Checked)
+				newFn = Path.ChangeExtension(pFn, txtDispRenameFileWithExtension.Text.Trim().TrimStart('.'));
+			else if (optFTPDispMoveToFolder.Checked)
+			{
+				string folder = txtDispMoveFileFolder.Text.Trim().TrimEnd('/');
+				if (folder == "")
+				{
+					pOutReason = pOutReason + "No folder to move " + pFn + " to ";
+					return false;
+				}
+				newFn = folder + "/" + pFn;
+			}
+			else if (optFTPDispDeleteFile.Checked)
+			{
+				if (FTP.Delete(pFn, false, ref reason))
+					return true;
+				pOutReason = pOutReason + reason + " trying to delete " + pFn + " ";
+				return false;
+			}
+			else
+				return true;
+			if (FTP.Rename(pFn, newFn, ref reason, ref overwrite))
+				return true;
+			pOutReason = pOutReason + reason + " trying to rename " + pFn + " to " + newFn + " ";
+			return false;
+		}
+
+		/// <summary>The source disposition of every file downloaded last (listed in lstFTPFileIn).</summary>
+		public bool DoFTPDisposition(ref string pOutReason)
+		{
+			bool ok = true;
+			FTP = NewFTP(RemoteFolderURL()).FTP;
+			foreach (object fn in lstFTPFileIn.Items)
+				ok = DoFTPDispositionFile(Conversions.ToString(fn), ref pOutReason) && ok;
+			return ok;
+		}
+
+		/// <summary>
+		/// Downloads the files of the remote folder that the selection criteria pick into the IIF folder of the
+		/// main form and lists them (checked) in lstFTPFileIn; the source disposition is done after each download or
+		/// after all of them when the settings say so. The last file name, its date and the time of the download are
+		/// kept for the next selection. False when nothing was downloaded (pOutReason says why).
 		/// </summary>
 		public bool DoCmdDownloadAll(ref string pOutReason)
 		{
+			pOutReason = "";
 			SetCtls(false);
 			lstFTPFileIn.Items.Clear();
-			string local = My.MyProject.Forms.frmMain.filIIF.Path;
-			string ext = txtFTPSourceSelectionExtension.Text.Trim().TrimStart('.');
+			lblMsg.Text = "Downloading from " + RemoteFolderURL();
+			lblMsg.Refresh();
+			frmMain main = My.MyProject.Forms.frmMain;
+			string local = main.filIIF.Path;
+			local = CommonM.SlashAdd(ref local);
 			FTP = NewFTP(RemoteFolderURL()).FTP;
 			string path = "";
-			List<string> names = FTP.GetDirectories(ref path, ref pOutReason, true);
-			int cnt = 0;
-			foreach (string name in names)
+			string reason = "";
+			List<string> names = FTP.GetFileList(ref path, ref reason);
+			if (reason != "")
 			{
-				string fn = Path.GetFileName(name);
-				if (ext != "" && !fn.EndsWith("." + ext, StringComparison.OrdinalIgnoreCase))
-					continue;
-				string reason = "";
-				if (FTP.Download(fn, CommonM.SlashAdd(ref local) + fn, null, null, ref reason))
+				pOutReason = "FTP " + RemoteFolderURL() + " " + reason;
+				lblMsg.Text = pOutReason;
+				SetCtls(true);
+				return false;
+			}
+			int cnt = 0;
+			string lastFn = "";
+			DateTime lastFileDate = DateTime.MinValue;
+			foreach (string fn in SelectFiles(names, ref pOutReason))
+			{
+				if (!chkFTPOverwrite.Checked && File.Exists(local + fn))
 				{
-					lstFTPFileIn.Items.Add(fn, true);
-					cnt++;
-					if (chkDeleteAfterDownload.Checked)
-						FTP.Delete(fn, false, ref reason);
+					pOutReason = pOutReason + fn + " is in " + local + " already - not downloaded ";
+					continue;
 				}
-				else
+				DateTime fileDate = FTP.GetFileDate(fn, ref reason);
+				reason = "";
+				if (!FTP.Download(fn, local + fn, null, null, ref reason))
 				{
 					pOutReason = pOutReason + fn + " " + reason + " ";
+					continue;
 				}
+				lstFTPFileIn.SetItemChecked(lstFTPFileIn.Items.Add(fn), true);
+				cnt++;
+				lastFn = fn;
+				if (fileDate > lastFileDate)
+					lastFileDate = fileDate;
+				if (chkDeleteAfterDownload.Checked)
+				{
+					if (!FTP.Delete(fn, false, ref reason))
+						pOutReason = pOutReason + reason + " trying to delete " + fn + " ";
+				}
+				else if (optFTPDispAfterDownloadEach.Checked)
+					DoFTPDispositionFile(fn, ref pOutReason);
 			}
-			lblMsg.Text = Conversions.ToString(cnt) + " file(s) downloaded " + pOutReason;
+			if (cnt > 0)
+			{
+				if (optFTPDispAfterDownloadAll.Checked && !chkDeleteAfterDownload.Checked)
+					DoFTPDisposition(ref pOutReason);
+				txtFTPLastFn.Text = lastFn;
+				if (lastFileDate > dtpFTPLastFile.MinDate)
+					dtpFTPLastFile.Value = lastFileDate;
+				dtpFTPSourceSelectionFromDateLast.Value = DateAndTime.Now;
+			}
+			else if (pOutReason == "")
+				pOutReason = "No files to download in " + RemoteFolderURL();
+			main.filIIF.Refresh();
+			lblMsg.Text = Conversions.ToString(cnt) + " file(s) downloaded to " + local + " " + pOutReason;
 			SetCtls(true);
 			return cnt > 0;
 		}
@@ -109,49 +272,59 @@ namespace IIFImporterQBO
 			string reason = "";
 			string fn = txtFTPRemoteFFn.Text.Trim();
 			string local = OSCommon.ProdPath;
-			FTP = NewFTP(RemoteFolderURL()).FTP;
-			lblMsg.Text = FTP.Download(fn, CommonM.SlashAdd(ref local) + Path.GetFileName(fn), null, null, ref reason) ? "Downloaded " + fn : "Download failed " + reason;
+			SetCtls(false);
+			FTP = NewFTP(txtFTPURL.Text.Trim()).FTP;
+			lblMsg.Text = FTP.Download(fn, CommonM.SlashAdd(ref local) + Path.GetFileName(fn), null, null, ref reason) ? "Downloaded " + fn + " to " + local : "Download failed " + reason;
+			SetCtls(true);
 		}
 
 		private void cmdGetDirectories_Click(object sender, System.EventArgs e)
 		{
 			string reason = "";
-			lstFTPFolders.Items.Clear();
-			foreach (string s in DoGetDirectories(txtFTPURL.Text, ref reason))
+			foreach (string s in DoGetDirectories(txtFTPURL.Text.Trim(), ref reason))
 				lstFTPFolders.Items.Add(s);
-			lblMsg.Text = lstFTPFolders.Items.Count > 0 ? "" : "Getting Directories Failed " + reason;
+			lblMsg.Text = reason == "" ? Conversions.ToString(lstFTPFolders.Items.Count) + " folder(s)" : "Getting Directories Failed " + reason;
 		}
 
-		/// <summary>Lists the folders in the remote folder.</summary>
+		/// <summary>Lists the folders in the folder selected in lstFTPFolders (or else in the remote folder), as paths under the remote folder.</summary>
 		public void DocmdGetDirectoriesInFolder(ref string pOutReason)
 		{
-			lstFTPFolders.Items.Clear();
-			foreach (string s in DoGetDirectories(RemoteFolderURL(), ref pOutReason))
-				lstFTPFolders.Items.Add(s);
+			pOutReason = "";
+			string sel = lstFTPFolders.SelectedIndex < 0 ? "" : Conversions.ToString(lstFTPFolders.SelectedItem).TrimEnd('/') + "/";
+			foreach (string s in DoGetDirectories(RemoteFolderURL() + "/" + sel, ref pOutReason))
+				lstFTPFolders.Items.Add(sel + s);
+			lblMsg.Text = pOutReason == "" ? Conversions.ToString(lstFTPFolders.Items.Count) + " folder(s) in " + RemoteFolderURL() + "/" + sel : "Getting Directories Failed " + pOutReason;
 		}
 
-		/// <summary>Lists the files of a remote folder (pFolder, or the remote path) in lstFTPFileIn.</summary>
+		/// <summary>Lists the files of a remote folder (pFolder, or the remote path) in lstFTPFileIn, checked where they meet the selection criteria.</summary>
 		public void DoCmdGetFilesInFolderList(string pFolder, ref string pOutReason)
 		{
+			pOutReason = "";
 			lstFTPFileIn.Items.Clear();
+			SetCtls(false);
 			FTP = NewFTP(string.IsNullOrEmpty(pFolder) ? RemoteFolderURL() : pFolder).FTP;
 			string path = "";
-			foreach (string s in FTP.GetDirectories(ref path, ref pOutReason, true))
-				lstFTPFileIn.Items.Add(Path.GetFileName(s));
+			List<string> names = FTP.GetFileList(ref path, ref pOutReason);
+			names.Sort(StringComparer.OrdinalIgnoreCase);
+			List<string> picked = SelectFiles(names, ref pOutReason);
+			foreach (string s in names)
+				lstFTPFileIn.Items.Add(s, picked.Contains(s));
+			lblMsg.Text = Conversions.ToString(names.Count) + " file(s), " + Conversions.ToString(picked.Count) + " meeting the criteria " + pOutReason;
+			SetCtls(true);
 		}
 
 		/// <summary>Lists the remote files with the selected extension.</summary>
 		public void DoCmdGetFilesInFolderByPattern()
 		{
 			string reason = "";
-			string ext = txtFTPSourceSelectionExtension.Text.Trim().TrimStart('.');
+			string ext = txtFTPSourceSelectionExtension.Text.Trim().TrimStart('*').TrimStart('.');
 			DoCmdGetFilesInFolderList(null, ref reason);
 			for (int i = lstFTPFileIn.Items.Count - 1; i >= 0; i--)
 			{
 				if (ext != "" && !Convert.ToString(lstFTPFileIn.Items[i]).EndsWith("." + ext, StringComparison.OrdinalIgnoreCase))
 					lstFTPFileIn.Items.RemoveAt(i);
 			}
-			lblMsg.Text = Conversions.ToString(lstFTPFileIn.Items.Count) + " file(s) " + reason;
+			lblMsg.Text = Conversions.ToString(lstFTPFileIn.Items.Count) + " file(s) *." + ext + " " + reason;
 		}
 
 		private void lblWorkingFolder_DoubleClick(object sender, System.EventArgs e)

@@ -2481,14 +2481,16 @@ namespace IIFImporterQBO
 		}
 		/// <summary>
 		/// The cursor turns to a wait cursor around the upload and goes back to default afterwards.
-		/// If Upload throws, the wait cursor stays.
+		/// The file of the remote name's name in the working folder goes up to that remote name.
 		/// </summary>
 		private void cmdUpload_Click(object sender, System.EventArgs e)
 		{
-			string vMsg = null;
-			string vFileFn = null;
+			string vMsg = OSCommon.ProdPath;
+			string vFileFn = txtFTPRemoteFFn.Text.Trim();
+			vMsg = CommonM.SlashAdd(ref vMsg) + System.IO.Path.GetFileName(vFileFn);
 			SetCtls(false);
-			FTP.Upload(vMsg, vFileFn);
+			FTP = NewFTP(txtFTPURL.Text.Trim()).FTP;
+			lblMsg.Text = FTP.Upload(vMsg, vFileFn) ? "Uploaded " + vMsg + " to " + vFileFn : "Upload failed " + vMsg;
 			SetCtls(true);
 		}
 		private void cmdDeleteFTPFile_Click(object sender, System.EventArgs e)
@@ -2514,8 +2516,8 @@ namespace IIFImporterQBO
 			FTP = new AaaTeXFTPClass.FTPClass();
 			FTP.URLBase = txtFTPURL.Text;
 			FTP.UserName = txtFTPUser.Text;
-			// The password box holds an encoded form. CommonM.DecodePSWD turns it into the value
-			// sent to the server.
+			// The password box holds the password as typed. CommonM.DecodePSWD hands it on as the
+			// value sent to the server.
 			FTP.Password = CommonM.DecodePSWD(txtFTPPw.Text);
 			// When the call fails, vReason holds the text that is shown in front of the file name.
 			if (FTP.Delete(vFileFn, false, ref vReason)) {
@@ -2630,11 +2632,12 @@ namespace IIFImporterQBO
 		}
 		/// <summary>
 		/// The form is hidden rather than closed, so the instance and its unsaved field values stay
-		/// in memory. Nothing is saved here.
+		/// in memory. Nothing is saved here. Shown with ShowDialog, the dialog result ends the
+		/// dialog (under Mono Hide alone leaves the main window disabled).
 		/// </summary>
 		private void cmdQuit_Click(object sender, System.EventArgs e)
 		{
-			this.Hide();
+			if (Modal) DialogResult = DialogResult.Cancel; else this.Hide();
 		}
 		
 		private void txtFTPURL_TextChanged(object sender, System.EventArgs e)

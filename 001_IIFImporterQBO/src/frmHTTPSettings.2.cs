@@ -29,23 +29,33 @@ public partial class frmHTTPSettings
 		return true;
 	}
 
-	/// <summary>Downloads pURL to pOutPath\pOutFn (default: the working folder and the URL's file name).</summary>
+	/// <summary>
+	/// Downloads pURL to pOutPath\pOutFn (default: the IIF folder of the main form and the URL's file name).
+	/// %fromdate% and %todate% in the URL become the From and To dates in the date format to send.
+	/// </summary>
 	public bool HTTPDoDownload(string pURL, string pOutPath, string pOutFn, string pUser, string pPW, ref string pOutMsg)
 	{
+		string fmt = cboHTTPDateFormat.Text;
+		// The formats listed are written the VB6 way (mm or m for the month, DD or D for the day).
+		fmt = fmt == "" || fmt.StartsWith("---") ? "d" : fmt.Replace('m', 'M').Replace('D', 'd');
+		DateTime fromDate = Information.IsDate(txtFromDate.Text) ? Conversions.ToDate(txtFromDate.Text) : dtpHTTPSourceSelectionFromDateLast.Value;
+		DateTime toDate = Information.IsDate(txtToDate.Text) ? Conversions.ToDate(txtToDate.Text) : dtpHTTPSourceSelectionToDate.Value;
+		string url = Strings.Replace(pURL, KWFromDate, Uri.EscapeDataString(fromDate.ToString(fmt)), 1, -1, CompareMethod.Text);
+		url = Strings.Replace(url, KWToDate, Uri.EscapeDataString(toDate.ToString(fmt)), 1, -1, CompareMethod.Text);
 		string path = pOutPath.Trim();
 		if (path == "")
-			path = OSCommon.ProdPath;
+			path = My.MyProject.Forms.frmMain.filIIF.Path;
 		string fn = pOutFn.Trim();
 		if (fn == "")
 		{
 			Uri uri;
-			fn = Uri.TryCreate(pURL, UriKind.Absolute, out uri) ? Path.GetFileName(uri.LocalPath) : "";
+			fn = Uri.TryCreate(url, UriKind.Absolute, out uri) ? Path.GetFileName(uri.LocalPath) : "";
 			if (fn == "")
 				fn = "download.iif";
 		}
 		string reason = "";
-		bool ok = WebCommon.GetWebFile(pURL, CommonM.SlashAdd(ref path) + fn, pUser, CommonM.DecodePSWD(pPW), chkHTTPAsync.Checked, ref reason);
-		pOutMsg = ok ? "Downloaded " + fn : "Download failed " + reason;
+		bool ok = WebCommon.GetWebFile(url, CommonM.SlashAdd(ref path) + fn, pUser, CommonM.DecodePSWD(pPW), chkHTTPAsync.Checked, ref reason);
+		pOutMsg = ok ? "Downloaded " + url + " to " + path + fn : "Download failed " + reason;
 		return ok;
 	}
 

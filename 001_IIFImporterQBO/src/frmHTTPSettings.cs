@@ -1041,7 +1041,8 @@ const string KWToDate = "%todate%";
 		// the Internal page go.
 		if (!CommonM.MyTesting)
 		{
-			foreach (TabPage page in ssTab1.TabPages)
+			// A copy is walked: removing from the collection being walked would skip the page after each one removed.
+			foreach (TabPage page in new System.Collections.ArrayList(ssTab1.TabPages))
 			{
 				CommonM.TabPage = page;
 				TabPageText = CommonM.TabPage.Text;
@@ -1118,7 +1119,8 @@ const string KWToDate = "%todate%";
 		if (CommonM.pvTrial) {
 			Interaction.MsgBox("Trial ends in " + Conversions.ToString(CommonM.iTrialDaysLeft) + " days");
 		}
-		Hide();
+		// Shown with ShowDialog, the dialog result ends the dialog (under Mono Hide alone leaves the main window disabled).
+		if (Modal) DialogResult = DialogResult.Cancel; else Hide();
 	}
 	/// <summary>
 	/// This behaves like Return, but it sets iniChanged first so that SaveSettings writes. The
@@ -1143,15 +1145,17 @@ const string KWToDate = "%todate%";
 		bool option3 = true;
 		string resultMsg = "";
 		CommonM.SaveSettings(ref ownerForm, ref option1, ref arg1, arg2, option2, option3, ref resultMsg);
-		Hide();
+		if (Modal) DialogResult = DialogResult.Cancel; else Hide();
 	}
 	/// <summary>
-	/// Closing is always cancelled and the form only hidden, so one instance lives on and keeps its
-	/// field values for the next Show. Closing this way does not save settings; only Close and Save
-	/// Settings call SaveSettings.
+	/// Closing is cancelled and the form only hidden, so one instance lives on and keeps its
+	/// field values for the next Show; a dialog (ShowDialog) closes, which only hides it. Closing
+	/// this way does not save settings; only Close and Save Settings call SaveSettings.
 	/// </summary>
 	private void frmSettings_FormClosing(System.Object eventSender, FormClosingEventArgs eventArgs)
 	{
+		if (Modal)
+			return;
 		eventArgs.Cancel = true;
 		Hide();
 	}

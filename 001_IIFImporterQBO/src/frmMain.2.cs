@@ -82,7 +82,9 @@ namespace IIFImporterQBO
             // An empty start row is taken as row 1 so the import always has a starting row.
             if (txtRowStart.Text == "")  txtRowStart.Text  ="1" ;
 
-            PreDoIt(ref pOutReason);
+            // The source files get their disposition after the import when the FTP settings say so.
+            if (PreDoIt(ref pOutReason) && (_with1.optFTPDispAfterImportEach.Checked || _with1.optFTPDispAfterImportAll.Checked))
+                _with1.DoFTPDisposition(ref pOutReason);
             
             // Closes the spreadsheet that the import may have opened; it is skipped on the early
             // exits because no import ran there.
@@ -334,14 +336,14 @@ namespace IIFImporterQBO
                 xfr = this.lblMsg.Text;
             }
 
-            // A move-to folder with no backslash is taken as a folder name under the program
+            // A move-to folder with no backslash or slash is taken as a folder name under the program
             // folder. Any %qbn% in it is replaced with the current company name.
             if (tstr != "")
             {
                 CommonM.sAR = tstr.Split ('\\');
                 // sarCnt is the number of backslashes; 0 means a bare folder name.
                 CommonM.sarCnt = short.Parse ( System.Convert.ToString ((int) CommonM.sAR.Length -1));
-                if ( CommonM.sarCnt == 0)
+                if ( CommonM.sarCnt == 0 && !tstr.Contains("/"))
                 {
                     fullPath = OSCommon.ProdPath + tstr;
                     tstr = CommonM.SlashAdd(ref fullPath);
@@ -664,7 +666,7 @@ namespace IIFImporterQBO
             // fna must be set by GetFilesFromDirectory; if it stays null, Length throws.
             for (xfr = 0; xfr <= fna.Length - 1; xfr++)
             {
-                this.cboCompanyCurr.Items.Add(fna[xfr]);
+                this.cboCompanyCurr.Items.Add(CompanyFromProfileFn(fna[xfr]));
             }
 
             // The match ignores case; the first profile file name equal to the company name is

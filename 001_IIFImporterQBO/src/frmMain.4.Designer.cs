@@ -436,7 +436,7 @@ namespace IIFImporterQBO
 			}
 
 			CommonM.MainComplete = false;
-			if (Timer1.Enabled == true) {
+			if (Timer1.Enabled == true || FSW.EnableRaisingEvents) {
 				chkFolderMonitoringActive.Checked = true;
 			} else {
 				chkFolderMonitoringActive.Checked = false;

@@ -379,6 +379,8 @@ namespace IIFImporterQBO
         // Control arrays, filled from the _name_N controls by PopulateListOFs.
         public List<System.Windows.Forms.GroupBox> fraBase = new List<System.Windows.Forms.GroupBox>();
         public List<System.Windows.Forms.CheckBox> chkBillRefNoInMemo = new List<System.Windows.Forms.CheckBox>();
+        public List<System.Windows.Forms.CheckBox> chkDoTrans = new List<System.Windows.Forms.CheckBox>();
+        public System.Windows.Forms.GroupBox grpDoTrans;
         public List<System.Windows.Forms.CheckBox> chkCMInvRefNoInMemo = new List<System.Windows.Forms.CheckBox>();
         public List<System.Windows.Forms.CheckBox> chkRPInvRefNoInMemo = new List<System.Windows.Forms.CheckBox>();
         public List<System.Windows.Forms.CheckBox> chkIgnoreColumn = new List<System.Windows.Forms.CheckBox>();
@@ -1714,6 +1716,29 @@ namespace IIFImporterQBO
             this._fraBase_2.Controls.Add(this._Frame4_3);
             this._fraBase_2.Controls.Add(this.fraBillPmt);
             this._fraBase_2.Controls.Add(this.fraAddIfErr);
+            //
+            // grpDoTrans: the transaction types imported, chkDoTrans[aIIFImporterM.chkDOInvoicesEn..chkDoJournalsEn]; chkDoTrans[chkDoAllTransEn] is chkDoAllTrans
+            //
+            this.grpDoTrans = new System.Windows.Forms.GroupBox();
+            this.grpDoTrans.Location = new System.Drawing.Point(688, 20);
+            this.grpDoTrans.Size = new System.Drawing.Size(200, 300);
+            this.grpDoTrans.Name = "grpDoTrans";
+            this.grpDoTrans.Text = "Transactions to import";
+            this._fraBase_2.Controls.Add(this.grpDoTrans);
+            foreach (string doTrans in new[] { "Invoices", "Sales Receipts", "Estimates", "Sales Orders", "Credit Memos", "Payments", "Deposits", "Checks", "Bills",
+                "Bill Payments", "Credit Card Charges", "Credit Card Credits", "Vendor Credits", "Purchase Orders", "Journal Entries" })
+            {
+                System.Windows.Forms.CheckBox chk = new System.Windows.Forms.CheckBox();
+                chk.Name = "_chkDoTrans_" + this.chkDoTrans.Count.ToString();
+                chk.Tag = chk.Name;
+                chk.Text = doTrans;
+                chk.Checked = true;
+                chk.Location = new System.Drawing.Point(8, 16 + 18 * this.chkDoTrans.Count);
+                chk.Size = new System.Drawing.Size(184, 18);
+                this.grpDoTrans.Controls.Add(chk);
+                this.chkDoTrans.Add(chk);
+            }
+            this.chkDoTrans.Add(this.chkDoAllTrans);
             //
             // chkTransDate
             //
@@ -3746,7 +3771,7 @@ namespace IIFImporterQBO
             //
             // FSW
             //
-            this.FSW.EnableRaisingEvents = false;
+            // EnableRaisingEvents stays at its default (off): under Mono, setting it between BeginInit and EndInit turns it on.
             this.FSW.SynchronizingObject = this;
             //
             // CDOpen

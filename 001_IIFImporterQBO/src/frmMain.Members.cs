@@ -75,6 +75,7 @@ namespace IIFImporterQBO
             // The connect screen closes itself when its countdown ends or Continue is pressed.
             MyProject.Forms.frmQBConnectDist.ShowDialog();
 
+            ReadCompanyNames();
             PopulateCBOCompanyCurr(ref reason);
             Text = aIIFImporterM.OrigCaption + " " + PVLevelName() + " Edition " + qbCommon.QBCompanyName;
             lblMsg.Text = "";
@@ -147,17 +148,6 @@ namespace IIFImporterQBO
         {
         }
 
-        // ---- FTP download and import (J2).
-        private void cmdFTPDownloadAndImport_Click(object sender, EventArgs e)
-        {
-        }
-
-        // ---- Batch companies/folders file (J6).
-        public bool ProcessFoldersFile([Optional, DefaultParameterValue("")] ref string pOutReason)
-        {
-            return false;
-        }
-
         // ---- Credit memos (J8) and the credit-memo item list (J28).
         public bool DoScanCMs([Optional, DefaultParameterValue("")] ref string pOutReason)
         {
@@ -170,16 +160,6 @@ namespace IIFImporterQBO
 
         private void cmdRefresh_Click(object sender, EventArgs e)
         {
-        }
-
-        // ---- Companies (J11, J12).
-        public void QBOEAddCompany([Optional, DefaultParameterValue("")] ref string pOutReason)
-        {
-        }
-
-        public bool DoMontiorMultiCompanies(ref string pNewCompany, [Optional, DefaultParameterValue("")] ref string pOutReason)
-        {
-            return false;
         }
     }
 }

@@ -288,12 +288,6 @@ namespace IIFImporterQBO
             qbCommon.IIFCUSTFLDXXInUseOtherAR[Index] = fUsed;
         }
 
-        public bool DoCreditMemos(string pCust, string pPostRefNo, string pDateStr, double pSPLAmtDbl, double pTrnsAmtDbl, [Optional][DefaultParameterValue(false)] ref bool pJustForApply, [Optional][DefaultParameterValue(true)] bool pDoInvoiceLink, [Optional][DefaultParameterValue("")] string pCMTxnID, [Optional][DefaultParameterValue(true)] bool pDoCMCreate, [Optional][DefaultParameterValue(true)] bool pReportErr, [Optional][DefaultParameterValue("")] ref string pOutReason)
-        {
-            var Result = default(bool);
-            return Result;
-        }
-
         /// <summary>
         /// Appends one credit-memo posting to four parallel arrays that share the index
         /// CMTrnsToPostNdx. The arrays grow in steps of about 20 once the index passes the upper
@@ -319,17 +313,12 @@ namespace IIFImporterQBO
             aIIFImporterM.CMTrnsToPostNdx = checked((short) (aIIFImporterM.CMTrnsToPostNdx + 1));
         }
 
-        public bool DoBillPMT([Optional][DefaultParameterValue("")] ref string pOutReason)
-        {
-            var Result = default(bool);
-            return Result;
-        }
-
         /// <summary>
         /// A bill needs a vendor name in the TRNS record, and that vendor must exist online as an
         /// active vendor. Either failure is logged as an error, and the user can choose to stop.
+        /// Then the bill is posted (DoBillPost); false when it is not.
         /// </summary>
-        public void DoBills()
+        public bool DoBills()
         {
             string ErrStr, msg1;
             MsgBoxStyle retA;
@@ -347,7 +336,7 @@ namespace IIFImporterQBO
                 objOutputYN = true;
                 doubleC = true;
                 ErrLogHandling.DoErrorsNoReturn(ref CommonM.Msg, ref ErrStr, ref msg1, ref retA, ref retS, ref docOutputYN, ref docSkipYN, ref objOutputYN, ref doubleC);
-                return;
+                return false;
             }
 
             QBOAPIV3VS2010.QBCommonCL withBlock = qbCommon.aQBCom;
@@ -385,7 +374,9 @@ namespace IIFImporterQBO
                 // The flags here are passed in a different order from the other DoErrorsNoReturn
                 // calls.
                 ErrLogHandling.DoErrorsNoReturn(ref CommonM.Msg, ref argpOutPassMsg, ref msg1, ref retA, ref retS, ref doubleC, ref objOutputYN, ref docSkipYN, ref docOutputYN);
+                return false;
             }
+            return DoBillPost();
         }
 
         /// <summary>
@@ -453,12 +444,6 @@ namespace IIFImporterQBO
             }
 
             aIIFImporterM.SkippingBol = false;
-        }
-
-        private bool UpdateTrnsCFs(ref object pType, object pObj, ref object pCFdataAR, ref object pTxnID)
-        {
-            var Result = default(bool);
-            return Result;
         }
 
         public bool otherUpdateTrnsLinesCFsNotUsed(object pObj, ref string[] pFlds)

@@ -64,13 +64,14 @@ namespace IIFImporterQBO
                 Hide();
         }
 
-        /// <summary>Lists the saved company connection files.</summary>
+        /// <summary>Lists the saved company connection files: the one the start opens and each company's.</summary>
         public void Logical_load()
         {
             lstFiles.Items.Clear();
             if (string.IsNullOrEmpty(OSCommon.ProdPath) || !Directory.Exists(OSCommon.ProdPath))
                 return;
-            foreach (string f in Directory.GetFiles(OSCommon.ProdPath, qbCommon.OAuthProfileFnPattern))
+            qbCommon.ProfileFileSetUp();
+            foreach (string f in Directory.GetFiles(OSCommon.ProdPath, "*" + qbCommon.OAuthProfileFn))
                 lstFiles.Items.Add(Path.GetFileName(f));
         }
 

@@ -90,8 +90,8 @@ namespace IIFImporterQBO
         public static Collection OrLineCollection;
         public static string[] QBCompanySelectedFromFormAR = new string[0];
         public static string QBConnectionState = "";
-        /// <summary>The saved OAuth profile files (one per company) in the working folder.</summary>
-        public static string OAuthProfileFnPattern = "*.OAuth";
+        /// <summary>The saved OAuth profile files of the companies (&lt;company&gt;_IIFImporterQBO.OAuth, one per company) in the working folder.</summary>
+        public static string OAuthProfileFnPattern = "*_IIFImporterQBO.OAuth";
 
         /// <summary>Replacements for the \r, \n, \r\n and \t escapes in IIF text.</summary>
         public static string QBCR = "\r";

@@ -203,13 +203,8 @@ Partial Public Class QBAPIV3Cl
 
             pOutBillPayment.AnyIntuitObject = BillPaymentCheck
         Else ' credit card
-            Dim BillPaymentCreditCard As CreditCardPayment = New Intuit.Ipp.Data.CreditCardPayment
-
-            If Decimal.TryParse(BillPaymentCreditCard.CreditChargeInfo.Amount, pAmtStr) Then
-
-                pOutReason = "Check amount is invalid " & pAmtStr
-                GoTo NormalExit
-            End If
+            Dim BillPaymentCreditCard As BillPaymentCreditCard = New Intuit.Ipp.Data.BillPaymentCreditCard
+            BillPaymentCreditCard.CCAccountRef = New ReferenceType With {.name = pAccntBank, .Value = pOutInAccntBankID}
             pOutBillPayment.AnyIntuitObject = BillPaymentCreditCard
         End If
 

@@ -11,6 +11,8 @@ namespace DevDefined.OAuth.Consumer
 {
     // One line per token in signin-tokens.txt in the company stand-in's folder: kind (request, access, revoked), token,
     // secret, realm, verifier. The realm is the one a setting names: IPP_STANDIN_REALM, else appSettings IppStandInRealmId.
+    // A setting may list several realms (separated by ';'): the user then picks the first listed company that is not yet
+    // connected (no live access token), else the first (as when adding another company).
     internal static class SignInService
     {
         private const string DefaultRealmId = "4620816365";
@@ -62,7 +64,9 @@ namespace DevDefined.OAuth.Consumer
             {
                 var token = new TokenBase { ConsumerKey = consumerKey, Token = NewValue(), TokenSecret = NewValue() };
                 List<string[]> tokens = Read();
-                tokens.Add(new[] { "request", token.Token, token.TokenSecret, Setting("IPP_STANDIN_REALM", "IppStandInRealmId", DefaultRealmId), NewValue() });
+                string[] realms = Setting("IPP_STANDIN_REALM", "IppStandInRealmId", DefaultRealmId).Split(';');
+                string realm = realms.FirstOrDefault(r => !tokens.Any(f => f[0] == "access" && f[3] == r)) ?? realms[0];
+                tokens.Add(new[] { "request", token.Token, token.TokenSecret, realm, NewValue() });
                 Write(tokens);
                 return token;
             }

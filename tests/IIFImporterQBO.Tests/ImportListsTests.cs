@@ -18,6 +18,7 @@ namespace IIFImporterQBO.Tests
             Environment.SetEnvironmentVariable("IPP_STANDIN_STORE", storeFolder);
             Directory.CreateDirectory(iifFolder);
             aIIFImporterM.CommonHousekeeper();
+            qbCommon.QBClose(false);
             var profile = new IppRealmOAuthProfile { realmId = "4620816365" + new Random().Next(1000, 9999), accessToken = "token", accessSecret = "secret" };
             Intuit.Ipp.Core.ServiceContext ctx = null;
             Intuit.Ipp.DataService.DataService ds = null;
@@ -89,7 +90,8 @@ namespace IIFImporterQBO.Tests
             HasResult(frmImportResults.ResAccntsEn, "Added\tAccount\tConsulting Income\tId=");
             HasResult(frmImportResults.ResCustomersEn, "Added\tCustomer\tSmith Co\tId=");
             HasResult(frmImportResults.ResVendorsEn, "Added\tVendor\tAcme Supply\tId=");
-            Assert.Equal(2, Results(frmImportResults.ResItemsEn).Count(l => l.StartsWith("Added\tItem\t")));
+            HasResult(frmImportResults.ResItemsEn, "Added\tItem\tConsulting\t");
+            HasResult(frmImportResults.ResItemsEn, "Added\tItem\tWidget\t");
             HasResult(frmImportResults.ResMethodsEn, "Added\tClass\tEast");
             HasResult(frmImportResults.ResMethodsEn, "Added\tTerm\tNet 30");
         }

@@ -171,22 +171,13 @@ namespace Intuit.Ipp.Data
 
     public class BillPaymentCreditCard
     {
+        public ReferenceType CCAccountRef { get; set; }
     }
 
     public class CheckPayment
     {
         public string BankName { get; set; }
         public string CheckNum { get; set; }
-    }
-
-    public class CreditCardPayment
-    {
-        public CreditChargeInfo CreditChargeInfo { get; set; }
-    }
-
-    public class CreditChargeInfo
-    {
-        public decimal Amount { get; set; }
     }
 
     public class Payment : Transaction

@@ -120,6 +120,7 @@ namespace Intuit.Ipp.Store
                     Set(copy, "ActiveSpecified", true);
                 }
                 Complete(copy, true, include);
+                Apply(copy as Transaction);
                 lastIds[type] = id + 1;
                 List(type).Add(copy);
                 Save();
@@ -331,6 +332,30 @@ namespace Intuit.Ipp.Store
             }
         }
 
+        // A new payment's lines lower the balance of the transactions they link to (an invoice, a bill), as the service does.
+        private void Apply(Transaction txn)
+        {
+            if (!(txn is Payment || txn is BillPayment))
+            {
+                return;
+            }
+            foreach (Line line in txn.Line ?? new Line[0])
+            {
+                foreach (LinkedTxn link in (line.LinkedTxn ?? new LinkedTxn[0]).Where(l => l != null && EntityTypes.ContainsKey(l.TxnType ?? "")))
+                {
+                    IntuitEntity linked = List(EntityTypes[link.TxnType]).FirstOrDefault(e => e.Id == link.TxnId);
+                    if (linked == null)
+                    {
+                        throw Error("2500", "Invalid Reference Id", "Invalid Reference Id : " + link.TxnType + " Id " + link.TxnId + " is not there in the company (" + txn.GetType().Name + ").");
+                    }
+                    if (Get(linked, "Balance") is decimal)
+                    {
+                        Set(linked, "Balance", (decimal)Get(linked, "Balance") - line.Amount);
+                    }
+                }
+            }
+        }
+
         // Every reference with an Id must name a stored entity; the service fills in the referenced name.
         private void CheckRefs(object value, Type owner)
         {
@@ -493,9 +518,12 @@ namespace Intuit.Ipp.Store
         }
 
         // A new realm (or one whose file was removed) starts with its company, company info and preferences, named from the settings.
+        // With several realms listed for the sign-in (IPP_STANDIN_REALM), the names may be listed in the same order (';').
         private void Seed()
         {
-            string name = Setting("IPP_STANDIN_COMPANY", "IppStandInCompanyName", "Sample Company");
+            string[] names = Setting("IPP_STANDIN_COMPANY", "IppStandInCompanyName", "Sample Company").Split(';');
+            int index = Array.IndexOf(Setting("IPP_STANDIN_REALM", "IppStandInRealmId", "").Split(';'), realmId);
+            string name = names[Math.Min(Math.Max(index, 0), names.Length - 1)];
             string country = Setting("IPP_STANDIN_COUNTRY", "IppStandInCountry", "US");
             var address = new PhysicalAddress { Country = country, CountryCode = country };
             var company = new Company { CompanyName = name, LegalName = name, CompanyAddr = address, LegalAddr = address };
