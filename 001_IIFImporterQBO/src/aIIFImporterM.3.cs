@@ -561,12 +561,6 @@ namespace IIFImporterQBO {
             return GetORIRfromInvTypeRet;
         }
 
-        public static bool PostCreditToInvoice(string pTxnID, string pEditSeq, bool pSetCredit, double pCreditAmt, string pCreditTxnID, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue(true)] bool pClear, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue(true)] bool pDoNow, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] string pName, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] string pRefNo, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue(true)] bool pUseInvoiceMod, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue(true)] bool pDoRPDel, [System.Runtime.InteropServices.Optional, System.Runtime.InteropServices.DefaultParameterValue("")] ref string pOutReason)
-        {
-            bool PostCreditToInvoiceRet = default;
-            return PostCreditToInvoiceRet;
-        }
-
         /// <summary>
         /// Searches the lines of the current transaction, from 1 to RecsThisTrnsNdx, for the first
         /// split whose extra field is "AUTOSTAX". It returns that line's index. The result is -9

@@ -61,8 +61,10 @@ public partial class frmHTTPSettings
 
 	private void frmSettings_FormClosed(System.Object sender, FormClosedEventArgs e)
 	{
-		// FormClosing hides the form instead of closing it, so this runs only when the program ends.
-		iniRead = false;
+		// A dialog (ShowDialog) closed by Return, Close or its box is only hidden: its values stay for the next show.
+		// Shown modeless, FormClosing hides the form instead, so this runs only when the program ends.
+		if (!Modal)
+			iniRead = false;
 	}
 
 	private void lblWorkingFolder_DoubleClick(System.Object sender, System.EventArgs e)

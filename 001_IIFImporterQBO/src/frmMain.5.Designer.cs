@@ -562,11 +562,6 @@ namespace IIFImporterQBO
             bool argMain = true;
             SetCtls(ref argMain);
         }
-        private bool DoCMPApply()
-        {
-            return true;
-        }
-
         private void cmdProcessFoldersFile_Click(System.Object eventSender, System.EventArgs eventArgs)
         {
             bool arretCode;

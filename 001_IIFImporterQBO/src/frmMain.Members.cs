@@ -147,19 +147,5 @@ namespace IIFImporterQBO
         private void chkOnlineEdition_CheckStateChanged(object sender, EventArgs e)
         {
         }
-
-        // ---- Credit memos (J8) and the credit-memo item list (J28).
-        public bool DoScanCMs([Optional, DefaultParameterValue("")] ref string pOutReason)
-        {
-            return false;
-        }
-
-        private void cmdScanCMs_Click(object sender, EventArgs e)
-        {
-        }
-
-        private void cmdRefresh_Click(object sender, EventArgs e)
-        {
-        }
     }
 }

@@ -305,7 +305,7 @@ L2:
             Dim ITR0 As LinkedTxn = Nothing
             ITR0 = New LinkedTxn()
             ITR0.TxnId = pPayingId
-            ITR0.TxnType = "Invoice"
+            ITR0.TxnType = pPayingType
             lTDR.Add(ITR0)
             Dim lITR As List(Of Intuit.Ipp.Data.Line) = New List(Of Intuit.Ipp.Data.Line)
             itemLine.LinkedTxn = New Intuit.Ipp.Data.LinkedTxn() {ITR0}
