@@ -2325,6 +2325,7 @@ namespace IIFImporterQBO
             this.optCMApplyAuto.TabIndex = 130;
             this.optCMApplyAuto.Text = "Auto apply";
             this.optCMApplyAuto.Tag = "optCMApplyAuto";
+            this.optCMApplyAuto.Checked = true;
             //
             // optCMApplyAutoBySPL
             //
@@ -2381,6 +2382,7 @@ namespace IIFImporterQBO
             this.chkCMApplyInvoices.TabIndex = 136;
             this.chkCMApplyInvoices.Text = "CM Apply Invoices";
             this.chkCMApplyInvoices.Tag = "chkCMApplyInvoices";
+            this.chkCMApplyInvoices.Checked = true;
             //
             // chkCMApplySalesReceipts
             //
