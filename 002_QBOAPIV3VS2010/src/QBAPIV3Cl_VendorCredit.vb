@@ -388,9 +388,9 @@ GetOut:
             pOpenStr = pOpenStr.ToUpper
             B = (pOpenStr.StartsWith("T") OrElse pOpenStr.StartsWith("Y") OrElse pOpenStr.StartsWith("1"))
             If B = True Then
-                sSQL = " Balance = '0' "
+                sSQL = sSQL & pDate & " Balance = '0' "
             Else
-                sSQL = " Balance <> '0' "
+                sSQL = sSQL & pDate & " Balance <> '0' "
             End If
         End If
 

@@ -56,4 +56,18 @@ Public Class CompanyStandInTests
         Assert.Contains("Stale", reason)
         Assert.True(q.CustomerModSub(listId, "0", pName:="Smith Co", pNotes:="on time", pOutReason:=reason), reason)
     End Sub
+
+    <Fact>
+    Public Sub CreditMemoQuery_ByDateAndOpenState_ReturnsOnlyTheOpenMemos()
+        Dim reason As String = "", custId As String = "", col As Collection = Nothing
+        Assert.True(q.CustomerAddSub("Smith Co", pOutReason:=reason), reason)
+        Assert.True(q.CustomerQuerySub("Smith Co", pOutListID:=custId, pOutReason:=reason), reason)
+        For Each amount As Decimal In {25D, 0D}
+            q.TheDataService.Add(New CreditMemo With {.CustomerRef = New ReferenceType With {.Value = custId}, .TxnDate = #7/1/2024#, .TxnDateSpecified = True,
+                .Line = {New Line With {.Amount = amount, .AmountSpecified = True, .DetailType = LineDetailTypeEnum.DescriptionOnly, .DetailTypeSpecified = True}}})
+        Next
+
+        Assert.True(q.CreditMemoQuerySub(pFromTxnDate:="06/01/2024", pOpenedStr:="N", pDoCollection:=True, pCol:=col, pOutReason:=reason), reason)
+        Assert.Equal(25D, DirectCast(Assert.Single(col.Cast(Of Object)()), CreditMemo).Balance)
+    End Sub
 End Class
