@@ -1,68 +1,14 @@
-using Microsoft.VisualBasic;
-using System;
-using System.Drawing;
-using System.IO;
 using System.Windows.Forms;
 
 namespace IIFImporterQBO
 {
-    /// <summary>Choice of company when more than one is connected.</summary>
-    [global::Microsoft.VisualBasic.CompilerServices.DesignerGenerated()]
+    /// <summary>Which company to open. The program declares this form (My.Forms) but shows it nowhere.</summary>
     public partial class frmQBCompanyWhich : Form
     {
-        private System.ComponentModel.IContainer components;
-        public ListBox lstCompanies;
-        public Button cmdClose;
-
         public frmQBCompanyWhich()
         {
-            InitializeComponent();
+            Name = "frmQBCompanyWhich";
+            Text = "IIFImporterQBO Company";
         }
-
-        protected override void Dispose(bool disposing)
-        {
-            try
-            {
-                if (disposing && components != null)
-                    components.Dispose();
-            }
-            finally
-            {
-                base.Dispose(disposing);
-            }
-        }
-
-        private void InitializeComponent()
-        {
-            this.SuspendLayout();
-            this.lstCompanies = new ListBox();
-            this.lstCompanies.Name = "lstCompanies";
-            this.lstCompanies.Location = new Point(12, 12);
-            this.lstCompanies.Size = new Size(360, 200);
-            this.lstCompanies.Anchor = AnchorStyles.Top | AnchorStyles.Bottom | AnchorStyles.Left | AnchorStyles.Right;
-            this.Controls.Add(this.lstCompanies);
-            this.cmdClose = new Button();
-            this.cmdClose.Name = "cmdClose";
-            this.cmdClose.Text = "&Close";
-            this.cmdClose.Size = new Size(90, 27);
-            this.cmdClose.Location = new Point(282, 220);
-            this.cmdClose.Anchor = AnchorStyles.Bottom | AnchorStyles.Right;
-            this.cmdClose.Click += new EventHandler(this.cmdClose_Click);
-            this.Controls.Add(this.cmdClose);
-            this.ClientSize = new Size(384, 260);
-            this.Name = "frmQBCompanyWhich";
-            this.StartPosition = FormStartPosition.CenterParent;
-            this.Text = "Which Company";
-            this.ResumeLayout(false);
-        }
-
-        private void cmdClose_Click(object sender, EventArgs e)
-        {
-            if (Modal)
-                DialogResult = DialogResult.Cancel;
-            else
-                Hide();
-        }
-
     }
 }
