@@ -31,17 +31,8 @@ namespace IIFImporterQBO.Tests
 
         public CreditMemoTests()
         {
-            qbCommon.QBClose(false);
-            Environment.SetEnvironmentVariable("IPP_STANDIN_STORE", storeFolder);
             Directory.CreateDirectory(iifFolder);
-            aIIFImporterM.CommonHousekeeper();
-            var profile = new IppRealmOAuthProfile { realmId = "4620816366" + new Random().Next(1000, 9999), accessToken = "token", accessSecret = "secret" };
-            Intuit.Ipp.DataService.DataService ds = null;
-            string reason = "", realm = "", token = "", secret = "", key = "", keySecret = "";
-            Assert.True(QBAPIV3Cl.QBAPIHouseKeeper(ref realm, ref token, ref secret, ref key, ref keySecret, ref ctx, ref ds, true, profile, ref reason), reason);
-            qbCommon.aQBCom.theContext = ctx;
-            qbCommon.aQBCom.TheDataService = ds;
-            qbCommon.QBOpened = true;
+            ctx = StandInCompany.Open(storeFolder);
 
             // A new user's options, with no prompts.
             main.optStopOnNone.Checked = true;

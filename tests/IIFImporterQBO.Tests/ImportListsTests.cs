@@ -15,18 +15,8 @@ namespace IIFImporterQBO.Tests
 
         public ImportListsTests()
         {
-            Environment.SetEnvironmentVariable("IPP_STANDIN_STORE", storeFolder);
             Directory.CreateDirectory(iifFolder);
-            aIIFImporterM.CommonHousekeeper();
-            qbCommon.QBClose(false);
-            var profile = new IppRealmOAuthProfile { realmId = "4620816365" + new Random().Next(1000, 9999), accessToken = "token", accessSecret = "secret" };
-            Intuit.Ipp.Core.ServiceContext ctx = null;
-            Intuit.Ipp.DataService.DataService ds = null;
-            string reason = "", realm = "", token = "", secret = "", key = "", keySecret = "";
-            Assert.True(QBAPIV3Cl.QBAPIHouseKeeper(ref realm, ref token, ref secret, ref key, ref keySecret, ref ctx, ref ds, true, profile, ref reason), reason);
-            qbCommon.aQBCom.theContext = ctx;
-            qbCommon.aQBCom.TheDataService = ds;
-            qbCommon.QBOpened = true;
+            StandInCompany.Open(storeFolder);
 
             // The options a user sets on the main window: lists on, no prompts, files left in place.
             main.optStopOnNone.Checked = true;
