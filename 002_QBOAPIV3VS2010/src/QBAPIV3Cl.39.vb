@@ -38,6 +38,7 @@ Partial Public Class QBAPIV3Cl
         If AccountsListOf Is Nothing Then AccountsListOf = New List(Of Account)
         If pNew = True OrElse AccountNameAR Is Nothing Then
             AccountNdx = 0
+            AccountBanksNdx = 0 : AccountAPsNdx = 0 : AccountARsNdx = 0 : AccountCreditCardsNdx = 0
             lNewBounds = pInitVal
             ReDim AccountFNAR(lNewBounds)
             ReDim AccountNameAR(lNewBounds)

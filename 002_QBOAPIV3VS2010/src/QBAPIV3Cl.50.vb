@@ -1,4 +1,4 @@
-Imports System
+﻿Imports System
 Imports System.Collections.ObjectModel
 Imports System.Security.Cryptography
 Imports Intuit.Ipp.Core
@@ -563,6 +563,7 @@ DoErr:
 
     CheckAccountBounds(True, -1, 20, -33, False, True, "")
     AccountCollection = Nothing
+    AccountsListOf = Nothing
 
     CheckClassBounds(True, -1, 20, -33, False, True)
     ClassCollection = Nothing
@@ -588,6 +589,16 @@ DoErr:
 
     CheckTaxRateBounds(True, -1, 20, -33, False, True, "")
     TaxRateCollection = Nothing
+
+  End Sub
+
+  ' The company just opened: its accounts and items are queried afresh, so the names the adds look up stand at the same
+  ' place in the account arrays as in AccountsListOf, and the item collections are there.
+  Public Sub LoadAll()
+
+    ClearAll()
+    QBAPIAccountQuerySub()
+    QBAPIItemQuerySub("")
 
   End Sub
 

@@ -449,6 +449,7 @@ TestTheSceneCAD:
 
 FinishUp:
         QBOpened = QBOpen
+        If QBOpen Then aQB.LoadAll()
         fnDebug("QuickBooks Open " & QBOpen & " Inventory Site=" & IsInventorySitesSupported, 5, False, True, True, False, False)
         Exit Function
 

@@ -1,6 +1,8 @@
 using System;
 using System.IO;
+using System.Linq;
 using System.Reflection;
+using Intuit.Ipp.Data;
 using Xunit;
 
 namespace IIFImporterQBO.Tests
@@ -20,6 +22,7 @@ namespace IIFImporterQBO.Tests
             aIIFImporterM.FormSettingsBase.chkDontUseScriptAutoAns.Checked = true;
             qbCommon.QBClose(false);
             qbCommon.aQBCom.CompanyRetList = null;
+            aIIFImporterM.CommonHousekeeper();
             OSCommon.ProdPath = folder + Path.DirectorySeparatorChar;
         }
 
@@ -113,6 +116,41 @@ namespace IIFImporterQBO.Tests
             qbCommon.QBClose(false);
             Assert.True(new frmQBConnectDist().Logical_Form_Load(false, false, false, ref reason), reason);
             Assert.NotEqual(oldToken, qbCommon._ippRealmOAuthProfile.accessToken);
+        }
+
+        [Fact]
+        public void ImportAfterARestart_PostsToTheAccountsItsRowsName()
+        {
+            Connect(new frmQBConnectDist(), "");
+            frmMain main = My.MyProject.Forms.frmMain;
+            main.optStopOnNone.Checked = main.chkDoAllLists.Checked = main.chkDoAllTrans.Checked = main.optDispRenameFileDont.Checked = true;
+            main.chkDoTrans.ForEach(c => c.Checked = true);
+            Action<string, string> import = (name, text) =>
+            {
+                File.WriteAllText(Path.Combine(folder, name), text.Replace("|", "\t"));
+                main.filIIF.Pattern = "*.iif";
+                main.filIIF.Path = folder;
+                main.filIIF.ClearSelected();
+                main.filIIF.FileName = name;
+                string r = "";
+                Assert.True(main.PreDoIt(ref r), r);
+            };
+            import("lists.iif", ImportTransactionsTests.Lists);
+            qbCommon.QBClose(false);
+            string reason = "";
+            Assert.True(new frmQBConnectDist().Logical_Form_Load(false, false, false, ref reason), reason);
+
+            import("trns.iif", ImportTransactionsTests.Lists.Substring(ImportTransactionsTests.Lists.IndexOf("!TRNS")) +
+                "TRNS|GENERAL JOURNAL|11/10/2024|Rent||15.00|S3-GJ|\r\nSPL|GENERAL JOURNAL|11/10/2024|Checking||-15.00||||\r\nENDTRNS\r\n" +
+                "TRNS|CASH SALE|11/02/2024|Checking|Smith Co|25.00|S3-SR|\r\nSPL|CASH SALE|11/02/2024|Consulting Income||-25.00||One widget|Widget|-1|25\r\nENDTRNS\r\n");
+
+            var ctx = qbCommon.aQBCom.theContext;
+            Account[] accounts = new Intuit.Ipp.QueryFilter.QueryService<Account>(ctx).ExecuteIdsQuery("SELECT * FROM Account").ToArray();
+            string IdOf(string pName) => accounts.Single(a => a.Name == pName).Id;
+            JournalEntry je = Assert.Single(new Intuit.Ipp.QueryFilter.QueryService<JournalEntry>(ctx).ExecuteIdsQuery("SELECT * FROM JournalEntry"));
+            Assert.Equal(new[] { IdOf("Rent"), IdOf("Checking") }, je.Line.Select(l => ((JournalEntryLineDetail)l.AnyIntuitObject).AccountRef.Value));
+            SalesReceipt sr = Assert.Single(new Intuit.Ipp.QueryFilter.QueryService<SalesReceipt>(ctx).ExecuteIdsQuery("SELECT * FROM SalesReceipt"));
+            Assert.Equal(IdOf("Checking"), sr.DepositToAccountRef.Value);
         }
     }
 }

@@ -16,7 +16,7 @@ namespace IIFImporterQBO.Tests
         private readonly Intuit.Ipp.Core.ServiceContext ctx;
 
         // The lists the transactions name.
-        private const string Lists =
+        internal const string Lists =
             "!ACCNT|NAME|ACCNTTYPE\r\n" +
             "ACCNT|Accounts Receivable|AR\r\n" +
             "ACCNT|Accounts Payable|AP\r\n" +
