@@ -64,6 +64,7 @@ namespace IIFImporterQBO
             }
 
             CommonM.TheCountsAR = new int[26];
+            CommonM.InGoodRecCnt = 0;
             CommonM.iErrLvl = 0;
             if (Strings.Len(aIIFImporterM.ParsingDlm) == 0)
                 aIIFImporterM.ParsingDlm = "\t";
@@ -147,9 +148,8 @@ namespace IIFImporterQBO
             CommonM.saveAR = new string[101];
             CommonM.saveNdx = 0;
             CommonM.InCnt = 0;
-            CommonM.InGoodRecCnt = 0;
             ImportHdrType = "";
-            bool inTrns = false, listsOffLogged = false;
+            bool inTrns = false, listsOffLogged = false, trnsOffLogged = false;
             ErrLogHandling.WriteNew2Log("Import of " + pFFn + " started", false);
 
             foreach (string line in aIIFImporterM.AllRecsAR)
@@ -216,6 +216,11 @@ namespace IIFImporterQBO
                                 CommonM.InGoodRecCnt++;
                             else
                                 aIIFImporterM.SkippingBol = CommonM.SkipSPLs;
+                        }
+                        else if (!trnsOffLogged)
+                        {
+                            ImportErr("INFO", "Transaction rows are skipped: " + chkDoAllTrans.Text + " is off, rec#=" + Conversions.ToString(CommonM.InCnt));
+                            trnsOffLogged = true;
                         }
                         DoSaveS();
                         break;

@@ -67,7 +67,7 @@ namespace IIFImporterQBO
 
             string nameType = "";
             TrnsNameType = "";
-            bool ok = TrnsName(en <= aIIFImporterM.chkDoPaymentsEn ? "Customer" : en == aIIFImporterM.chkDoBillsEn || en == aIIFImporterM.chkDoBillPaymentsEn
+            bool ok = TrnsBalanced(trnsAmt, ref reason) && TrnsVerified(ref reason) && TrnsName(en <= aIIFImporterM.chkDoPaymentsEn ? "Customer" : en == aIIFImporterM.chkDoBillsEn || en == aIIFImporterM.chkDoBillPaymentsEn
                 || en == aIIFImporterM.chkDoVendorCreditsEn || en == aIIFImporterM.chkDoPOsEn ? "Vendor" : "", ref nameType, ref reason, recNo);
             TrnsNameType = nameType;
             if (ok)
@@ -128,6 +128,37 @@ namespace IIFImporterQBO
             ImportErr("ERROR", pOutReason + recNo);
             CommonM.SkipSPLs = true;
             return false;
+        }
+
+        /// <summary>True when the TRNS and SPL amounts of the block sum to nought, or chkTransBalanceDontCheck says not to check.</summary>
+        private bool TrnsBalanced(double pTrnsAmt, ref string pOutReason)
+        {
+            double spl = aIIFImporterM.TrnsSplsAR.Sum(s => aIIFImporterM.AmtOf(aIIFImporterM.SplFld(s, CommonHeaderM.pgmfAMOUNT)));
+            if (chkTransBalanceDontCheck.Checked || Math.Round(pTrnsAmt + spl, 2) == 0)
+                return true;
+            pOutReason = "the TRNS amount " + Conversions.ToString(pTrnsAmt) + " and the SPL amounts " + Conversions.ToString(spl) + " do not balance";
+            return false;
+        }
+
+        /// <summary>VerifyAllListsInLists (chkVerifyAll) on the TRNS row (columns by tNdxAR) and each SPL row: their names must be in the company's lists; an account is added with chkDynaAddAccnts.</summary>
+        private bool TrnsVerified(ref string pOutReason)
+        {
+            string[] keep = CommonM.Flds;
+            short[] splNdxAR = CommonHeaderM.sNdxAR;
+            string type = "";
+            bool ok = true;
+            foreach (string[] rec in new[] { CommonHeaderM.TrnsFlds }.Concat(aIIFImporterM.TrnsSplsAR))
+            {
+                CommonHeaderM.sNdxAR = rec == CommonHeaderM.TrnsFlds ? CommonHeaderM.tNdxAR : splNdxAR;
+                CommonM.Flds = rec;
+                if (!(ok = VerifyAllListsInLists(ref type, ref pOutReason)))
+                    break;
+            }
+            CommonHeaderM.sNdxAR = splNdxAR;
+            CommonM.Flds = keep;
+            if (!ok)
+                pOutReason = "not in the company's lists: " + CommonM.Msg + pOutReason;
+            return ok;
         }
 
         /// <summary>The check box index of an IIF TRNSTYPE (a BILL with a positive amount, debiting payables, is a vendor credit); -1 for a type not offered.</summary>
@@ -237,6 +268,7 @@ namespace IIFImporterQBO
             {
                 string custType = "";
                 Ipp.Customer cust = null, ret = null;
+                TrnsAddrs();
                 ok = qbCommon.aQBCom.CustomerAddSub(name, pBAddrAR: HasAddr(CommonM.BAddrAR), pOutInCustomerType: ref custType, pOutCustomer: ref cust, pOutListID: ref listId,
                     pOutEditSequence: ref editSeq, pOutRetObj: ref ret, pOutReason: ref reason);
                 listId = ok && Strings.Len(listId) == 0 ? (ret ?? cust)?.Id : listId;
@@ -550,7 +582,7 @@ namespace IIFImporterQBO
                     open = new List<Ipp.Invoice> { refInv };
                 else if (byRef && ((invRef == "" && chkRPInvRefNoBlankDontApply.Checked) || (invRef != "" && chkRPInvNotMatchingDontApply.Checked)))
                     open.Clear();
-                else if (optRPApplyByAmt.Checked)
+                else if (optRPApplyByAmt.Checked && (!chkRPMulti.Checked || open.Any(i => (double)i.Balance == pAmt)))
                     open = open.Where(i => (double)i.Balance == pAmt).Take(1).ToList();
                 foreach (Ipp.Invoice inv in open.Take(chkRPMulti.Checked ? open.Count : 1))
                 {

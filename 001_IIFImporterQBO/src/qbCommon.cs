@@ -164,10 +164,10 @@ namespace IIFImporterQBO
             return QBAPIV3Cl.GetAccountNdx(pName, false, pId, true, "", (Intuit.Ipp.Data.AccountTypeEnum)(-3), false, Intuit.Ipp.Data.AccountTypeEnum.Bank, true, ref outId, ref outSyncToken, ref outAccount, pActiveStr, ref pOutReason);
         }
 
-        /// <summary>Adds an account named in an IIF record (QBCommonCL.AccountAddSub).</summary>
+        /// <summary>Adds an account named in an IIF record (QBCommonCL.AccountAddSub); with pType unspecified (negative) pTypeStr holds its AccountTypeEnum value.</summary>
         public static bool AccountAddSubIIF(ref short[] pNdxAR, string pName, string pTypeStr, Intuit.Ipp.Data.AccountTypeEnum pType, string pAccNum, string pDesc, string pBankNum, ref string pOutListID, ref string pOutEditSequence, ref Intuit.Ipp.Data.Account pOutRetObj, ref string[] pOutParentsAR, string pParent, ref string pOutReason)
         {
-            return aQBCom.AccountAddSub(pName, pType, pAccNum, pDesc, pBankNum, pParent, pTypeStr, "", "", ref pOutRetObj, ref pOutListID, ref pOutEditSequence, true, ref pOutReason);
+            return aQBCom.AccountAddSub(pName, pType < 0 ? (Intuit.Ipp.Data.AccountTypeEnum)Conversions.ToInteger(pTypeStr) : pType, pAccNum, pDesc, pBankNum, pParent, pTypeStr, "", "", ref pOutRetObj, ref pOutListID, ref pOutEditSequence, true, ref pOutReason);
         }
 
         /// <summary>

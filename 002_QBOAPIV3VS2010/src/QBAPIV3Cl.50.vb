@@ -592,12 +592,13 @@ DoErr:
 
   End Sub
 
-  ' The company just opened: its accounts and items are queried afresh, so the names the adds look up stand at the same
-  ' place in the account arrays as in AccountsListOf, and the item collections are there.
+  ' The company just opened: its accounts, terms and items are queried afresh, so the names the adds look up stand at the
+  ' same place in the account arrays as in AccountsListOf, the terms are in TermNameAR and the item collections are there.
   Public Sub LoadAll()
 
     ClearAll()
     QBAPIAccountQuerySub()
+    QBAPITermQuerySub()
     QBAPIItemQuerySub("")
 
   End Sub

@@ -53,6 +53,7 @@ namespace IIFImporterQBO.Tests
 
         public void Dispose()
         {
+            main.chkVerifyAll.Checked = main.chkDynaAddAccnts.Checked = main.chkRPMulti.Checked = false;
             qbCommon.QBOpened = false;
             Environment.SetEnvironmentVariable("IPP_STANDIN_STORE", null);
         }
@@ -162,6 +163,49 @@ namespace IIFImporterQBO.Tests
             Assert.Empty(Stored<Bill>());
             Assert.Contains(Results(), l => l.StartsWith("Skipped\tBill\tB-78\t"));
             Assert.Equal(0, CommonM.TheCountsAR[CommonStubNew.ErrCntEn]);
+        }
+
+        [Fact]
+        public void PreDoIt_VerifyAllAddsTheUnknownAccount_AndAnUnbalancedBlockIsRefused()
+        {
+            main.chkVerifyAll.Checked = main.chkDynaAddAccnts.Checked = true;
+            string iif = Lists +
+                "TRNS|INVOICE|08/10/2024|Accounts Receivable|Smith Co|100.00|3001|\r\n" +
+                "SPL|INVOICE|08/10/2024|Consulting Income||-60.00||Only 60 of 100|Consulting|-0.6|100\r\n" +
+                "ENDTRNS\r\n" +
+                "TRNS|CHECK|08/13/2024|Checking|Acme Supply|-30.00|5010|\r\n" +
+                "SPL|CHECK|08/13/2024|Travel||30.00||Taxi|||\r\n" +
+                "ENDTRNS\r\n";
+
+            Assert.True(ImportFile("verify.iif", iif));
+
+            Assert.Empty(Stored<Invoice>());
+            Assert.Contains(Results(), l => l.StartsWith("Error\tInvoice\t3001\t"));
+            Purchase check = Assert.Single(Stored<Purchase>());
+            Assert.Equal(Stored<Account>().Single(a => a.Name == "Travel").Id, ((AccountBasedExpenseLineDetail)check.Line.Single().AnyIntuitObject).AccountRef.Value);
+        }
+
+        [Fact]
+        public void PreDoIt_PaymentByAmountWithRPMulti_IsAppliedOverTheOpenInvoicesOldestFirst()
+        {
+            main.optRPApplyByAmt.Checked = true;
+            main.chkRPMulti.Checked = true;
+            string iif = Lists +
+                "TRNS|INVOICE|09/01/2024|Accounts Receivable|Smith Co|40.00|J-40|\r\n" +
+                "SPL|INVOICE|09/01/2024|Consulting Income||-40.00||Part|Consulting|-0.4|100\r\n" +
+                "ENDTRNS\r\n" +
+                "TRNS|INVOICE|09/02/2024|Accounts Receivable|Smith Co|25.00|J-25|\r\n" +
+                "SPL|INVOICE|09/02/2024|Consulting Income||-25.00||One widget|Widget|-1|25\r\n" +
+                "ENDTRNS\r\n" +
+                "TRNS|PAYMENT|09/07/2024|Undeposited Funds|Smith Co|65.00|CHK-72|\r\n" +
+                "SPL|PAYMENT|09/07/2024|Accounts Receivable|Smith Co|-65.00||||\r\n" +
+                "ENDTRNS\r\n";
+
+            Assert.True(ImportFile("paymulti.iif", iif));
+
+            Invoice[] invoices = Stored<Invoice>().OrderBy(i => i.TxnDate).ToArray();
+            Assert.Equal(invoices.Select(i => i.Id), Assert.Single(Stored<Payment>()).Line.Select(l => l.LinkedTxn.Single().TxnId));
+            Assert.All(invoices, i => Assert.Equal(0m, i.Balance));
         }
     }
 }
