@@ -30,16 +30,18 @@ namespace IIFImporterQBO
             pOutValue = null;
             try
             {
-                Microsoft.Win32.RegistryKey root = RootKey(lngRootKey);
-                if (root == null)
+                // Through advapi32 (the WinApi stand-in under Mono), as the declarations in RegistryStuff.cs.
+                string subKey = strRegKeyPath.TrimEnd('\\');
+                int hKey = 0, lType = 0, lSize = 1024;
+                ByteAR = new byte[lSize];
+                if (RegOpenKeyEx(unchecked((int)lngRootKey), ref subKey, 0, KEY_QUERY_VALUE, ref hKey) != ERROR_SUCCESS)
                     return "";
-                using (Microsoft.Win32.RegistryKey key = root.OpenSubKey(strRegKeyPath.TrimEnd('\\')))
-                {
-                    if (key == null)
-                        return "";
-                    pOutValue = key.GetValue(strRegKeyName);
-                    return pOutValue == null ? "" : Convert.ToString(pOutValue);
-                }
+                m_lngRetVal = RegQueryValueExByte(hKey, ref strRegKeyName, 0, ref lType, ref ByteAR[0], ref lSize);
+                RegCloseKey(hKey);
+                if (m_lngRetVal != ERROR_SUCCESS)
+                    return "";
+                pOutValue = System.Text.Encoding.Default.GetString(ByteAR, 0, lSize).TrimEnd('\0');
+                return (string)pOutValue;
             }
             catch (Exception exX)
             {

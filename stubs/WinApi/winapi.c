@@ -4,6 +4,7 @@
 #include <fcntl.h>
 #include <stdlib.h>
 #include <string.h>
+#include <strings.h>
 #include <sys/stat.h>
 #include <sys/wait.h>
 #include <time.h>
@@ -146,17 +147,50 @@ int SetWindowPos(int hwnd, int after, int x, int y, int cx, int cy, int flags)
 	return 1;
 }
 
-/* There is no Windows registry: every key is missing. */
+/* There is no Windows registry: every key is missing but HKCU Control Panel\International, which a Windows host
+   always has; its sCountry and sShortDate come from WINAPI_STANDIN_SCOUNTRY and WINAPI_STANDIN_SSHORTDATE
+   (default "United States" and "M/d/yyyy"). */
+#define HKEY_CURRENT_USER ((int)0x80000001)
+#define INTERNATIONAL_KEY 0x1001
+#define ERROR_MORE_DATA 234
+
 int RegOpenKeyExA(int key, const char *sub, int opts, int sam, int *result)
 {
+	size_t n = sub ? strlen(sub) : 0;
+	while (n > 0 && sub[n - 1] == '\\')
+		n--;
+	int found = key == HKEY_CURRENT_USER && n == 27 && strncasecmp(sub, "Control Panel\\International", n) == 0;
 	if (result)
-		*result = 0;
-	return ERROR_FILE_NOT_FOUND;
+		*result = found ? INTERNATIONAL_KEY : 0;
+	return found ? 0 : ERROR_FILE_NOT_FOUND;
+}
+
+static const char *setting(const char *variable, const char *fallback)
+{
+	const char *value = getenv(variable);
+	return value ? value : fallback;
 }
 
 int RegQueryValueExA(int key, const char *name, int reserved, int *type, char *data, int *size)
 {
-	return ERROR_FILE_NOT_FOUND;
+	const char *value = NULL;
+	if (key == INTERNATIONAL_KEY && name && strcasecmp(name, "sCountry") == 0)
+		value = setting("WINAPI_STANDIN_SCOUNTRY", "United States");
+	else if (key == INTERNATIONAL_KEY && name && strcasecmp(name, "sShortDate") == 0)
+		value = setting("WINAPI_STANDIN_SSHORTDATE", "M/d/yyyy");
+	if (!value)
+		return ERROR_FILE_NOT_FOUND;
+	int need = (int)strlen(value) + 1, room = size ? *size : 0;
+	if (type)
+		*type = 1; /* REG_SZ */
+	if (size)
+		*size = need;
+	if (!data)
+		return 0;
+	if (room < need)
+		return ERROR_MORE_DATA;
+	memcpy(data, value, need);
+	return 0;
 }
 
 int RegCloseKey(int key)
