@@ -537,10 +537,12 @@ namespace Intuit.Ipp.Store
                 VendorAndPurchasesPrefs = new VendorAndPurchasesPrefs { EnableBills = true },
                 TaxPrefs = new TaxPrefs()
             };
-            foreach (IntuitEntity entity in new IntuitEntity[] { company, info, preferences })
+            // A US company has the sales tax codes TAX and NON (their Ids are their names).
+            var taxCodes = country == "US" ? new[] { "TAX", "NON" }.Select(c => new TaxCode { Id = c, Name = c, Active = true }) : Enumerable.Empty<TaxCode>();
+            foreach (IntuitEntity entity in new IntuitEntity[] { company, info, preferences }.Concat(taxCodes))
             {
                 DateTime now = DateTime.Now;
-                entity.Id = "1";
+                entity.Id = entity.Id ?? "1";
                 entity.SyncToken = "0";
                 entity.MetaData = new ModificationMetaData { CreateTime = now, CreateTimeSpecified = true, LastUpdatedTime = now, LastUpdatedTimeSpecified = true };
                 List(entity.GetType()).Add(entity);
