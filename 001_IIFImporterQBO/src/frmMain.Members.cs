@@ -60,7 +60,7 @@ namespace IIFImporterQBO
             MyProject.Forms.frmInternal.Logical_Form_Load();
             MyProject.Forms.frmListMappings.Logical_Form_Load();
 
-            if (cboQBCountry.Text == "") cboQBCountry.Text = qbCommon.qbCountry;
+            UseSavedCountry();
 
             lblCopyRight.Text = MyProject.Application.Info.Copyright;
             lblWorkingFolder.Text = OSCommon.ProdPath;
@@ -83,6 +83,16 @@ namespace IIFImporterQBO
 
             xfr = "frmMain Load exit " + filIIF.Path;
             CommonM.fnDebug(ref xfr, ref dbgLvl, ref dbgA, ref dbgB, ref dbgC);
+        }
+
+        /// <summary>
+        /// The country saved in the Country box is the library's country (a change of it restarts
+        /// the program); with none saved the box shows the OS country.
+        /// </summary>
+        internal void UseSavedCountry()
+        {
+            if (cboQBCountry.Text == "") cboQBCountry.Text = qbCommon.qbCountry;
+            else qbCommon.qbCountry = cboQBCountry.Text;
         }
 
         /// <summary>

@@ -126,6 +126,38 @@ namespace IIFImporterQBO.Tests
             Assert.Contains(Results(), l => l.StartsWith("Added\tInvoice\t1001\t07/01/2024\tSmith Co\tId=" + invoice.Id));
         }
 
+        // A US company (the registry stand-in's country) has the tax codes TAX and NON; the items' TAXABLE is kept.
+        [Fact]
+        public void PreDoIt_TaxableInvoiceLine_InAUSCompany_PostsWithTaxCodeTAXAndTheTax()
+        {
+            string iif =
+                "!ACCNT|NAME|ACCNTTYPE\r\n" +
+                "ACCNT|Accounts Receivable|AR\r\n" +
+                "ACCNT|Product Sales|INC\r\n" +
+                "ACCNT|Sales Tax Payable|OCLIAB\r\n" +
+                "!CUST|NAME\r\n" +
+                "CUST|Smith Co\r\n" +
+                "!INVITEM|NAME|INVITEMTYPE|DESC|ACCNT|PRICE|TAXABLE\r\n" +
+                "INVITEM|Consulting|SERV|Hourly consulting|Product Sales|100|N\r\n" +
+                "INVITEM|Widget|SERV|A widget|Product Sales|25|Y\r\n" +
+                "!TRNS|TRNSTYPE|DATE|ACCNT|NAME|AMOUNT|DOCNUM|MEMO\r\n" +
+                "!SPL|TRNSTYPE|DATE|ACCNT|NAME|AMOUNT|DOCNUM|MEMO|INVITEM|QNTY|PRICE|TAXABLE|EXTRA\r\n" +
+                "!ENDTRNS\r\n" +
+                "TRNS|INVOICE|08/25/2024|Accounts Receivable|Smith Co|27.00|3040|Taxed invoice\r\n" +
+                "SPL|INVOICE|08/25/2024|Product Sales||-25.00||One widget|Widget|-1|25|Y|\r\n" +
+                "SPL|INVOICE|08/25/2024|Sales Tax Payable||-2.00||State tax|State Tax||8%||AUTOSTAX\r\n" +
+                "ENDTRNS\r\n";
+
+            Assert.True(ImportFile("tax.iif", iif));
+
+            Invoice invoice = Assert.Single(Stored<Invoice>());
+            Assert.Equal("3040", invoice.DocNumber);
+            Assert.Equal("TAX", ((SalesItemLineDetail)Assert.Single(invoice.Line).AnyIntuitObject).TaxCodeRef.Value);
+            Assert.Equal(2m, invoice.TxnTaxDetail.TotalTax);
+            Assert.Equal(27m, invoice.TotalAmt);
+            Assert.Equal(new[] { false, true }, Stored<Item>().OrderBy(i => i.Name).Select(i => i.Taxable));
+        }
+
         [Fact]
         public void PreDoIt_InvoiceWithUnknownItem_IsLoggedAndWrittenAsRejected_TheOthersGoIn()
         {

@@ -76,6 +76,29 @@ namespace IIFImporterQBO.Tests
         }
 
         [Fact]
+        public void CountrySavedAsUK_IsTheLibrarysCountry_AfterARestart()
+        {
+            CommonM.CreateCtlCollection(main, -3);
+            ReadBack(main);
+            main.cboQBCountry.Text = "UK";
+            Form none = null;
+            bool dump = false;
+            string ffn = "", reason = "";
+            CommonM.SaveSettings(ref none, ref dump, ref ffn, "", true, true, ref reason);
+
+            // The restart: the housekeeping gives the OS country (the registry stand-in's "United States"), then the settings are read.
+            aIIFImporterM.CommonHousekeeper();
+            Assert.Equal("US", qbCommon.qbCountry);
+            CommonM.iniFFn = Path.Combine(iniFolder, "IIFImporterQBO.ini");
+            main.cboQBCountry.Text = "";
+            ReadBack(main);
+            main.UseSavedCountry();
+
+            Assert.Equal("UK", qbCommon.qbCountry);
+            main.cboQBCountry.Text = "";
+        }
+
+        [Fact]
         public void DoAccntHdr_ReplacesMappedAccountHeader_OnlyWhenReplacingIsOn()
         {
             mappings.Logical_Form_Load();
