@@ -52,12 +52,13 @@ namespace IIFImporterQBO
 		}
 
 		/// <summary>
-		/// Reads field pNdxAR[pNdx] of pFlds into pTo. False (pTo unchanged) when the field is not
+		/// Reads field pNdxAR[pNdx] of pFlds into pTo. False (pTo blank) when the field is not
 		/// mapped (negative or missing index) or the record has no such column.
 		/// </summary>
 		public static bool GetIfThere(ref string pTo, short[] pNdxAR, short pNdx, string[] pFlds, bool pUCase, int pMaxLen, ref bool pFound, bool pTrim, ref string pReason)
 		{
 			pFound = false;
+			pTo = "";
 			if (pNdxAR == null || pNdx < 0 || pNdx > Information.UBound(pNdxAR) || pNdxAR[pNdx] < 0)
 				return false;
 			pFound = true;

@@ -25,7 +25,7 @@ namespace IIFImporterQBO.Tests
         }
 
         [Fact]
-        public void GetIfThere_UnmappedOrMissingColumn_LeavesTheValue()
+        public void GetIfThere_UnmappedOrMissingColumn_BlanksTheValue()
         {
             string to = "kept", reason = "";
             bool found = false;
@@ -35,8 +35,10 @@ namespace IIFImporterQBO.Tests
             Assert.True(CommonM.GetIfThere(ref to, map, 0, fields, false, 0, ref found, true, ref reason));
             Assert.Equal("b", to);
             Assert.False(CommonM.GetIfThere(ref to, map, 1, fields, false, 0, ref found, true, ref reason));
+            Assert.Equal("", to);
+            to = "kept";
             Assert.False(CommonM.GetIfThere(ref to, map, 5, fields, false, 0, ref found, true, ref reason));
-            Assert.Equal("b", to);
+            Assert.Equal("", to);
         }
     }
 }
