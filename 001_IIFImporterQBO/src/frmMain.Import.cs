@@ -654,23 +654,15 @@ namespace IIFImporterQBO
                     {
                         if (name == "")
                             return ListResult(false, tab, "Class", name, "", "no NAME");
-                        string parent = "";
-                        int colon = Strings.InStrRev(name, ":");
-                        if (colon > 0)
-                        {
-                            parent = Strings.Left(name, colon - 1);
-                            name = Strings.Mid(name, colon + 1);
-                        }
                         Microsoft.VisualBasic.Collection col = null;
                         string[] outAR = null, fnAR = null, nameAR = null;
                         Intuit.Ipp.Data.Class outClass = null;
                         System.Collections.Generic.List<Intuit.Ipp.Data.Class> outList = null;
-                        ok = qbCommon.aQBCom.ClassAddSub(name, parent, ListFld(CommonHeaderM.pgmFHIDDEN) == "Y" ? "N" : "", ref col, ref outAR, ref outClass,
+                        // A "parent:sub" name goes whole: the library looks up (or adds) the parent and refers to its id.
+                        ok = qbCommon.aQBCom.ClassAddSub(name, "", ListFld(CommonHeaderM.pgmFHIDDEN) == "Y" ? "N" : "", ref col, ref outAR, ref outClass,
                             ref listId, ref editSeq, ref outList, ref fnAR, ref nameAR, ref reason);
                         if (ok && Strings.Len(listId) == 0 && outClass != null)
                             listId = outClass.Id;
-                        if (parent != "")
-                            name = parent + ":" + name;
                         return ListResult(ok, tab, "Class", name, listId, reason);
                     }
                 case "TERMS":

@@ -220,7 +220,7 @@ ErrExit:
 
             If Not QBAPIItemAddModCommonSetupSub(pOutItemAdd, pName, pType, pAccntIncome, pAccntIncomeId, pAccntCogsExp, pAccntCogsExpId, pAccntAsset, pAccntAssetId, pDesc _
                                        , pDescPurchase, pPrice, pCost, pTaxCode, pTaxIncludedStr, pTaxCodeId, pTaxCodePurchase, pTaxCodePurchaseId, pTaxable, pVendor, pVendorId, Nothing, Nothing _
-                                       , Nothing, Nothing, pQty, Nothing, False, pAddToARandCol, pTrackQtyOnHandStr, pInvStartDate, pSKU, pOutReason) Then
+                                       , pParent, pParentId, pQty, Nothing, False, pAddToARandCol, pTrackQtyOnHandStr, pInvStartDate, pSKU, pOutReason) Then
                 pOutReason = " Item Add/Mod item failed " & pName & " " & pOutReason
                 Return QBAPIItemAddSub
             End If

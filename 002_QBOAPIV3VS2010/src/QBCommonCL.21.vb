@@ -73,7 +73,7 @@ DoError:
         'add it
         ItemInventoryAddSub = QBAPIV3Cl.QBAPIItemAddSub(pOutItemRet, pName, ItemTypeEnum.NonInventory, pAccnt, pAccntId, pAccntCOGS, _
             pAccntCOGSId, pAccntAsset, pAccntAssetId, pDesc, pDescPurchase, pPrice, pCost, _
-            pTaxCode, Nothing, Nothing, Nothing, pTaxIncludedStr, ThisQBIsNonTaxable, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, _
+            pTaxCode, Nothing, Nothing, Nothing, pTaxIncludedStr, ThisQBIsNonTaxable, Nothing, Nothing, Nothing, Nothing, pParent, Nothing, _
             pQty, Nothing, False, True, "", CDate(pInventoryDateStr), Nothing, pOutId, pOutSyncToken, pSKU, pOutReason)
         GoTo ExitItemAdd
 
@@ -141,7 +141,7 @@ ExitItemInventoryAssemblyAdd:
 
         ItemNonInventoryAddSub = QBAPIV3Cl.QBAPIItemAddSub(pOutItemRet, pName, ItemTypeEnum.NonInventory, pAccnt, pAccntId, pAccntExpenses, pAccntExpensesId,
                                     Nothing, Nothing, pDesc, pDescOurchase, pPrice, pCost, _
-                                    pTaxCode, Nothing, Nothing, Nothing, pTaxIncludedStr, ThisQBIsNonTaxable, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, _
+                                    pTaxCode, Nothing, Nothing, Nothing, pTaxIncludedStr, ThisQBIsNonTaxable, Nothing, Nothing, Nothing, Nothing, pParent, Nothing, Nothing, Nothing, _
                                     False, True, "", Nothing, Nothing, pOutId, pOutSyncToken, pSKU, pOutReason)
 
         GoTo ExitItemAdd

@@ -59,7 +59,7 @@ Partial Public Class QBCommonCL
         vRet = QBAPIV3Cl.QBAPIItemAddSub(pOutItemRet, pName, ItemTypeEnum.Service, pAccnt, pAccntId, pAccntExpense, pAccntExpenseId,
                                          pAccntAsset, pAccntAssetId, pDesc, pDescPurchase, pPrice, pCost, pTaxCode,
                                          Nothing, Nothing, Nothing, pTaxIncludedStr, vFlag, Nothing,
-                                         Nothing, Nothing, Nothing, Nothing, Nothing, pQty, Nothing, False,
+                                         Nothing, Nothing, Nothing, pParent, Nothing, pQty, Nothing, False,
                                          True, "", System.DateTime.MinValue, Nothing, pOutId, pOutSyncToken, pSKU, pOutReason)
 
         CommonStubNew.fnDebug("Items Service add sub - exit " & CStr(vRet) & " " & pOutReason & " Item=" & pName & " Id=" & pOutId & "  Sync=" & pOutSyncToken, 5, False, True, True, False, False)
@@ -118,7 +118,7 @@ LocalError:
         vRet = QBAPIV3Cl.QBAPIItemAddSub(QBAPIV3Cl.ItemServiceRet, pName, ItemTypeEnum.Discount, pAccnt, Nothing, Nothing, Nothing,
                                          Nothing, Nothing, Nothing, Nothing, pPrice, Nothing, Nothing,
                                          Nothing, Nothing, Nothing, "", Nothing, Nothing,
-                                         Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, False,
+                                         Nothing, Nothing, Nothing, pParent, Nothing, Nothing, Nothing, False,
                                          True, "", System.DateTime.MinValue, Nothing, "", "", "", pOutReason)
 
         CommonStubNew.fnDebug("Items Discount add sub - exit " & CStr(vRet), 5, False, True, True, False, False)

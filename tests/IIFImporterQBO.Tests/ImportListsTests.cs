@@ -87,6 +87,31 @@ namespace IIFImporterQBO.Tests
         }
 
         [Fact]
+        public void PreDoIt_SubClassAndSubItem_AreStoredUnderTheirParents()
+        {
+            string iif =
+                "!ACCNT|NAME|ACCNTTYPE\r\n" +
+                "ACCNT|Service Income|INC\r\n" +
+                "!CLASS|NAME\r\n" +
+                "CLASS|East\r\n" +
+                "CLASS|East:Boston\r\n" +
+                "!INVITEM|NAME|INVITEMTYPE|ACCNT|PRICE\r\n" +
+                "INVITEM|Consulting|SERV|Service Income|100\r\n" +
+                "INVITEM|Consulting:Senior|SERV|Service Income|150\r\n";
+
+            Assert.True(ImportFile("subs.iif", iif));
+
+            var classes = new Intuit.Ipp.QueryFilter.QueryService<Intuit.Ipp.Data.Class>(qbCommon.aQBCom.theContext).ExecuteIdsQuery("Select * From Class");
+            Intuit.Ipp.Data.Class boston = classes.Single(c => c.Name == "Boston");
+            Assert.Equal(classes.Single(c => c.Name == "East").Id, boston.ParentRef?.Value);
+            Assert.Equal("East:Boston", boston.FullyQualifiedName);
+            var items = new Intuit.Ipp.QueryFilter.QueryService<Intuit.Ipp.Data.Item>(qbCommon.aQBCom.theContext).ExecuteIdsQuery("Select * From Item");
+            Intuit.Ipp.Data.Item senior = items.Single(i => i.Name == "Senior");
+            Assert.Equal(items.Single(i => i.Name == "Consulting").Id, senior.ParentRef?.Value);
+            Assert.Equal("Consulting:Senior", senior.FullyQualifiedName);
+        }
+
+        [Fact]
         public void PreDoIt_ListRowWithoutName_IsLoggedAndSkipped_TheOthersGoIn()
         {
             int errorsBefore = File.Exists(CommonM.TheErrFFN ?? "") ? File.ReadAllLines(CommonM.TheErrFFN).Length : 0;
