@@ -2,12 +2,13 @@ namespace IIFImporterQBO {
     sealed internal partial class aIIFImporterM {
         /// <summary>
         /// Adds an item of type pType (QBAPIV3Cl.QBAPIItemAddSub) with the accounts, description
-        /// and price of an !INVITEM row; a "parent:child" name is split by the caller.
+        /// and price of an !INVITEM row; a "parent:child" name is split by the caller. The added item
+        /// is left in QBAPIV3Cl.ItemServiceRet, as the library's discount and assembly adds leave theirs.
         /// </summary>
         private static bool ItemAddFromIIF(Intuit.Ipp.Data.ItemTypeEnum pType, string pName, string pParent, string pDesc, string pPrice, string pAccnt, string pAccntCogs, string pAccntAsset, ref string pOutReason) {
-            Intuit.Ipp.Data.Item outItem = null, outItemAdd = null;
+            Intuit.Ipp.Data.Item outItemAdd = null;
             string outId = "", outSync = "";
-            return QBOAPIV3VS2010.QBAPIV3Cl.QBAPIItemAddSub(ref outItem, pName, pType, pAccntIncome: pAccnt, pAccntCogsExp: pAccntCogs, pAccntAsset: pAccntAsset,
+            return QBOAPIV3VS2010.QBAPIV3Cl.QBAPIItemAddSub(ref QBOAPIV3VS2010.QBAPIV3Cl.ItemServiceRet, pName, pType, pAccntIncome: pAccnt, pAccntCogsExp: pAccntCogs, pAccntAsset: pAccntAsset,
                 pDesc: pDesc, pPrice: pPrice, pParent: pParent == "" ? null : pParent, pOutItemAdd: ref outItemAdd, pOutId: ref outId, pOutSyncToken: ref outSync, pOutReason: ref pOutReason);
         }
 

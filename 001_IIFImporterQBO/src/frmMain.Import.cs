@@ -634,8 +634,9 @@ namespace IIFImporterQBO
                     reason = "item type " + typeS + " is not known";
                     break;
             }
-            if (ok && outId == "" && outItem != null)
-                outId = outItem.Id;
+            // The adds of the other types leave the added item in QBAPIV3Cl.ItemServiceRet.
+            if (ok && outId == "")
+                outId = (outItem ?? QBAPIV3Cl.ItemServiceRet)?.Id ?? "";
             if (parent != "")
                 name = parent + ":" + name;
             return ListResult(ok, tab, "Item", name, outId, reason, CommonStubNew.ItemsAddedEn);
