@@ -684,14 +684,16 @@ namespace IIFImporterQBO
                         string type = pType == "SHIPMETH" ? "ShipMethod" : "PaymentMethod";
                         if (name == "")
                             return ListResult(false, tab, type, name, "", "no NAME");
+                        if (pType == "SHIPMETH")
+                        {
+                            // Ship via is text on each sales form (ShipMethodRef): there is no list to add to.
+                            MyProject.Forms.frmImportResults.AddResult(tab, "Skipped", type, name, "");
+                            ImportErr("WARNING", "Ship method " + name + " not added: QuickBooks Online has no ship methods list, rec#=" + Conversions.ToString(CommonM.InCnt));
+                            return false;
+                        }
                         object oName = name, report = false, outRet = null, outId = null;
-                        ok = pType == "SHIPMETH"
-                            ? qbCommon.aQBCom.ShipMethodAddSub(ref oName, ref report, ref outRet, ref outId, ref reason)
-                            : qbCommon.aQBCom.PaymentMethodAddSub(ref oName, ref report, ref outRet, ref outId, ref reason);
-                        if (!ok && reason == "")
-                            reason = "the library adds no " + type + " to QuickBooks Online";
-                        return ListResult(ok, tab, type, name, Conversions.ToString(outId), reason,
-                            pType == "SHIPMETH" ? CommonStubNew.ShipMethodAddedEn : CommonStubNew.PaymentMethodAddedEn);
+                        ok = qbCommon.aQBCom.PaymentMethodAddSub(ref oName, ref report, ref outRet, ref outId, ref reason);
+                        return ListResult(ok, tab, type, name, Conversions.ToString(outId), reason, CommonStubNew.PaymentMethodAddedEn);
                     }
                 default:
                     {

@@ -403,6 +403,22 @@ derrExit:
 
     End Function
     Public Function PaymentMethodAddSub(ByRef pName As Object, Optional ByRef pReportErr As Object = True, Optional ByRef pOutRetObj As Object = Nothing, Optional ByRef pOutListID As Object = Nothing, Optional ByRef pOutReason As String = "") As Boolean
+        On Error GoTo LclErr
+        QBOpen("", True, False, "", False, True, "XML", "")
+        pOutRetObj = Nothing : pOutListID = "" : pOutReason = ""
+        pOutRetObj = QBAPIV3Cl.TheDataService.Add(New PaymentMethod With {.Name = Trim(pName)})
+        pOutListID = pOutRetObj.Id
+        PaymentMethodAddSub = True
+        GoTo TheExit
 
+LclErr:
+        Ern = Err.Number
+        Erd = Err.Description
+        Msg = "Payment Method Add Sub err=" & Ern & " " & Erd
+        pOutReason = Msg
+        If pReportErr Then DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
+        Resume TheExit
+TheExit:
+        fnDebug("Payment Method Add Sub Exit " & PaymentMethodAddSub & " " & pOutReason, 5, False, True, True, False, False)
     End Function
 End Class

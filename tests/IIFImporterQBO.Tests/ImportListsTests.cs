@@ -112,6 +112,18 @@ namespace IIFImporterQBO.Tests
         }
 
         [Fact]
+        public void PreDoIt_PaymentMethods_AreAddedAndFoundByTheLibrarysQuery()
+        {
+            Assert.True(ImportFile("paymeth.iif", "!PAYMETH|NAME\r\nPAYMETH|Check\r\nPAYMETH|Visa\r\n"));
+
+            Assert.Equal(0, CommonM.TheCountsAR[CommonStubNew.ErrCntEn]);
+            string reason = "";
+            Intuit.Ipp.Data.PaymentMethod visa = Assert.Single(QBAPIV3Cl.QBAPIPaymentMethodQuery("Visa", null, null, ref reason));
+            Assert.Equal("", reason);
+            HasResult(frmImportResults.ResMethodsEn, "Added\tPaymentMethod\tVisa\tId=" + visa.Id);
+        }
+
+        [Fact]
         public void PreDoIt_ListRowWithoutName_IsLoggedAndSkipped_TheOthersGoIn()
         {
             int errorsBefore = File.Exists(CommonM.TheErrFFN ?? "") ? File.ReadAllLines(CommonM.TheErrFFN).Length : 0;
