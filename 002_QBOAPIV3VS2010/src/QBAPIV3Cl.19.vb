@@ -226,6 +226,7 @@ ErrorHandler:
                     GoTo LabelEndWith
                 End If
             End If
+            pCustomer.ActiveSpecified = True
         End If
 
         If pDeliveryMethod <> "" Then

@@ -83,6 +83,7 @@ Partial Public Class QBAPIV3Cl
             .Fax = New TelephoneNumber
             .Fax.FreeFormNumber = Left(pFax, 21)
             QBSetVal(.SSN, pSSn, False, False, False, True, False, "")
+            If Not (pBAddrAR Is Nothing) Then .PrimaryAddr = DoCommonAddr(pBAddrAR)
             If aIsNotNil(pWeb) Then 'FOr Emp, the .webaddr is the web addr, not a collection
                 .WebAddr = New WebSiteAddress
                 If Not pWeb.ToLower.StartsWith("http://") Then

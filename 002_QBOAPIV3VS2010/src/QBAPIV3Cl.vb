@@ -579,8 +579,8 @@ L1:
         ItemToAddObj.ActiveSpecified = True
         duedays = CInt(Val(pDueDays))
 
-        ItemToAddObj.AnyIntuitObjects = New Object() {duedays}
-        ItemToAddObj.ItemsElementName = New ItemsChoiceType() {ItemsChoiceType.DueDays}
+        ItemToAddObj.AnyIntuitObjects = New Object() {duedays, CInt(Val(pDiscDays))}
+        ItemToAddObj.ItemsElementName = New ItemsChoiceType() {ItemsChoiceType.DueDays, ItemsChoiceType.DiscountDays}
 
         pOutRetObj = TheDataService.Add(ItemToAddObj) ' add basically the same whether Cust is a parent or subCust
 

@@ -72,6 +72,7 @@ namespace Intuit.Ipp.Data
 
     public class Employee : NameBase
     {
+        public PhysicalAddress PrimaryAddr { get; set; }
         public string SSN { get; set; }
     }
 
