@@ -639,8 +639,9 @@ namespace IIFImporterQBO
                     reason = "item type " + typeS + " is not known";
                     break;
             }
-            if (ok && outId == "" && outItem != null)
-                outId = outItem.Id;
+            // The adds of the other types leave the added item in QBAPIV3Cl.ItemServiceRet.
+            if (ok && outId == "")
+                outId = (outItem ?? QBAPIV3Cl.ItemServiceRet)?.Id ?? "";
             if (parent != "")
                 name = parent + ":" + name;
             return ListResult(ok, tab, "Item", name, outId, reason, CommonStubNew.ItemsAddedEn);
@@ -659,23 +660,15 @@ namespace IIFImporterQBO
                     {
                         if (name == "")
                             return ListResult(false, tab, "Class", name, "", "no NAME");
-                        string parent = "";
-                        int colon = Strings.InStrRev(name, ":");
-                        if (colon > 0)
-                        {
-                            parent = Strings.Left(name, colon - 1);
-                            name = Strings.Mid(name, colon + 1);
-                        }
                         Microsoft.VisualBasic.Collection col = null;
                         string[] outAR = null, fnAR = null, nameAR = null;
                         Intuit.Ipp.Data.Class outClass = null;
                         System.Collections.Generic.List<Intuit.Ipp.Data.Class> outList = null;
-                        ok = qbCommon.aQBCom.ClassAddSub(name, parent, ListFld(CommonHeaderM.pgmFHIDDEN) == "Y" ? "N" : "", ref col, ref outAR, ref outClass,
+                        // A "parent:sub" name goes whole: the library looks up (or adds) the parent and refers to its id.
+                        ok = qbCommon.aQBCom.ClassAddSub(name, "", ListFld(CommonHeaderM.pgmFHIDDEN) == "Y" ? "N" : "", ref col, ref outAR, ref outClass,
                             ref listId, ref editSeq, ref outList, ref fnAR, ref nameAR, ref reason);
                         if (ok && Strings.Len(listId) == 0 && outClass != null)
                             listId = outClass.Id;
-                        if (parent != "")
-                            name = parent + ":" + name;
                         return ListResult(ok, tab, "Class", name, listId, reason);
                     }
                 case "TERMS":
@@ -696,14 +689,16 @@ namespace IIFImporterQBO
                         string type = pType == "SHIPMETH" ? "ShipMethod" : "PaymentMethod";
                         if (name == "")
                             return ListResult(false, tab, type, name, "", "no NAME");
+                        if (pType == "SHIPMETH")
+                        {
+                            // Ship via is text on each sales form (ShipMethodRef): there is no list to add to.
+                            MyProject.Forms.frmImportResults.AddResult(tab, "Skipped", type, name, "");
+                            ImportErr("WARNING", "Ship method " + name + " not added: QuickBooks Online has no ship methods list, rec#=" + Conversions.ToString(CommonM.InCnt));
+                            return false;
+                        }
                         object oName = name, report = false, outRet = null, outId = null;
-                        ok = pType == "SHIPMETH"
-                            ? qbCommon.aQBCom.ShipMethodAddSub(ref oName, ref report, ref outRet, ref outId, ref reason)
-                            : qbCommon.aQBCom.PaymentMethodAddSub(ref oName, ref report, ref outRet, ref outId, ref reason);
-                        if (!ok && reason == "")
-                            reason = "the library adds no " + type + " to QuickBooks Online";
-                        return ListResult(ok, tab, type, name, Conversions.ToString(outId), reason,
-                            pType == "SHIPMETH" ? CommonStubNew.ShipMethodAddedEn : CommonStubNew.PaymentMethodAddedEn);
+                        ok = qbCommon.aQBCom.PaymentMethodAddSub(ref oName, ref report, ref outRet, ref outId, ref reason);
+                        return ListResult(ok, tab, type, name, Conversions.ToString(outId), reason, CommonStubNew.PaymentMethodAddedEn);
                     }
                 default:
                     {
