@@ -1044,11 +1044,10 @@ namespace IIFImporterQBO
 			// leaves the form open with the countdown stopped.
 			CommonM.retB = (int)Interaction.MsgBox("Are you sure you want to terminate the program?", MsgBoxStyle.YesNo);
 
-			// Application.Exit only posts a close to the message loops, so CloseEnd still runs
-			// after it.
+			// CloseEnd ends the program, as Quit does. (Application.Exit before it reached CloseEnd by
+			// closing the main window while it held Mono's open-forms lock, and the process hung.)
 			if (CommonM.retB == (int)DialogResult.Yes)
 			{
-                Application.Exit();
                 CommonM.CloseEnd();
 			}
 
