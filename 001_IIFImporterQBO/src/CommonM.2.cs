@@ -23,6 +23,11 @@ namespace IIFImporterQBO
 			bool justData = false, open = true, close = true;
 			fnDebug(ref s, ref level, ref justData, ref open, ref close);
 			ErrLogHandling.CloseErrLog();
+			// Under Mono the process end finalizes every form still alive, after GDI+ has shut down,
+			// and a form that still owns a message box then lays itself out and throws: free them.
+			foreach (System.Reflection.FieldInfo field in typeof(My.MyProject.MyForms).GetFields())
+				foreach (Form owned in (field.GetValue(My.MyProject.Forms) as Form)?.OwnedForms ?? new Form[0])
+					owned.Owner = null;
 			ProjectData.EndApp();
 		}
 
