@@ -776,6 +776,10 @@ namespace IIFImporterQBO
 
 
 			Text = "LorveTor's IIFImporterQBO Bld " + CommonM.AppVer;
+			// Each showing counts down from the set seconds and starts with no message, so the
+			// message Logical_Form_Load leaves (an expired authorization) stays.
+			QBConnectTimerVal = (int)Math.Round(Conversion.Val(aIIFImporterM.FormSettingsBase.cboQBConnectScreenSecs.Text) * 1000.0);
+			lblMsg.Text = "";
 
 			// If loading fails, the countdown timer and the Continue button are both disabled, so
 			// only Terminate or the connection buttons remain usable.
@@ -784,10 +788,6 @@ namespace IIFImporterQBO
 				lblMsg.Text = lStrErr;
 				Timer1.Enabled = false;
 				cmdContinue.Enabled = false;
-			}
-			else
-			{
-				lblMsg.Text = "";
 			}
 
 			if (!CommonM.MyTesting)
@@ -886,7 +886,7 @@ namespace IIFImporterQBO
 			cmdContinue.BackColor = System.Drawing.Color.ForestGreen;
 
 			// This text is only a starting label. The countdown length comes from
-			// QBConnectTimerVal, which the constructor sets to 3000 ms, and Timer1_Tick overwrites
+			// QBConnectTimerVal, which Main_Load sets from the settings, and Timer1_Tick overwrites
 			// the text on the first tick.
 			cmdContinue.Text = "Continue in 10 Secs";
 			// The interval is set to 1000 ms so that each tick takes exactly one second off

@@ -90,12 +90,14 @@ namespace IIFImporterQBO.Tests
             qbCommon.saveProfileToDisk("", false, ref fn, ref reason);
             qbCommon.QBClose(false);
 
-            var form = new frmQBConnectDist();
-            Assert.True(form.Logical_Form_Load(false, false, false, ref reason), reason);
+            using (var form = new frmQBConnectDist())
+            {
+                form.Show(); // its Load handler, as when the program shows the screen
 
-            Assert.False(File.Exists(ProfileFile));
-            Assert.False(qbCommon.QBOpened);
-            Assert.Contains("expired", form.lblMsg.Text);
+                Assert.False(File.Exists(ProfileFile));
+                Assert.False(qbCommon.QBOpened);
+                Assert.Contains("expired", form.lblMsg.Text);
+            }
         }
 
         [Fact]
