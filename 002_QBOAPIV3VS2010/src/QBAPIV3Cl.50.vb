@@ -1,4 +1,4 @@
-﻿Imports System
+Imports System
 Imports System.Collections.ObjectModel
 Imports System.Security.Cryptography
 Imports Intuit.Ipp.Core
