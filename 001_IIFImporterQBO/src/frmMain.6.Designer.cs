@@ -94,12 +94,12 @@ namespace IIFImporterQBO
 				getReason = "";
 				CommonM.GetIfThere(ref StrVal, CommonHeaderM.sNdxAR, CommonHeaderM.pgmfPayMeth, CommonM.Flds, false, 0, ref getFlag, true, ref getReason);
 				if (Strings.Len(StrVal) > 0) {
-					for (i = 0; i <= qbCommon.aQBCom.PaymentMethodNdx - 1; i++) {
-						if (Operators.CompareString(Strings.UCase(StrVal), Strings.UCase(qbCommon.aQBCom.PaymentMethodNamesAR[i]), false) == 0)
+					for (i = 0; i <= QBOAPIV3VS2010.QBAPIV3Cl.PaymentMethodNdx - 1; i++) {
+						if (Operators.CompareString(Strings.UCase(StrVal), Strings.UCase(QBOAPIV3VS2010.QBAPIV3Cl.PaymentMethodNameAR[i]), false) == 0)
 							break;
 					}
 
-					if (i >= qbCommon.aQBCom.PaymentMethodNdx)
+					if (i >= QBOAPIV3VS2010.QBAPIV3Cl.PaymentMethodNdx)
 						CommonM.Msg = CommonM.Msg + "PaymentMethod (" + StrVal + ") ";
 				}
 

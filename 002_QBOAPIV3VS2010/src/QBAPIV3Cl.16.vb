@@ -183,6 +183,9 @@ Partial Public Class QBAPIV3Cl
             pOutReason = "Invalid Amt " & pAmt
         End If
         WhereAt = "Invoice Do Taxes"
+        If pTaxableStr <> "" Then
+            If pTaxCode = "" AndAlso pOutInTaxCodeId = "" AndAlso (pTaxableStr.ToUpper.StartsWith("Y") OrElse pTaxableStr.ToUpper.StartsWith("T") OrElse pTaxableStr.ToUpper.StartsWith("1")) Then pTaxCode = TaxCodeTaxDefault
+        End If
 
         If (Not String.IsNullOrEmpty(pTaxCode)) Or ((pOutInTaxCodeId) <> "") Then
             If QBCountry <> "US" Then
@@ -213,9 +216,6 @@ Partial Public Class QBAPIV3Cl
             Else
                 sld.TaxCodeRef = New Intuit.Ipp.Data.ReferenceType() With {.Value = pTaxCode}
             End If
-        End If
-        If pTaxableStr <> "" Then
-
         End If
         Dim tmpDate As DateTime
         If Not String.IsNullOrEmpty(pServiceDate) Then

@@ -44,7 +44,11 @@ Partial Public Class QBAPIV3Cl
             If String.IsNullOrEmpty(pName) AndAlso String.IsNullOrEmpty(pId) Then
                 sqlStmt = "SELECT * FROM PaymentMethod "
                 myRetCnt = myQBV3QueryService.ExecuteIdsQuery(sqlStmt)
-                ListQ = RestHelper.getPaymentMethodList(GetMyRestProfile())
+                If ThisIsAWebApp Then
+                    ListQ = RestHelper.getPaymentMethodList(GetMyRestProfile())
+                Else
+                    ListQ.AddRange(myRetCnt)
+                End If
                 Return ListQ
             ElseIf Not String.IsNullOrEmpty(pId) Then   ''if an id is given, then do get on the id
                 sqlStmt = "SELECT * FROM PaymentMethod WHERE Id = '" & Replace(pId, "'", "\'") & "' MaxResults 1"

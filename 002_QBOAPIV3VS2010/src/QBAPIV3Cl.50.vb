@@ -593,13 +593,28 @@ DoErr:
   End Sub
 
   ' The company just opened: its accounts, terms and items are queried afresh, so the names the adds look up stand at the
-  ' same place in the account arrays as in AccountsListOf, the terms are in TermNameAR and the item collections are there.
+  ' same place in the account arrays as in AccountsListOf, the terms are in TermNameAR, the item collections are there
+  ' and the payment methods are in PaymentMethodNameAR.
   Public Sub LoadAll()
 
     ClearAll()
     QBAPIAccountQuerySub()
     QBAPITermQuerySub()
     QBAPIItemQuerySub("")
+    PaymentMethodNdx = 0
+    For Each tPaymentMethod As PaymentMethod In QBAPIPaymentMethodQuery("")
+      AddToPaymentMethodArrayFromObj(tPaymentMethod)
+    Next
+
+  End Sub
+
+  Public Shared Sub AddToPaymentMethodArrayFromObj(ByVal pPaymentMethod As PaymentMethod)
+
+    ReDim Preserve PaymentMethodNameAR(PaymentMethodNdx), PaymentMethodFNAR(PaymentMethodNdx), PaymentMethodIDAR(PaymentMethodNdx)
+    PaymentMethodNameAR(PaymentMethodNdx) = pPaymentMethod.Name.ToUpper
+    PaymentMethodFNAR(PaymentMethodNdx) = PaymentMethodNameAR(PaymentMethodNdx)
+    PaymentMethodIDAR(PaymentMethodNdx) = pPaymentMethod.Id
+    PaymentMethodNdx = PaymentMethodNdx + 1
 
   End Sub
 

@@ -408,6 +408,7 @@ derrExit:
         pOutRetObj = Nothing : pOutListID = "" : pOutReason = ""
         pOutRetObj = QBAPIV3Cl.TheDataService.Add(New PaymentMethod With {.Name = Trim(pName)})
         pOutListID = pOutRetObj.Id
+        QBAPIV3Cl.AddToPaymentMethodArrayFromObj(pOutRetObj)
         PaymentMethodAddSub = True
         GoTo TheExit
 

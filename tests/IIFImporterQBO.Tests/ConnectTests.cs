@@ -28,6 +28,7 @@ namespace IIFImporterQBO.Tests
 
         public void Dispose()
         {
+            My.MyProject.Forms.frmMain.chkVerifyAll.Checked = false;
             qbCommon.QBClose(false);
             Environment.SetEnvironmentVariable("IPP_STANDIN_REALM", null);
             Environment.SetEnvironmentVariable("IPP_STANDIN_COMPANY", null);
@@ -120,8 +121,8 @@ namespace IIFImporterQBO.Tests
             Assert.NotEqual(oldToken, qbCommon._ippRealmOAuthProfile.accessToken);
         }
 
-        [Fact]
-        public void ImportAfterARestart_PostsToTheAccountsItsRowsName()
+        // Connects, imports the lists, closes and starts again from the saved authorization; gives the import for the rest.
+        private Action<string, string> ListsThenRestart(string pLists)
         {
             Connect(new frmQBConnectDist(), "");
             frmMain main = My.MyProject.Forms.frmMain;
@@ -137,10 +138,17 @@ namespace IIFImporterQBO.Tests
                 string r = "";
                 Assert.True(main.PreDoIt(ref r), r);
             };
-            import("lists.iif", ImportTransactionsTests.Lists);
+            import("lists.iif", pLists);
             qbCommon.QBClose(false);
             string reason = "";
             Assert.True(new frmQBConnectDist().Logical_Form_Load(false, false, false, ref reason), reason);
+            return import;
+        }
+
+        [Fact]
+        public void ImportAfterARestart_PostsToTheAccountsItsRowsName()
+        {
+            Action<string, string> import = ListsThenRestart(ImportTransactionsTests.Lists);
 
             import("trns.iif", ImportTransactionsTests.Lists.Substring(ImportTransactionsTests.Lists.IndexOf("!TRNS")) +
                 "TRNS|GENERAL JOURNAL|11/10/2024|Rent||15.00|S3-GJ|\r\nSPL|GENERAL JOURNAL|11/10/2024|Checking||-15.00||||\r\nENDTRNS\r\n" +
@@ -153,6 +161,21 @@ namespace IIFImporterQBO.Tests
             Assert.Equal(new[] { IdOf("Rent"), IdOf("Checking") }, je.Line.Select(l => ((JournalEntryLineDetail)l.AnyIntuitObject).AccountRef.Value));
             SalesReceipt sr = Assert.Single(new Intuit.Ipp.QueryFilter.QueryService<SalesReceipt>(ctx).ExecuteIdsQuery("SELECT * FROM SalesReceipt"));
             Assert.Equal(IdOf("Checking"), sr.DepositToAccountRef.Value);
+        }
+
+        [Fact]
+        public void VerifyAllAfterARestart_FindsThePaymentMethodTheCompanyHas_AndRefusesOneItLacks()
+        {
+            Action<string, string> import = ListsThenRestart(ImportTransactionsTests.Lists + "!PAYMETH|NAME\r\nPAYMETH|Check\r\n");
+            My.MyProject.Forms.frmMain.chkVerifyAll.Checked = true;
+
+            import("paymeth.iif", "!TRNS|TRNSTYPE|DATE|ACCNT|NAME|AMOUNT|DOCNUM|PAYMETH\r\n!SPL|TRNSTYPE|DATE|ACCNT|NAME|AMOUNT|DOCNUM|MEMO|INVITEM|QNTY|PRICE\r\n!ENDTRNS\r\n" +
+                "TRNS|CASH SALE|12/04/2024|Checking|Smith Co|25.00|SR-70|Check\r\nSPL|CASH SALE|12/04/2024|Consulting Income||-25.00||One widget|Widget|-1|25\r\nENDTRNS\r\n" +
+                "TRNS|CASH SALE|12/04/2024|Checking|Smith Co|25.00|SR-71|Barter\r\nSPL|CASH SALE|12/04/2024|Consulting Income||-25.00||One widget|Widget|-1|25\r\nENDTRNS\r\n");
+
+            SalesReceipt sr = Assert.Single(new Intuit.Ipp.QueryFilter.QueryService<SalesReceipt>(qbCommon.aQBCom.theContext).ExecuteIdsQuery("SELECT * FROM SalesReceipt"));
+            Assert.Equal("SR-70", sr.DocNumber);
+            Assert.Equal("Check", sr.PaymentMethodRef.name);
         }
     }
 }

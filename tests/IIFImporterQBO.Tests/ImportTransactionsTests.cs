@@ -129,11 +129,12 @@ namespace IIFImporterQBO.Tests
 
         // A US company (the registry stand-in's country) has the tax codes TAX and NON; the items' TAXABLE is kept.
         [Fact]
-        public void PreDoIt_TaxableInvoiceLine_InAUSCompany_PostsWithTaxCodeTAXAndTheTax()
+        public void PreDoIt_TaxableInvoiceAndSalesReceiptLines_InAUSCompany_PostWithTaxCodeTAXAndTheTax()
         {
             string iif =
                 "!ACCNT|NAME|ACCNTTYPE\r\n" +
                 "ACCNT|Accounts Receivable|AR\r\n" +
+                "ACCNT|Checking|BANK\r\n" +
                 "ACCNT|Product Sales|INC\r\n" +
                 "ACCNT|Sales Tax Payable|OCLIAB\r\n" +
                 "!CUST|NAME\r\n" +
@@ -147,6 +148,10 @@ namespace IIFImporterQBO.Tests
                 "TRNS|INVOICE|08/25/2024|Accounts Receivable|Smith Co|27.00|3040|Taxed invoice\r\n" +
                 "SPL|INVOICE|08/25/2024|Product Sales||-25.00||One widget|Widget|-1|25|Y|\r\n" +
                 "SPL|INVOICE|08/25/2024|Sales Tax Payable||-2.00||State tax|State Tax||8%||AUTOSTAX\r\n" +
+                "ENDTRNS\r\n" +
+                "TRNS|CASH SALE|08/26/2024|Checking|Smith Co|27.00|SR-80|Taxed sale\r\n" +
+                "SPL|CASH SALE|08/26/2024|Product Sales||-25.00||One widget|Widget|-1|25|Y|\r\n" +
+                "SPL|CASH SALE|08/26/2024|Sales Tax Payable||-2.00||State tax|State Tax||8%||AUTOSTAX\r\n" +
                 "ENDTRNS\r\n";
 
             Assert.True(ImportFile("tax.iif", iif));
@@ -156,6 +161,7 @@ namespace IIFImporterQBO.Tests
             Assert.Equal("TAX", ((SalesItemLineDetail)Assert.Single(invoice.Line).AnyIntuitObject).TaxCodeRef.Value);
             Assert.Equal(2m, invoice.TxnTaxDetail.TotalTax);
             Assert.Equal(27m, invoice.TotalAmt);
+            Assert.Equal("TAX", ((SalesItemLineDetail)Assert.Single(Assert.Single(Stored<SalesReceipt>()).Line).AnyIntuitObject).TaxCodeRef?.Value);
             Assert.Equal(new[] { false, true }, Stored<Item>().OrderBy(i => i.Name).Select(i => i.Taxable));
         }
 
