@@ -299,7 +299,7 @@ Public Module CommonStubNew
         Static LastIsOpen As Boolean
         Static LastClose As Boolean
         Static LastOpen As Boolean
-        Dim RetryCnt As Short
+        Static RetryCnt As Short
         Dim ElapsedD As Double
         Dim ThePath As String
         Dim MaxRetries As Integer
@@ -384,7 +384,7 @@ Public Module CommonStubNew
             If pReset Then
                 ExtraStr &= "---DEBUGRESET---"
             End If
-            DebugWriter.WriteLine(TheMsg)
+            DebugWriter.WriteLine(TheMsg & ExtraStr)
         End If
         If ElapsedD > 5 AndAlso LastTimer > 0 Then
             DebugWriter.WriteLine(">>>>>>>>>>>>>>>>>>>||||||||||<<<<<<<<<<<<<<<<<<<<<<<")
@@ -403,6 +403,7 @@ Public Module CommonStubNew
         LastOpen = pOpen
         LastIsOpen = bIsOpen
         LastTimer = TimerNow
+        RetryCnt = 0
         Return True
 
 ErrDebug:
