@@ -74,6 +74,7 @@ Partial Public Class QBAPIV3Cl
                 Case "SalesReceipt"
                     pOutInCommonSalesAddObj = New SalesReceipt
             End Select
+            If Not pOutInCommonSalesAddObj Is Nothing Then pObjType = GetIppObjType(pOutInCommonSalesAddObj.ToString)
         End If
         If pOutInCommonSalesAddObj Is Nothing Then
             pOutReason = "Command Sales Add obj is nothing type=" & pType
@@ -108,8 +109,11 @@ Partial Public Class QBAPIV3Cl
                     pIncludeQueryParam.Add("allowduplicatedocnum")
                     theContext.Include = pIncludeQueryParam
                 Else
-                    theContext.Include = pIncludeQueryParam
+                    theContext.Include = New List(Of String)(pIncludeQueryParam)
+                    If pAllowDupDocNum AndAlso Not theContext.Include.Contains("allowduplicatedocnum") Then theContext.Include.Add("allowduplicatedocnum")
                 End If
+            Else
+                theContext.Include = Nothing
             End If
             Dim CustomerAR As List(Of Customer)
             CustObj = Nothing
@@ -161,7 +165,7 @@ Partial Public Class QBAPIV3Cl
             End If
             TxnTaxDetailObj = New TxnTaxDetail
             If QBCountry <> "US" AndAlso pTaxIncludedStr <> "" AndAlso CBool(pTaxIncludedStr) Then
-                pOutInCommonSalesAddObj.GlobalTaxCalculation = GlobalTaxCalculationEnum.TaxExcluded
+                pOutInCommonSalesAddObj.GlobalTaxCalculation = GlobalTaxCalculationEnum.TaxInclusive
                 pOutInCommonSalesAddObj.GlobalTaxCalculationSpecified = True
             Else
                 Ndx = Ndx
@@ -184,21 +188,26 @@ Partial Public Class QBAPIV3Cl
                 If pOutInAccntRecId = "" Then
                     Dim ARAccntAR As List(Of Account)
                     ARAccntAR = QBAPIAccountQuerySub("", pAccntRec, Nothing, Nothing, Nothing, Nothing, Nothing, pOutInAccntRecId, , , , Nothing, "true", pOutReason)
+                    If aIsNothingOrEmpty(ARAccntAR) Then
+                        pOutReason = "A/R Account not found " & pAccntRec
+                        GoTo ExitSub
+                    End If
+                    pOutInAccntRecId = ARAccntAR(0).Id
                 End If
                 pOutInCommonSalesAddObj.ARAccountRef = New ReferenceType With {.Value = pOutInAccntRecId}
             End If
 
             If pAccntDepositTo <> "" OrElse pOutInAccntDepositToId <> "" Then
-                If pOutInAccntRecId = "" Then
+                If pOutInAccntDepositToId = "" Then
                     Dim AccntAR As List(Of Account)
                     AccntAR = QBAPIAccountQuerySub("", pAccntDepositTo, Nothing, Nothing, Nothing, Nothing, Nothing, pOutInAccntDepositToId, , , , Nothing, "true", pOutReason)
                     If aIsNothingOrEmpty(AccntAR) Then
                         pOutReason = "Deposit to Account not found " & pAccntDepositTo
                     Else
-                        pOutInAccntRecId = AccntAR(0).Id
+                        pOutInAccntDepositToId = AccntAR(0).Id
                     End If
                 End If
-                pOutInCommonSalesAddObj.DepositToAccountRef = New ReferenceType With {.Value = pOutInAccntRecId}
+                pOutInCommonSalesAddObj.DepositToAccountRef = New ReferenceType With {.Value = pOutInAccntDepositToId}
             End If
 
             If Not String.IsNullOrEmpty(pPrivateNote) Then
@@ -288,7 +297,7 @@ Partial Public Class QBAPIV3Cl
                 Else
                     Ndx = GetDepartmentNdx(pDepartment, pDepartmentID, False, True, pOutReason)
                 End If
-                If pDepartmentID <> "" Then
+                If pDepartment = "" OrElse pDepartmentID = "" Then
                     If Ndx < 0 Then
                         pOutReason = "Department/Location not found " & pDepartment
                         If pDepartmentErrCausesErr Then
@@ -298,7 +307,7 @@ Partial Public Class QBAPIV3Cl
                         End If
                     End If
                 End If
-                If pDepartmentID <> "" Then
+                If pDepartment = "" OrElse pDepartmentID = "" Then
                     pDepartmentID = DepartmentIDAR(Ndx)
                     pDepartment = DepartmentFNAR(Ndx)
                 End If
@@ -334,6 +343,8 @@ SkipDept:
                     End If
                     pOutInPaymentMethodId = PayMethAR(0).Id ' 18-11-11
                     pOutInCommonSalesAddObj.PaymentMethodRef = New ReferenceType With {.Value = pOutInPaymentMethodId, .name = PayMethAR(0).Name}
+                Else
+                    pOutInCommonSalesAddObj.PaymentMethodRef = New ReferenceType With {.Value = pOutInPaymentMethodId}
                 End If
             End If
             QBSetVal(pOutInCommonSalesAddObj.TrackingNum, pTrackingNum, False, False, False, True, False, "")
