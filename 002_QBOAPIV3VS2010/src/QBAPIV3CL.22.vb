@@ -202,7 +202,7 @@ Partial Public Class QBAPIV3Cl
     End Function
 
 
-    Public Shared Function QBAPIAccountAddSub(ByVal pName As String, ByVal pAccountType As AccountTypeEnum, Optional ByVal pAccntNum As String = "", Optional ByVal pBankNum As String = "", Optional ByVal pDesc As String = "", Optional ByVal pParent As String = "", Optional ByVal pOpenBalAmtStr As String = "", Optional ByVal pOpenBalDate As String = "", Optional ByRef pOutID As String = "", Optional ByVal pOutSyncToken As String = "", Optional ByRef pOutRetObj As Account = Nothing, Optional ByVal pAddParents As Boolean = True, Optional ByRef pOutReason As String = "") As Boolean
+    Public Shared Function QBAPIAccountAddSub(ByVal pName As String, ByVal pAccountType As AccountTypeEnum, Optional ByVal pAccntNum As String = "", Optional ByVal pBankNum As String = "", Optional ByVal pDesc As String = "", Optional ByVal pParent As String = "", Optional ByVal pOpenBalAmtStr As String = "", Optional ByVal pOpenBalDate As String = "", Optional ByRef pOutID As String = "", Optional ByRef pOutSyncToken As String = "", Optional ByRef pOutRetObj As Account = Nothing, Optional ByVal pAddParents As Boolean = True, Optional ByRef pOutReason As String = "") As Boolean
         Dim tog As Integer = 0
         Dim sfld As String
         Dim retVal As Boolean = Nothing
@@ -342,6 +342,7 @@ fin2:
                 fnDebug("Account Request=" & vbCrLf & aval, 5, False, True, True, False, False)
             End If
 
+            s -= 1
             Return retVal
 
         End Try
