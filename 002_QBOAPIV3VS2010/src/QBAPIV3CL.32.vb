@@ -33,13 +33,15 @@ Partial Public Class QBAPIV3Cl
 
             If Not String.IsNullOrEmpty(pId) Then '<=========================================================Id sent over
                 WSQL = "SELECT * FROM JournalEntry WHERE Id = '" & pId.Replace("'", "\'") & "' MaxResults 2"
+                qLimit = ""
 
             ElseIf Not String.IsNullOrEmpty(pDocNum) Then '<=========================================================DocNum sent over
                 WSQL = "SELECT * FROM JournalEntry WHERE DocNumber = '" & pDocNum.Replace("'", "\'") & "' "
                 If pType >= 0 Then
-                    WSQL &= " PaymentType = '" & pType.ToString & "' "
+                    WSQL &= " AND PaymentType = '" & pType.ToString & "' "
                 End If
-                WSQL &= "'  MaxResults 1000 "
+                WSQL &= "  MaxResults 1000 "
+                qLimit = ""
 
             ElseIf Not String.IsNullOrEmpty(pTxnDateFrom) OrElse Not String.IsNullOrEmpty(pTxnDateTo) Then '<=======================Txn date range
 
@@ -73,24 +75,24 @@ Partial Public Class QBAPIV3Cl
                 qLimit = QBOGetLimit
                 If WSQL = "" Then WSQL = "SELECT * FROM JournalEntry "
 
-                If pCreateDateFrom <> "" Then
-                    If Not IsDate(Trim(pCreateDateFrom & " " & pCreateTimeFrom)) Then
+                If pCreateDateFrom <> "" OrElse pCreateTimeFrom <> "" Then
+                    If pCreateDateFrom = "" OrElse Not IsDate(Trim(pCreateDateFrom & " " & pCreateTimeFrom)) Then
                         pOutReason = "Date From is not a proper date " & pCreateDateFrom
                         GoTo nextx
                     End If
                     WDATE = CDate(Trim(pCreateDateFrom & " " & pCreateTimeFrom))
                     WSQL &= WSQLAPP & " MetaData.CreateTime >='" &
-                                Replace(Format(WDATE, "yyyy-MM-dd"), " ", "T") & "' "
+                                Replace(Format(WDATE, If(pCreateTimeFrom = "", "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss")), " ", "T") & "' "
                     WSQLAPP = " AND "
                 End If
-                If pCreateDateTo <> "" Then
-                    If Not IsDate(Trim(pCreateDateTo & " " & pCreateTimeTo)) Then
+                If pCreateDateTo <> "" OrElse pCreateTimeTo <> "" Then
+                    If pCreateDateTo = "" OrElse Not IsDate(Trim(pCreateDateTo & " " & pCreateTimeTo)) Then
                         pOutReason = "Date To is not a proper date " & pCreateDateTo
                         GoTo nextx
                     End If
                     WDATE = CDate(Trim(pCreateDateTo & " " & pCreateTimeTo))
                     WSQL &= WSQLAPP & " MetaData.CreateTime <='" &
-                                                    Replace(Format(WDATE, "yyyy-MM-dd"), " ", "T") & "' "
+                                                    Replace(Format(WDATE, If(pCreateTimeTo = "", "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss")), " ", "T") & "' "
                     WSQLAPP = " AND "
                 End If
 
@@ -100,24 +102,24 @@ Partial Public Class QBAPIV3Cl
                 qLimit = QBOGetLimit
                 If WSQL = "" Then WSQL = "SELECT * FROM JournalEntry "
 
-                If pModDateFrom <> "" Then
-                    If Not IsDate(pModDateFrom) Then
+                If pModDateFrom <> "" OrElse pModTimeFrom <> "" Then
+                    If pModDateFrom = "" OrElse Not IsDate(Trim(pModDateFrom & " " & pModTimeFrom)) Then
                         pOutReason = "Date From is not a proper date " & pModDateFrom
                         GoTo nextx
                     End If
-                    WDATE = pModDateFrom
+                    WDATE = CDate(Trim(pModDateFrom & " " & pModTimeFrom))
                     WSQL &= WSQLAPP & " MetaData.LastUpdatedTime >='" &
-                                Replace(Format(WDATE, "yyyy-MM-dd"), " ", "T") & "' "
+                                Replace(Format(WDATE, If(pModTimeFrom = "", "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss")), " ", "T") & "' "
                     WSQLAPP = " AND "
                 End If
-                If pModDateTo <> "" Then
-                    If Not IsDate(pModDateTo) Then
+                If pModDateTo <> "" OrElse pModTimeTo <> "" Then
+                    If pModDateTo = "" OrElse Not IsDate(Trim(pModDateTo & " " & pModTimeTo)) Then
                         pOutReason = "Date To is not a proper date " & pModDateTo
                         GoTo nextx
                     End If
-                    WDATE = CDate(pModDateTo)
+                    WDATE = CDate(Trim(pModDateTo & " " & pModTimeTo))
                     WSQL &= WSQLAPP & " MetaData.LastUpdatedTime <='" &
-                                                    Replace(Format(WDATE, "yyyy-MM-dd"), " ", "T") & "' "
+                                                    Replace(Format(WDATE, If(pModTimeTo = "", "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss")), " ", "T") & "' "
                     WSQLAPP = " AND "
                 End If
 
@@ -159,7 +161,7 @@ Partial Public Class QBAPIV3Cl
             I2 = Val(qLimit)
             Dim i As Integer = 0
             Do
-                WSQLORG = WSQL.Replace("%start%", Format(i * I2, "0"))
+                WSQLORG = WSQL.Replace("%start%", Format(i * I2 + 1, "0"))
                 CommonStubNew.fnDebug("AB API Journal Entry Query Sub SQL=" & WSQLORG, 5, False, True, True, False, False)
                 userResponse = QueryService.ExecuteIdsQuery(WSQLORG) ' get all of these items
                 If userResponse Is Nothing Then
