@@ -41,8 +41,8 @@ Partial Public Class QBAPIV3Cl
                                        Optional ByVal pApplyTaxAfterDiscount As Boolean = False,
                                        Optional ByVal pTemplate As String = "",
                                        Optional ByVal pTemplateListId As String = "",
-                                       Optional ByVal pOutId As String = "",
-                                       Optional ByVal pOutSyncToken As String = "",
+                                       Optional ByRef pOutId As String = "",
+                                       Optional ByRef pOutSyncToken As String = "",
                                        Optional ByVal pGlobalTaxCalculation As GlobalTaxCalculationEnum =
                                                       GlobalTaxCalculationEnum.NotApplicable,
                                        Optional ByVal pAllowDupDocNum As Boolean = False,
@@ -92,6 +92,7 @@ Partial Public Class QBAPIV3Cl
                                     pOutReason) Then Return False
         End If
         tmpSvcContext = theContext
+        If tmpDS Is Nothing Then tmpDS = New DataService(theContext)
 
         Dim TaxCodeQRY As QueryService(Of TaxCode) = New QueryService(Of TaxCode)(theContext)
         Dim theTaxCode As Intuit.Ipp.Data.TaxCode = Nothing
@@ -100,13 +101,15 @@ Partial Public Class QBAPIV3Cl
         'build Context params
         Dim ctx As String = Nothing
 
+        theContext.Include = Nothing
         If pAllowDupDocNum = True OrElse pIncludeQueryParam IsNot Nothing Then
             If pIncludeQueryParam Is Nothing Then
                 pIncludeQueryParam = New List(Of String)
                 pIncludeQueryParam.Add("allowduplicatedocnum")
                 theContext.Include = pIncludeQueryParam
             Else
-                theContext.Include = pIncludeQueryParam
+                theContext.Include = New List(Of String)(pIncludeQueryParam)
+                If pAllowDupDocNum AndAlso Not theContext.Include.Contains("allowduplicatedocnum") Then theContext.Include.Add("allowduplicatedocnum")
             End If
         End If
 
@@ -124,6 +127,10 @@ Partial Public Class QBAPIV3Cl
         If String.IsNullOrEmpty(tmpCustId) Then    'do the customer
             Dim tmpCusts As List(Of Intuit.Ipp.Data.Customer)
             tmpCusts = QBAPICustomerQuerySub(pName, Nothing, Nothing, "", "", "")
+            If tmpCusts Is Nothing OrElse tmpCusts.Count = 0 Then
+                pOutReason = "Invoice Customer not found " & pName
+                Return bRet
+            End If
             tmpCust = tmpCusts(0)
             tmpCustId = tmpCust.Id
         End If
@@ -190,7 +197,7 @@ Partial Public Class QBAPIV3Cl
         pOutInvoice.BillEmail = New EmailAddress
         If pEmailAddr = "" Then 'did not get one in the call
             If pUseEmailByDefault Then 'use the one on file with this customer
-                pEmailAddr = GetEmailFromCustomerId(pCustId, pOutReason)
+                pEmailAddr = GetEmailFromCustomerId(tmpCustId, pOutReason)
             End If
         End If
         If pEmailAddr <> "" Then
@@ -267,9 +274,14 @@ Partial Public Class QBAPIV3Cl
                 Try
                     Dim tdept As Intuit.Ipp.Data.Department
                     tdept = DeptQry.ExecuteIdsQuery(ctx).FirstOrDefault
+                    If tdept Is Nothing Then
+                        pOutReason = " Dept/loc not found " & pDepartment
+                        Return bRet
+                    End If
                     DeptId = tdept.Id
                 Catch ex As Exception
                     pOutReason = " Dept/loc query failed " & ex.Message
+                    Return bRet
                 End Try
 
             End If
@@ -292,9 +304,14 @@ Partial Public Class QBAPIV3Cl
                 Try
                     Dim tterm As Intuit.Ipp.Data.Term
                     tterm = TermQry.ExecuteIdsQuery(ctx).FirstOrDefault
+                    If tterm Is Nothing Then
+                        pOutReason = " Invoice Terms not found " & pTerms
+                        Return bRet
+                    End If
                     TermId = tterm.Id
                 Catch ex As Exception
                     pOutReason = " Invoice Terms query failed " & ex.Message
+                    Return bRet
                 End Try
 
             End If
@@ -347,6 +364,10 @@ Partial Public Class QBAPIV3Cl
             ctx = "Select * From Item StartPosition 1 MaxResults 1"
             ctx = "Select * From Item Where Name='Test'  MaxResults 1"
             tItem = tmpQuery.ExecuteIdsQuery(ctx).FirstOrDefault()
+            If tItem Is Nothing Then
+                pOutReason = "Test item not found "
+                GoTo getout
+            End If
 
             x = 3
 
@@ -385,8 +406,9 @@ Partial Public Class QBAPIV3Cl
                 bRet = If(returnedInv Is Nothing, False, True)
                 If bRet Then
                     pOutReason = "Invoice created OK "
-                    pOutId = pOutInvoice.Id
-                    pOutSyncToken = pOutInvoice.SyncToken
+                    pOutInvoice = returnedInv
+                    pOutId = returnedInv.Id
+                    pOutSyncToken = returnedInv.SyncToken
                 Else
                     pOutReason = "Invoice could not be created "
                 End If
@@ -471,7 +493,6 @@ getout:
                 Else
                     pOutReason = "invoice could not be updated "
                 End If
-                bRet = True
             Catch ie As Exception
                 Dim strOut As String = ""
                 Dim tmpex As Intuit.Ipp.Exception.IdsException = TryCast(ie.InnerException, Intuit.Ipp.Exception.IdsException)
