@@ -194,6 +194,17 @@ Partial Public Class QBAPIV3Cl
         If String.IsNullOrEmpty(pClass) = False Then
             pOutEstimate.ClassRef = New ReferenceType
             pOutEstimate.ClassRef.name = pClass
+            lReq = "SELECT * FROM Class" & _
+                    " WHERE Name = '" & pClass.Replace("\", "\\").Replace("'", "\'") & "'" & _
+                   " MaxResults 1"
+            Dim lQueryServiceClass As QueryService(Of Intuit.Ipp.Data.[Class])
+            lQueryServiceClass = New QueryService(Of Intuit.Ipp.Data.[Class])(lServiceContext)
+            Try
+                pOutEstimate.ClassRef.Value = lQueryServiceClass.ExecuteIdsQuery(lReq).FirstOrDefault.Id
+            Catch ex As Exception
+                pOutReason = " Class query failed " & ex.Message
+                GoTo EarlyExit
+            End Try
         End If
 
         If String.IsNullOrEmpty(pShipMethod) = False Then
@@ -245,6 +256,7 @@ Partial Public Class QBAPIV3Cl
                     lDepartment1ID = lDepartment1.Id
                 Catch ex As Exception
                     pOutReason = " Dept/loc query failed " & ex.Message
+                    GoTo EarlyExit
                 End Try
             End If
             If String.IsNullOrEmpty(lDepartment1ID) = False Then
@@ -273,6 +285,7 @@ Partial Public Class QBAPIV3Cl
                     lTerms1ID = lTerms1.Id
                 Catch ex As Exception
                     pOutReason = " pOutEstimate Terms query failed " & ex.Message
+                    GoTo EarlyExit
                 End Try
             End If
 
