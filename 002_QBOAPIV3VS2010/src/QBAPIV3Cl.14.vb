@@ -121,6 +121,10 @@ Partial Public Class QBAPIV3Cl
 
         If String.IsNullOrEmpty(custId) Then
             Dim custList As List(Of Customer) = QBAPICustomerQuerySub(pName, Nothing, Nothing, "", "", "")
+            If custList Is Nothing OrElse custList.Count = 0 Then
+                pOutReason = "creditMemo Customer not found " & pName
+                Return goodProcess
+            End If
             cust = custList(0)
             custId = cust.Id
         End If
@@ -131,8 +135,8 @@ Partial Public Class QBAPIV3Cl
 
         'Create creditMemo headers
         creditMemo.CustomerRef = New ReferenceType
-        creditMemo.CustomerRef.name = "Jake Testor"
-        creditMemo.CustomerRef.Value = pCustId
+        creditMemo.CustomerRef.name = pName
+        creditMemo.CustomerRef.Value = custId
 
         If pDocNum IsNot Nothing Then
             creditMemo.DocNumber = pDocNum
@@ -253,6 +257,7 @@ Partial Public Class QBAPIV3Cl
                     useDepartmentId = pDepartment1.Id
                 Catch ex As Exception
                     pOutReason = " Dept/loc query failed " & ex.Message
+                    Return goodProcess
                 End Try
 
             End If
@@ -280,6 +285,7 @@ Partial Public Class QBAPIV3Cl
                     useTermsId = pTerm1.Id
                 Catch ex As Exception
                     pOutReason = " creditMemo Terms query failed " & ex.Message
+                    Return goodProcess
                 End Try
 
             End If
@@ -301,6 +307,10 @@ Partial Public Class QBAPIV3Cl
         sql = "Select * From Item Where Name='Test' " & " MaxResults 1"
 
         pItem = itemQueryService.ExecuteIdsQuery(sql).FirstOrDefault
+        If pItem Is Nothing Then
+            pOutReason = "creditMemo line test item not found "
+            Return goodProcess
+        End If
 
         errCount = 3
 
@@ -337,6 +347,9 @@ Partial Public Class QBAPIV3Cl
         creditMemo.Line = lines.ToArray()
 
         Try
+            If theDataSvc Is Nothing Then
+                theDataSvc = New DataService(theServiceContext)
+            End If
             Dim InvRet As CreditMemo = theDataSvc.Add(Of CreditMemo)(creditMemo)
 
 
@@ -350,7 +363,7 @@ Partial Public Class QBAPIV3Cl
         Catch ex As Exception
             Dim msg As String
             msg = ""
-            Dim exidn As IdsException = CType(ex.InnerException, IdsException)
+            Dim exidn As IdsException = TryCast(ex.InnerException, IdsException)
             If exidn IsNot Nothing AndAlso exidn.InnerExceptions IsNot Nothing AndAlso exidn.InnerExceptions.Count > 0 Then
                 msg = vbCrLf & exidn.Message & vbCrLf & exidn.InnerExceptions(0).Detail
             End If
@@ -421,7 +434,6 @@ Partial Public Class QBAPIV3Cl
                 Else
                     pOutReason = "creditMemo could not be updated "
                 End If
-                QBAPICreditMemoModSub = True
 
             Catch ex As Exception
                 pOutReason = " Failed to updated creditMemo "
