@@ -80,6 +80,10 @@ Partial Public Class QBAPIV3Cl
             pOutReason = "invalid JE amt=" & pAmt
             Return (TestPassed)
         End If
+        If LineAmt = 0 AndAlso Not pAllowZero Then
+            pOutReason = "zero JE amt not allowed"
+            Return (TestPassed)
+        End If
         If (LineAmt > 0) Then
             JEDetail.PostingType = PostingTypeEnum.Credit
         Else
@@ -125,6 +129,7 @@ Partial Public Class QBAPIV3Cl
                     pClassId = ClassLst(0).Id
                 Else
                     pOutReason = "Class Not found in QuickBooks " & pClass
+                    GoTo ExitFunction
                 End If
             End If ' if pClass = ""
             If Not String.IsNullOrEmpty(pClassId) Then
@@ -160,6 +165,7 @@ Partial Public Class QBAPIV3Cl
                     DeptNdx = GetCustomerNdx(pName, True, False, "", True, pNameId, "", Tmpus, pOutReason)
                     If DeptNdx < 0 Then
                         pOutReason = "Customer Not found " & pName & " " & pOutReason
+                        GoTo ExitFunction
                     End If
                 End If
                 JEDetail.Entity.Type = Intuit.Ipp.Data.EntityTypeEnum.Customer
@@ -170,6 +176,7 @@ Partial Public Class QBAPIV3Cl
                     DeptNdx = GetVendorNdx(pName, False, True, pNameId, "", Tmpus, "", pOutReason)
                     If DeptNdx < 0 Then
                         pOutReason = "Vendor Not found " & pName & " " & pOutReason
+                        GoTo ExitFunction
                     End If
                 End If
                 JEDetail.Entity.Type = EntityTypeEnum.Vendor
@@ -179,6 +186,7 @@ Partial Public Class QBAPIV3Cl
                     DeptNdx = GetEmployeeNdx(pName, False, True, Nothing, pNameId, "", pOutReason)
                     If DeptNdx < 0 Then
                         pOutReason = "Employee Not found " & pName
+                        GoTo ExitFunction
                     End If
                 End If
                 JEDetail.Entity.Type = EntityTypeEnum.Employee
