@@ -166,7 +166,7 @@ Partial Public Class QBAPIV3Cl
                 sld.ItemElementName = Intuit.Ipp.Data.ItemChoiceType.UnitPrice
             End If
         End If
-        If pQty = "" Then pQty = "1" : qty = 1
+        If pQty = "" Then qty = 1
         If String.IsNullOrEmpty(pAmt) Then
             If (pQty = "") And (pUnitPrice = "") Then
                 pOutReason = "No Amount, Price or Qty "
@@ -181,6 +181,7 @@ Partial Public Class QBAPIV3Cl
         Else
             lineNum = 2
             pOutReason = "Invalid Amt " & pAmt
+            GoTo alldone
         End If
         WhereAt = "Invoice Do Taxes"
         If pTaxableStr <> "" Then
@@ -354,9 +355,15 @@ hell:
                     SQL2 = "Select * From Item WHERE Name = '" & Replace(pItemName, "'", "\'") & "' MaxResults 1"
                     pOutReason = "Adding Invoice Line for item=" & pItemName & " SQL=" & SQL2
                     theItem = itmQuery.ExecuteIdsQuery(SQL2, QueryOperationType.query).FirstOrDefault()
+                    If theItem Is Nothing Then
+                        pOutReason = "Item Not found " & pItemName
+                        Return False
+                    End If
                     lineNum = 3
                     theLineDetail.ItemRef = New Intuit.Ipp.Data.ReferenceType() With {.name = theItem.Name, .Value = theItem.Id}
                 End If
+            ElseIf String.IsNullOrEmpty(pItemId) Then
+                theLineDetail.ItemRef = New Intuit.Ipp.Data.ReferenceType() With {.name = theItem.Name, .Value = theItem.Id}
             End If
             If Not String.IsNullOrEmpty(pItemId) Then
                 theLineDetail.ItemRef = New Intuit.Ipp.Data.ReferenceType With {.name = pItemName, .Value = pItemId}
@@ -382,7 +389,7 @@ hell:
                     theLineDetail.ItemElementName = Intuit.Ipp.Data.ItemChoiceType.UnitPrice
                 End If
             End If
-            If pQty = "" Then pQty = "1"
+            If pQty = "" Then qty = 1
 
             If String.IsNullOrEmpty(pAmt) Then
                 If (pQty = "") And (pUnitPrice = "") Then
@@ -398,6 +405,7 @@ hell:
             Else
                 lineNum = 2
                 pOutReason = "Invalid Amt " & pAmt
+                Return False
             End If
             pOutReason = "Invoice Do Taxes"
             If Not String.IsNullOrEmpty(pTaxCode) Then
@@ -427,6 +435,7 @@ hell:
                         lclass = lobj.Id
                     Catch ex As Exception
                         pOutReason = " class query failed " & pClass & " " & ex.Message
+                        Return False
                     End Try
                 End If
                 If Not String.IsNullOrEmpty(lclass) Then
