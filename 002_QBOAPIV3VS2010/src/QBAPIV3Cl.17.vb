@@ -110,7 +110,7 @@ errhandler:
         UnitPriceDec = 0
         pOutReason = "Adding Item Based Exp for item=" & pItemName
 
-        If aIsNotNil(pItemName) = True OrElse aIsNotNil(pItemId) = True Then
+        If aIsNotNil(pItemName) = True Then
             Dim ItemObj As Item = Nothing
             Dim ItemID As String = pItemId
             Dim ItemName As String = pItemName
@@ -171,7 +171,7 @@ errhandler:
             pQty = "1"
         End If
         If String.IsNullOrEmpty(pAmt) = True Then
-            If String.IsNullOrEmpty(pQty) = True AndAlso String.IsNullOrEmpty(pUnitPrice) = True Then
+            If String.IsNullOrEmpty(pUnitPrice) = True Then
                 pOutReason = "No Amount, Price or Qty "
                 GoTo DoExit
             End If
@@ -215,6 +215,7 @@ errhandler:
                 CallNdx = GetCustomerNdx(pCust, True, False, "", True, pOutInCustId, "", Nothing, pOutReason)
                 If CallNdx < 0 Then
                     pOutReason = "Customer not found in QuickBooks " & pCust
+                    GoTo DoExit
                 End If
             End If
             ItemLineDetail.CustomerRef = New ReferenceType With {.Value = pOutInCustId}
