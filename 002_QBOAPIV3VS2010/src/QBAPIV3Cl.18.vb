@@ -100,6 +100,10 @@ Partial Public Class QBAPIV3Cl
 
                 pxAcctLineDetail.ItemRef = New Intuit.Ipp.Data.ReferenceType() With {.name = pItemName, .Value = pItemId}
 
+            Else
+
+                pxAcctLineDetail.ItemRef = New Intuit.Ipp.Data.ReferenceType() With {.name = myItemObj.Name, .Value = myItemObj.Id}
+
             End If
 
             WhereAt = "Doing Invoice line add item=" & pItemName & " Have item "
@@ -118,7 +122,7 @@ Partial Public Class QBAPIV3Cl
 
 
             If (String.IsNullOrEmpty(pAmt)) Then
-                If (String.IsNullOrEmpty(pQty) AndAlso String.IsNullOrEmpty(pUnitPrice)) Then
+                If (String.IsNullOrEmpty(pUnitPrice)) Then
                     pOutReason = "No Amount, Price or Qty "
                     Return False
                 Else
@@ -136,6 +140,7 @@ Partial Public Class QBAPIV3Cl
                 Else
                     WhereAmI = 2
                     pOutReason = CStr("Invalid Amt ") & pAmt
+                    Return False
                 End If
 
             End If
@@ -223,7 +228,7 @@ Partial Public Class QBAPIV3Cl
         pVendor.sparse = pSparse
         pVendor.sparseSpecified = pSparse
         Try
-            pOutVendor = TheDataService.Add(Of Intuit.Ipp.Data.Vendor)(pVendor)
+            pOutVendor = TheDataService.Update(Of Intuit.Ipp.Data.Vendor)(pVendor)
             DidOK = Not (pOutVendor Is Nothing)
 
 
@@ -333,12 +338,13 @@ Partial Public Class QBAPIV3Cl
         myAcct.SyncToken = pSyncToken
 
         If Not (QBAPIVendorAddModCommonSub(myAcct, pName, pLName, pFName, pMName, pTitle, pSuffix, "", _
-        False, pPrintOnName, Nothing, Nothing, Nothing, pPhone, pPhoneAlt, _
+        False, pPrintOnName, pCompany, pParent, pParentId, pPhone, pPhoneAlt, _
         Nothing, pPhoneMobile, pFax, pBAddrAR, pEmail, pWeb, pActive, pContact, pContactAlt, _
-        Nothing, Nothing, "", pNotes, False, _
+        TaxCode, Nothing, "", pNotes, False, _
         Nothing, Nothing, _
         pTerms, pTermsId, Nothing, pTaxNumber, pAccntNo, p1099Str, "", "", False, pOutReason)) Then
-            pOutReason = " Add/Mod failed"
+            pOutReason = " Add/Mod failed " & pOutReason
+            Return False
         End If
 
         Try
@@ -468,7 +474,7 @@ Partial Public Class QBAPIV3Cl
         Nothing, pPhoneMobile, pFax, pBAddrAR, pEmail, pWeb, pActive, pContact, pContactAlt, _
         pTaxCode, Nothing, "", pNotes, pIsJob, pPaymentMethod, pPaymentMethodId, _
         pTerms, pTermsId, pDeliveryMethod, pTaxNumber, pAccntNo, p1099Str, "", pBillRateStr, False, pOutReason)) Then
-            pOutReason = " add/mod vendor failed"
+            pOutReason = " add/mod vendor failed " & pOutReason
             GoTo L0
         Else
             If aIsNotNil(pOpenBalStr) Then
