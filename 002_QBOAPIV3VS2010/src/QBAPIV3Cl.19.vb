@@ -114,6 +114,8 @@ ErrorHandler:
             tR = Trim(sAR(sAR.Length - 1))
         End If
 
+        If aIsNotNil(pDisplayName) Then tR = pDisplayName
+
         QBSetVal(pCustomer.DisplayName, tR, False, False, False, True, False, "")
 
         If aIsNotNil(pIsTaxableStr) Then
@@ -141,6 +143,7 @@ ErrorHandler:
             End If
 
             QBSetValRV(pCustomer.ParentRef, pParentId)
+            pOutParentId = pParentId
 
             pCustomer.Job = True
             pCustomer.JobSpecified = True
@@ -211,6 +214,11 @@ ErrorHandler:
                 pCustomer.PaymentMethodRef = New Intuit.Ipp.Data.ReferenceType With {.Value = pPaymeId}
                 pPaymentMethodOK = True
             End If
+
+            If Not pPaymentMethodOK Then
+                pOutReason = "Payment method not found " & pPaymentMethod
+                GoTo LabelEndWith
+            End If
         End If
 
         If Not String.IsNullOrEmpty(pActive) Then
@@ -235,8 +243,8 @@ ErrorHandler:
                 pDeliveryMethod = DeliverMethodNoneCon
             Else
                 If tR.Contains("PRINT") Then pDeliveryMethod = DeliverMethodPrintCon Else If tR.Contains("SEND") Then pDeliveryMethod = DeliverMethodEmailCon
-                QBSetVal(pCustomer.PreferredDeliveryMethod, pDeliveryMethod, False, False, False, True, False, "")
             End If
+            QBSetVal(pCustomer.PreferredDeliveryMethod, pDeliveryMethod, False, False, False, True, False, "")
         End If
 
 
@@ -310,6 +318,7 @@ ErrorHandler:
         End If
 
         If WhereAt IsNot Nothing AndAlso WhereAt.EndsWith("RESUME") Then
+            WhereAt = WhereAt & " Retried"
             Resume
         Else
             Resume LabelEndWith
