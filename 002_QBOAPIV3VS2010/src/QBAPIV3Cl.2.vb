@@ -22,6 +22,9 @@ Partial Public Class QBAPIV3Cl
             If QBAPIHouseKeeper(Realm, ConsumerKey, ConsumerSecret, Token, TokenSecret, theServiceContext, CommonServiceTest, False, Nothing, pOutReason) = False Then
                 Return False
             End If
+        Else
+            theServiceContext = theContext
+            CommonServiceTest = New DataService(theServiceContext)
         End If
 
         Dim theNewCreditMemo As CreditMemo = New CreditMemo()
@@ -300,9 +303,11 @@ L0:
                         End If
                     End If
 
-                    returnID = New Intuit.Ipp.Data.ReferenceType
-                    returnID.Value = pOutInDiscountAccntId
-                    theDiscountLineDetail.DiscountAccountRef = returnID
+                    If pOutInDiscountAccntId <> "" Then
+                        returnID = New Intuit.Ipp.Data.ReferenceType
+                        returnID.Value = pOutInDiscountAccntId
+                        theDiscountLineDetail.DiscountAccountRef = returnID
+                    End If
 
                 End If
 
@@ -338,8 +343,10 @@ L0:
             Dim bugStr As String = "AB API Discount Line Add Sub Err=" & ex.Message
             Dim idsEx As IdsException = TryCast(ex.InnerException, IdsException)
             If idsEx IsNot Nothing AndAlso idsEx.InnerExceptions IsNot Nothing AndAlso idsEx.InnerExceptions.Count > 0 Then
-                bugStr = vbCrLf & idsEx.Message & vbCrLf & idsEx.InnerExceptions(0).Detail
+                bugStr += vbCrLf & idsEx.Message & vbCrLf & idsEx.InnerExceptions(0).Detail
             End If
+            pOutReason = bugStr
+            fnDebug(bugStr, 5, False, True, True, False, False)
 
             Return theNewSalesLine
         End Try
