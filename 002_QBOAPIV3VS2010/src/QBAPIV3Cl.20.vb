@@ -35,7 +35,7 @@ Partial Public Class QBAPIV3Cl
         Dim Id As String = pId
         Dim sqlStmt As String = Nothing
         Dim ListQ As List(Of Intuit.Ipp.Data.PaymentMethod) = New List(Of Intuit.Ipp.Data.PaymentMethod)
-        Dim myQBV3QueryService = New QueryService(Of PaymentMethod)(theContext)
+        Dim myQBV3QueryService = New QueryService(Of PaymentMethod)(If(pContext, theContext))
         Dim myRetCntI As Object = Nothing
         Dim myRetCnt As Object = Nothing
         Dim myCnt As String = Nothing
@@ -314,7 +314,7 @@ QueryErr:
             ThisParName = Trim(tName)
         End If
         If Len(pName) > 0 Then
-            tName = Trim(pName)
+            tName = Replace(Replace(Trim(pName), " :", ":"), ": ", ":")
         End If
 
         'This is the full name
@@ -360,13 +360,13 @@ QueryErr:
 
                             Dim pOpenBalDate2 As System.DateTime = #12:00:00 AM#
                             OutRet = ""
-                            If Not QBAPICustomerAddSub(sParentCustomerName, "", pOutCustomer, pLName, pFName, pMName, pTitle, pSuffix, pCompany, "", PrevParent, Nothing, Nothing, Nothing, Nothing, pBAddrAR, pSAddrAR, Nothing, pWeb, pActive, pContact, pContactAlt, pTaxCode, pTaxCodeId, pIsTaxableStr, pNotes, False, False, pPaymentMethod, Nothing, pTerms, pTermsId, pDeliveryMethod, pResaleNum, Nothing, "", OutRet, "", "", pOpenBalDate2, pOutID, "", True, False, False, pOutReason) Then
+                            If Not QBAPICustomerAddSub(sParentCustomerName, "", pOutCustomer, pLName, pFName, pMName, pTitle, pSuffix, pCompany, "", PrevParent, Nothing, Nothing, Nothing, Nothing, pBAddrAR, pSAddrAR, Nothing, pWeb, pActive, pContact, pContactAlt, pTaxCode, pTaxCodeId, pIsTaxableStr, pNotes, False, False, pPaymentMethod, Nothing, pTerms, pTermsId, pDeliveryMethod, pResaleNum, Nothing, "", OutRet, "", "", pOpenBalDate2, PrevParent, "", True, False, False, pOutReason) Then
                                 If RetB <> 6 And RetB <> 2 Then
                                     'Problem adding Parent
                                     GoTo AddSubExit
                                 End If
                             End If
-                            tName = Trim(mySarr(MyCustNdx - 1))  '' 0 based 
+                            tName = Trim(mySarr(currentLevel))  '' 0 based 
                         End If
                     End If
                 ElseIf currentLevel = 0 Then
