@@ -30,7 +30,9 @@ Partial Public Class QBAPIV3Cl
         Dummy = Array.IndexOf(ClassFNAR, tName) 'This is the Full name
         If Dummy > -1 Then
             pOutReason = "Already in Array " & tName & " "
-            ClassSyncTokenAR(ClassNdx) = pClass.SyncToken 'For Updates
+            ClassSyncTokenAR(Dummy) = pClass.SyncToken 'For Updates
+            WasAdded = True
+            GoTo L0
         Else
             If ClassNdx < 0 Then
             End If
@@ -41,7 +43,7 @@ Partial Public Class QBAPIV3Cl
         End If
 
         If Not (ClassCollection.Contains(ClassFNAR(ClassNdx))) Then
-            ClassCollection.Add(ClassCollection, ClassFNAR(ClassNdx))
+            ClassCollection.Add(pClass, ClassFNAR(ClassNdx))
         Else
             pOutReason = pOutReason & "Class already in collection " & tName
         End If
@@ -93,7 +95,7 @@ L1:
         DepartmentSyncTokenAR(DepartmentNdx) = pDepartment.SyncToken
 
         If Not DepartmentCollection.Contains(DepartmentFNAR(DepartmentNdx)) Then
-            DepartmentCollection.Add(DepartmentCollection, DepartmentFNAR(DepartmentNdx))
+            DepartmentCollection.Add(pDepartment, DepartmentFNAR(DepartmentNdx))
         Else
             pOutReason = "Department already in collection " & DepartmentFNAR(DepartmentNdx)
         End If
@@ -123,7 +125,7 @@ L1:
 
 
     End Function
-    Public Shared Function QBAPIClassAddSub(pName As String, Optional ByVal pParent As String = "", Optional ByRef pOutID As String = "", Optional ByVal pOutSyncToken As String = "", Optional ByRef pOutRetObj As [Class] = Nothing, Optional ByRef pOutReason As String = "") As Boolean
+    Public Shared Function QBAPIClassAddSub(pName As String, Optional ByVal pParent As String = "", Optional ByRef pOutID As String = "", Optional ByRef pOutSyncToken As String = "", Optional ByRef pOutRetObj As [Class] = Nothing, Optional ByRef pOutReason As String = "") As Boolean
         '
         'This is the Class.add version of the program This program adds a Class to QuickBooks Online
         '
@@ -143,6 +145,7 @@ L1:
         Dim tParentName As String
         Static Level As Integer
 
+        On Error GoTo ErrorHandler
         pOutReason = ""
         pOutID = ""
         pOutSyncToken = ""
@@ -216,13 +219,13 @@ ErrorHandler:
             If L = 0 Then Resume
             Return tReturnBOOL
         End If
-        Msg = "An internal error has prevented this Class add from working " & Msg
+        pOutReason = "An internal error has prevented this Class add from working " & Msg
 
         Level = 0
         Resume L2
 
     End Function
-    Public Shared Function QBAPIClassQuerySub(ByVal pName As String, Optional ByVal pId As String = Nothing, Optional ByVal pOutSyncToken As String = Nothing, Optional pActive As String = "", Optional ByRef pCol As Microsoft.VisualBasic.Collection = Nothing, Optional ByRef pOutRetObj As [Class] = Nothing, Optional ByRef pOutID As String = Nothing, Optional ByRef pOutReason As String = "") As List(Of [Class])
+    Public Shared Function QBAPIClassQuerySub(ByVal pName As String, Optional ByVal pId As String = Nothing, Optional ByRef pOutSyncToken As String = Nothing, Optional pActive As String = "", Optional ByRef pCol As Microsoft.VisualBasic.Collection = Nothing, Optional ByRef pOutRetObj As [Class] = Nothing, Optional ByRef pOutID As String = Nothing, Optional ByRef pOutReason As String = "") As List(Of [Class])
         'This does a query by QBO assigned Id or the Name the extra fields are OutID this is the same as tID not sure which I used, and pOutToken  Which is not used I am not sure what it is
         'You use the Searched values in tname and tID Obviously not both - Name will do a system query lookup the ID and then do the add. They want the ID for the Add - pName does not work - so when I do the query here to see if it is there I can deal with the name right here.
         Dim tID As String = pId
@@ -400,7 +403,7 @@ ErrorHandler:
     End Function
 #Region " AB API Departments"
 
-    Public Shared Function QBAPIDepartmentAddSub(ByVal pName As String, Optional ByVal pParent As String = "", Optional ByRef pOutID As String = "", Optional ByVal pOutSyncToken As String = "", Optional ByRef pOutRetObj As Department = Nothing, Optional ByRef pOutReason As String = "") As Boolean
+    Public Shared Function QBAPIDepartmentAddSub(ByVal pName As String, Optional ByVal pParent As String = "", Optional ByRef pOutID As String = "", Optional ByRef pOutSyncToken As String = "", Optional ByRef pOutRetObj As Department = Nothing, Optional ByRef pOutReason As String = "") As Boolean
         '
         'This is the Department.add version of the program This program adds a Department to QuickBooks Online
         '
@@ -420,6 +423,7 @@ ErrorHandler:
         Dim tParentName As String
         Static Level As Integer
 
+        On Error GoTo ErrorHandler
         pOutReason = ""
         pOutID = ""
         pOutSyncToken = ""
