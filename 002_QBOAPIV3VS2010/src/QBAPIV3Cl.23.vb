@@ -95,12 +95,15 @@ Partial Public Class QBAPIV3Cl
 
                 pAccount = New Account With {.Id = pID, .SyncToken = pOutInSyncToken}
                 If pName = "" Then
-                    pName = pAccount.Name
+                    pName = AccountFNAR(pOutInNdx)
+                    tmpAcctNameAr = Split(pName, ":")
                 End If
             End If
         Else
             'acct passed, if name was passed check else just use acct obj name 
-            tmpAcctNameAr = Split(pAccount.FullyQualifiedName, ":")
+            If pName = "" Then
+                tmpAcctNameAr = Split(pAccount.FullyQualifiedName, ":")
+            End If
         End If
 
         If pAccountType > -1 Then
@@ -126,13 +129,19 @@ Partial Public Class QBAPIV3Cl
 
         Try   'use account update dataservice
             pOutAccount = TheDataService.Update(Of Account)(pAccount)
-            OutFND = Not (pAccount Is Nothing)
+            OutFND = Not (pOutAccount Is Nothing)
             If OutFND Then
                 pOutID = pOutAccount.Id
                 pOutInSyncToken = pOutAccount.SyncToken
+                If pOutInNdx < 0 Then
+                    pOutInNdx = Array.IndexOf(AccountIDAR, pOutID)
+                End If
+            End If
+            If OutFND AndAlso pOutInNdx > -1 Then
                 AccountSyncTokenAR(pOutInNdx) = pOutInSyncToken
                 'pOutInNdx changes in get call above if more then 1 of same name like "Visa"
                 AccountNameAR(pOutInNdx) = pOutAccount.Name
+                tmpFullName = AccountFNAR(pOutInNdx)
                 AccountFNAR(pOutInNdx) = pOutAccount.FullyQualifiedName
                 AccountDescAR(pOutInNdx) = pOutAccount.Description
                 AccountNumAR(pOutInNdx) = pOutAccount.AcctNum
@@ -140,22 +149,22 @@ Partial Public Class QBAPIV3Cl
                 If AccountTypeAR(pOutInNdx) <> pOutAccount.AccountType Then   'changes type get counted
                     'remove the balance and type array element for moved acct
                     If AccountTypeAR(pOutInNdx) = AccountTypeEnum.Bank Then
-                        ndx = Array.IndexOf(AccountBanksAR, pOutInSyncToken)
+                        ndx = Array.IndexOf(AccountBanksAR, tmpFullName)
                         If ndx > -1 Then
                             AccountBanksAR(ndx) = ""
                         End If
                     ElseIf AccountTypeAR(pOutInNdx) = AccountTypeEnum.CreditCard Then
-                        ndx = Array.IndexOf(AccountCreditCardsAR, pOutInSyncToken)
+                        ndx = Array.IndexOf(AccountCreditCardsAR, tmpFullName)
                         If ndx > -1 Then
                             AccountCreditCardsAR(ndx) = ""
                         End If
                     ElseIf AccountTypeAR(pOutInNdx) = AccountTypeEnum.AccountsPayable Then
-                        ndx = Array.IndexOf(AccountAPsAR, pOutInSyncToken)
+                        ndx = Array.IndexOf(AccountAPsAR, tmpFullName)
                         If ndx > -1 Then
                             AccountAPsAR(ndx) = ""
                         End If
                     ElseIf AccountTypeAR(pOutInNdx) = AccountTypeEnum.AccountsReceivable Then
-                        ndx = Array.IndexOf(AccountARsAR, pOutInSyncToken)
+                        ndx = Array.IndexOf(AccountARsAR, tmpFullName)
                         If ndx > -1 Then
                             AccountARsAR(ndx) = ""
                         End If
@@ -168,21 +177,25 @@ Partial Public Class QBAPIV3Cl
                             ReDim Preserve AccountBanksAR(AccountBanksNdx + 2)
                         End If
                         AccountBanksAR(AccountBanksNdx) = pOutAccount.FullyQualifiedName
+                        AccountBanksNdx += 1
                     ElseIf AccountTypeAR(pOutInNdx) = AccountTypeEnum.CreditCard Then
                         If AccountCreditCardsNdx >= AccountCreditCardsAR.Length - 1 Then
                             ReDim Preserve AccountCreditCardsAR(AccountCreditCardsNdx + 2)
                         End If
                         AccountCreditCardsAR(AccountCreditCardsNdx) = pOutAccount.FullyQualifiedName
+                        AccountCreditCardsNdx += 1
                     ElseIf AccountTypeAR(pOutInNdx) = AccountTypeEnum.AccountsPayable Then
                         If AccountAPsNdx >= AccountAPsAR.Length - 1 Then
                             ReDim Preserve AccountAPsAR(AccountAPsNdx + 2)
                         End If
                         AccountAPsAR(AccountAPsNdx) = pOutAccount.FullyQualifiedName
+                        AccountAPsNdx += 1
                     ElseIf AccountTypeAR(pOutInNdx) = AccountTypeEnum.AccountsReceivable Then
                         If AccountARsNdx >= AccountARsAR.Length - 1 Then
                             ReDim Preserve AccountARsAR(AccountARsNdx + 2)
                         End If
                         AccountARsAR(AccountARsNdx) = pOutAccount.FullyQualifiedName
+                        AccountARsNdx += 1
                     End If
 
                 End If
