@@ -194,7 +194,7 @@ Partial Public Class QBAPIV3Cl
                 sAR = Split(pFullName, ":")
 
                 pName = pFullName
-                tFn = "SELECT * FROM Account" + tSearchStatus + "FullyQualifiedName = '" + sAR(sAR.Length - 1).Replace("'", "\'") + "' "
+                tFn = "SELECT * FROM Account" + tSearchStatus + "FullyQualifiedName = '" + pFullName.Replace("'", "\'") + "' "
                 tSearchStatus = " AND "
             Else
                 tFn = "SELECT * FROM Account" + tSearchStatus + "FullyQualifiedName = '" + pFullName.Replace("'", "\'") + "' "
@@ -325,7 +325,7 @@ Partial Public Class QBAPIV3Cl
                         tIdx = tIdx
                     Else
                         iList.Add(tAcct)
-                        If Not AccountsListOf.Contains(tAcct) Then
+                        If Not AccountCollection.Contains(tAcct.FullyQualifiedName) Then
                             AccountsListOf.Add(tAcct)
                             AccountCollection.Add(tAcct, tAcct.FullyQualifiedName)
                         Else
@@ -429,8 +429,8 @@ EH:
         ElseIf pTypX = "NP" Or pTypX = "NonPosting".ToUpper Then
             Return Intuit.Ipp.Data.AccountTypeEnum.NonPosting
 
-        ElseIf pTypX = "OCASSET" Or pTypX = "OtherAsset".ToUpper Or pTypX = "OA" Then
-            Return Intuit.Ipp.Data.AccountTypeEnum.OtherAsset
+        ElseIf pTypX = "OCASSET" Or pTypX = "OtherCurrentAsset".ToUpper Then
+            Return Intuit.Ipp.Data.AccountTypeEnum.OtherCurrentAsset
 
         ElseIf pTypX = "OCLIAB" Or pTypX = "OtherCurrentLiability".ToUpper Or pTypX = "OCL" Then
             Return Intuit.Ipp.Data.AccountTypeEnum.OtherCurrentLiability
@@ -439,10 +439,10 @@ EH:
         ElseIf pTypX = "OE" Or pTypX = "EXEXP" Or pTypX = "OtherExpense".ToUpper Then
             Return Intuit.Ipp.Data.AccountTypeEnum.OtherExpense
 
-        ElseIf pTypX = "OI" Or pTypX = "EXINC" Or pTypX = "OtherCurrentIncome".ToUpper Or pTypX = "OCI" Then
+        ElseIf pTypX = "OI" Or pTypX = "EXINC" Or pTypX = "OtherCurrentIncome".ToUpper Or pTypX = "OCI" Or pTypX = "OtherIncome".ToUpper Then
             Return Intuit.Ipp.Data.AccountTypeEnum.OtherIncome
 
-        ElseIf pTypX = "OASSET" Or pTypX = "OA" Then
+        ElseIf pTypX = "OASSET" Or pTypX = "OtherAsset".ToUpper Or pTypX = "OA" Then
             Return Intuit.Ipp.Data.AccountTypeEnum.OtherAsset
         Else
             pOutReason = "AccntType not found - bank used " & pType
