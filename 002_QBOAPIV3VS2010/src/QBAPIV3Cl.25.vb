@@ -70,20 +70,21 @@ Partial Public Class QBAPIV3Cl
 
 
         If Not String.IsNullOrEmpty(pId) Then
-            SQLStmt = "SELECT * FROM Account WHERE Id = '" & QBQueryLiteral(pId)
+            SQLStmt = "SELECT * FROM Account WHERE Id = '" & QBQueryLiteral(pId) & "' "
             Limit = "1"
         ElseIf Not String.IsNullOrEmpty(pAccountNo) Then
-            SQLStmt = "SELECT * FROM Account WHERE AcctNum = '" & QBQueryLiteral(pId)
+            SQLStmt = "SELECT * FROM Account WHERE AcctNum = '" & QBQueryLiteral(pAccountNo) & "' "
             Limit = "1"
         ElseIf pFullName <> "" Then
             If pFullName.Contains(":") Then
-                sAR = Split(pName, ":")
+                sAR = Split(pFullName, ":")
                 pName = pFullName
                 SQLStmt = "SELECT * FROM Account WHERE Name = '" & QBQueryLiteral(sAR(sAR.Length - 1)) & "' "
             Else
-                SQLStmt = "SELECT * FROM Account WHERE Name = '" & QBQueryLiteral(sAR(sAR.Length - 1)) & "' "
+                SQLStmt = "SELECT * FROM Account WHERE Name = '" & QBQueryLiteral(pFullName) & "' "
             End If
         ElseIf Not String.IsNullOrEmpty(pName) Then
+            sAR = Split(pName, ":")
             SQLStmt = "SELECT * FROM Account WHERE Name = '" & QBQueryLiteral(sAR(sAR.Length - 1)) & "' "
         Else
             SQLStmt = "SELECT * FROM Account WHERE Name = '" & QBQueryLiteral(pName)
@@ -92,9 +93,9 @@ Partial Public Class QBAPIV3Cl
 
         If Not String.IsNullOrEmpty(pAccountType) Then
             SQLStmt = "SELECT * FROM Account WHERE AccountType = '" & QBQueryLiteral(pAccountType) & "' "
-        ElseIf pName <> "" Then
+        ElseIf pName <> "" AndAlso Not pName.Contains(":") AndAlso pFullName = "" AndAlso String.IsNullOrEmpty(pId) AndAlso String.IsNullOrEmpty(pAccountNo) Then
             SQLStmt = "SELECT * FROM Account WHERE Name = '" & QBQueryLiteral(pName) & "' "
-        Else
+        ElseIf pName = "" AndAlso pFullName = "" AndAlso String.IsNullOrEmpty(pId) AndAlso String.IsNullOrEmpty(pAccountNo) Then
             SQLStmt = "SELECT * FROM Account"
         End If
 
