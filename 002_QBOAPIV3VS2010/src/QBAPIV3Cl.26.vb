@@ -87,8 +87,8 @@ Partial Public Class QBAPIV3Cl
 
             If QBAPIItemAddModCommonSetupSub(pItem, pName, pType, pAccntIncome, pAccntIncomeId, pAccntCogsExp, pAccntCogsExpId, pAccntAsset, pAccntAssetId, pDesc, pDescPurchase, pPrice, pCost,
                     pTaxCode, pTaxIncludedStr, pTaxCodeId, pTaxCodePurchase, pTaxCodePurchaseId, pTaxable, pVendor, pVendorId,
-                            Nothing, Nothing, Nothing, Nothing,
-                    pQty, Nothing, False, True, "", Nothing, pSKU, pOutReason) = False Then
+                            pMPN, pActive, pParent, pParentId,
+                    pQty, pReOrderPoint, False, True, "", Nothing, pSKU, pOutReason) = False Then
 
                 pOutReason = " Item Mod Common failed " & pOutReason
                 Return QBAPIItemModSub
@@ -99,13 +99,13 @@ Partial Public Class QBAPIV3Cl
             QBAPIItemModSub = (pOutItemRet IsNot Nothing)
             If QBAPIItemModSub Then
                 pOutReason = " pItem Mod ok "
+                pOutInSyncToken = pOutItemRet.SyncToken
             Else
                 pOutReason = " pItem failed to be moded "
 
             End If
 
 
-            pOutInSyncToken = pOutItemRet.SyncToken
             Exit Function
 
         End If
