@@ -99,7 +99,7 @@ Partial Public Class QBAPIV3Cl
             ' base the SQL here.
             MaxResults = QBOGetLimit
             pFirstOrDefault = True
-            If String.IsNullOrEmpty(pName) AndAlso String.IsNullOrEmpty(pId) Then   ' get them all '' 3 m's not found, only found stopwatch
+            If String.IsNullOrEmpty(pName) AndAlso String.IsNullOrEmpty(pId) AndAlso String.IsNullOrEmpty(pSKU) Then   ' get them all '' 3 m's not found, only found stopwatch
                 SQL = "SELECT * FROM Item "
                 MaxResults = QBOGetLimit
                 pFirstOrDefault = False
@@ -115,7 +115,7 @@ Partial Public Class QBAPIV3Cl
                     SQL = "SELECT * FROM Item WHERE Id = '" & EscapeQueryValue(pId) & "'  "
                     MaxResults = "1"
                     pFirstOrDefault = True
-                ElseIf pName.Contains(":") Then
+                ElseIf pName <> "" AndAlso pName.Contains(":") Then
                     sAR = pName.Split(":")
                     SQL = "SELECT * FROM Item WHERE Name = '" & EscapeQueryValue(sAR(sAR.Length - 1)) & "'  "
                     MaxResults = QBOGetLimit
@@ -194,12 +194,12 @@ Partial Public Class QBAPIV3Cl
                     pOutObj = qboItem
                     pOutOrObj = qboItem
                     pOutOrType = qboItem.Type
-NextEntity:
                     If pAddToARAndCollection Then
                         If AddItemToARandCollection(qboItem.Name, qboItem, qboItem.Type, Nothing, ItemXndx, True, ItemCollection, pOutReason) = False Then
                             If RetB = 2 Then GoTo DoneButError
                         End If
                     End If
+NextEntity:
                 End If
             Next
         End If
@@ -388,12 +388,12 @@ ErrorHandler:
                     pOutObj = qboItem
                     pOutOrObj = qboItem
                     pOutOrType = qboItem.Type
-NextEntity:
                     If pAddToARAndCollection Then
                         If AddItemToARandCollection(qboItem.Name, qboItem, qboItem.Type, Nothing, ItemXndx, True, ItemCollection, pOutReason) = False Then
                             If RetB = 2 Then GoTo DoneButError
                         End If
                     End If
+NextEntity:
                 End If
             Next
         End If
