@@ -217,7 +217,11 @@ L1:
         If pName <> "" OrElse pId <> "" Then            ' --------------------------- Specific Query
             '       --- next line will make the actual qb call
             oneTaxRate = theQueryServ.ExecuteIdsQuery(theQuery).FirstOrDefault()     ' <<== this is the actual qb call, executeQuery
-            QBAPITaxRateQuerySub.Add(oneTaxRate)
+            If Not (oneTaxRate Is Nothing) Then
+                QBAPITaxRateQuerySub.Add(oneTaxRate)
+            Else
+                pOutReason = "Tax Rate not found " & pName & "/" & pId
+            End If
         Else                                                                        ' ---------------------------- load'em all Query
             '   Note: No specific name or id, get ALL tax rates
             auntListx = theQueryServ.ExecuteIdsQuery(theQuery)      ' IntuitCollection
