@@ -100,8 +100,10 @@ Partial Public Class QBAPIV3Cl
                 GoTo ExitPoint
             End If
         End If
-        lTxnTaxDetail.TotalTax = lDecimal
-        lTxnTaxDetail.TotalTaxSpecified = True
+        If pTaxLetQBODo = False Then
+            lTxnTaxDetail.TotalTax = lDecimal
+            lTxnTaxDetail.TotalTaxSpecified = True
+        End If
         If pTaxCode = "" Then
             pTaxCode = lTaxCodeId
         End If
