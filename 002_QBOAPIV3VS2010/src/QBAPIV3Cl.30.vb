@@ -116,7 +116,7 @@ Partial Public Class QBAPIV3Cl
                         GoTo ExitQuery
                     End If
                     lDt = Trim(pCreateDateFrom & " " & pCreateTimeFrom)
-                    lSQL = lSQL & lCriteria & " MetaData.LastUpdatedTime >='" & Replace(Format(lDt, "yyyy-MM-dd"), " ", "T") & "' "
+                    lSQL = lSQL & lCriteria & " MetaData.CreateTime >='" & Replace(Format(lDt, "yyyy-MM-dd"), " ", "T") & "' "
                     lCriteria = " AND "
                 End If
                 If pCreateDateTo <> "" Then
@@ -125,7 +125,7 @@ Partial Public Class QBAPIV3Cl
                         GoTo ExitQuery
                     End If
                     lDt = Trim(pCreateDateTo & " " & pCreateTimeTo)
-                    lSQL = lSQL & lCriteria & " MetaData.LastUpdatedTime <='" & Replace(Format(lDt, "yyyy-MM-dd"), " ", "T") & "' "
+                    lSQL = lSQL & lCriteria & " MetaData.CreateTime <='" & Replace(Format(lDt, "yyyy-MM-dd"), " ", "T") & "' "
                     lCriteria = " AND "
                 End If
 
@@ -138,7 +138,7 @@ Partial Public Class QBAPIV3Cl
                         GoTo ExitQuery
                     End If
                     lDt = CDate(Trim(pModDateFrom & " " & pModTimeFrom))
-                    lSQL = lSQL & lCriteria & " MetaData.LastUpdatedTime >='" & Replace(Format(lDt, "yyyy-MM-dd"), " ", "T") & "' "
+                    lSQL = lSQL & lCriteria & " MetaData.LastUpdatedTime >='" & Replace(Format(lDt, If(pModTimeFrom = "", "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss")), " ", "T") & "' "
                     lCriteria = " AND "
                 End If
                 If pModDateTo <> "" Then
@@ -147,7 +147,7 @@ Partial Public Class QBAPIV3Cl
                         GoTo ExitQuery
                     End If
                     lDt = CDate(Trim(pModDateTo & " " & pModTimeTo))
-                    lSQL = lSQL & lCriteria & " MetaData.LastUpdatedTime <='" & Replace(Format(lDt, "yyyy-MM-dd"), " ", "T") & "' "
+                    lSQL = lSQL & lCriteria & " MetaData.LastUpdatedTime <='" & Replace(Format(lDt, If(pModTimeTo = "", "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss")), " ", "T") & "' "
                     lCriteria = " AND "
                 End If
             Else
@@ -159,7 +159,7 @@ Partial Public Class QBAPIV3Cl
                     ElseIf pPaidStatus = enPaidStatus.psNotPaidOnly Then
                         lSQL = lSQL & lCriteria & " Balance <> 0 "
                     End If
-                    lSQL = lSQL & " MaxResults 1000 "
+                    If lMaxResults = "" Then lSQL = lSQL & " MaxResults 1000 "
                 End If
             End If
 
@@ -178,7 +178,7 @@ Partial Public Class QBAPIV3Cl
             Dim lBill As Bill = Nothing
             Dim calls As Integer = 0
             Do
-                qryFilter = lSQL.Replace("%start%", Format(calls * lLimit, "0"))
+                qryFilter = lSQL.Replace("%start%", Format(calls * lLimit + 1, "0"))
                 fnDebug("AB API Bill Query Sub SQL=" & qryFilter, 5, False, True, True, False, False)
                 entities = qboqueryservice.ExecuteIdsQuery(qryFilter)
                 If entities Is Nothing OrElse Not entities.count > 0 Then
@@ -253,16 +253,16 @@ ExitQuery:
                 lWhere = " AND "
             ElseIf Not String.IsNullOrEmpty(pDocNum) Then
                 DocNumAdit = ""
-                For Each DocNumberWork In pIDAR
+                For Each DocNumberWork In New String() {pDocNum}
                     If DocNumberWork <> "" Then
                         DocNumAdit = DocNumAdit & "'" & fnQryEscape(DocNumberWork) & "',"
                     End If
                 Next
-                DocNumberWork = Trim(DocNumberWork)
-                If DocNumberWork.EndsWith(",") Then
-                    DocNumberWork = Left(DocNumberWork, Len(DocNumberWork) - 1)
+                DocNumAdit = Trim(DocNumAdit)
+                If DocNumAdit.EndsWith(",") Then
+                    DocNumAdit = Left(DocNumAdit, Len(DocNumAdit) - 1)
                 End If
-                lSQL = lSQL & " IN (" & DocNumberWork & " ) "
+                lSQL = lSQL & lWhere & " DocNumber IN (" & DocNumAdit & " ) "
                 lWhere = " AND "
             ElseIf Not String.IsNullOrEmpty(pTxnDateFrom) OrElse Not String.IsNullOrEmpty(pTxnDateTo) Then
             ElseIf Not String.IsNullOrEmpty(pModDateFrom) OrElse Not String.IsNullOrEmpty(pModDateTo) Then
