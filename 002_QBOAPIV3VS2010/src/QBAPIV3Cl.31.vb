@@ -121,7 +121,7 @@ Partial Public Class QBAPIV3Cl
                     End If
                 ElseIf pIDAR IsNot Nothing Then
                     theIDList = Join(pIDAR, ",")
-                    theQBSQL = theQBSQL & " WHERE ID IN (" & theIDList & ")"
+                    theQBSQL = "SELECT * FROM Invoice WHERE ID IN (" & theIDList & ")"
 
                 End If
             End If
@@ -149,7 +149,7 @@ Partial Public Class QBAPIV3Cl
             theInvoice = Nothing
             Dim i As Integer = 0
             Do
-                theQBSQLS = theQBSQL.Replace("%start%", Format(i * theRange, "0"))
+                theQBSQLS = theQBSQL.Replace("%start%", Format(i * theRange + 1, "0"))
                 fnDebug("AB API Invoice Query Sub SQL=" & theQBSQLS, 5, False, True, True, False, False)
 
                 theQueryResult = theQueryService.ExecuteIdsQuery(theQBSQLS)
@@ -265,6 +265,7 @@ Quit:
                 If theQBSQL = "" Then
                     theQBSQL = "SELECT * FROM Payment "
                 End If
+                theWhereStr = " AND "
                 If String.IsNullOrEmpty(pTxnDateFrom) = False Then
                     If IsDate(pTxnDateFrom) = False Then
                         pOutReason = "Date From is not a proper date " & pTxnDateFrom
@@ -295,7 +296,8 @@ Quit:
                     End If
                 ElseIf pIDAR IsNot Nothing Then
                     theIDList = Join(pIDAR, ",")
-                    theQBSQL = theQBSQL & " WHERE ID IN (" & theIDList & ")"
+                    theQBSQL = "SELECT * FROM Payment WHERE ID IN (" & theIDList & ")"
+                    theWhereStr = " AND "
 
                 End If
             End If
@@ -329,7 +331,7 @@ Quit:
             theObject = Nothing
             Dim i As Integer = 0
             Do
-                theQBSQLS = theQBSQL.Replace("%start%", Format(i * theRange, "0"))
+                theQBSQLS = theQBSQL.Replace("%start%", Format(i * theRange + 1, "0"))
                 fnDebug("AB API Payment Query Sub SQL=" & theQBSQLS, 5, False, True, True, False, False)
 
                 theQueryResult = theQueryService.ExecuteIdsQuery(theQBSQLS)
