@@ -103,24 +103,24 @@ Partial Public Class QBAPIV3Cl
                 TheSQL = "SELECT * FROM SalesReceipt "
             End If
             If pModDateFrom <> "" Then
-                If Not IsDate(pModDateFrom) Then
+                If Not IsDate(Trim(pModDateFrom & " " & pModTimeFrom)) Then
                     pOutReason = "Date From is not a proper date " & pModDateFrom
                     GoTo ExitFunc
                 End If
-                DateFrom = CDate(pModDateFrom)
-                TheSQL = TheSQL & WhereAnd & " MetaData.LastUpdatedTime >='" & Replace(Format(DateFrom, "yyyy-MM-dd"), " ", "T") & "' "
+                DateFrom = CDate(Trim(pModDateFrom & " " & pModTimeFrom))
+                TheSQL = TheSQL & WhereAnd & " MetaData.LastUpdatedTime >='" & Replace(Format(DateFrom, If(pModTimeFrom = "", "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss")), " ", "T") & "' "
                 WhereAnd = " AND "
             End If
             If pModDateTo <> "" Then
-                If Not IsDate(pModDateTo) Then
+                If Not IsDate(Trim(pModDateTo & " " & pModTimeTo)) Then
                     pOutReason = "Date To is not a proper date " & pModDateTo
                     GoTo ExitFunc
                 End If
-                DateTo = CDate(pModDateTo)
-                TheSQL = TheSQL & WhereAnd & " MetaData.LastUpdatedTime <='" & Replace(Format(DateTo, "yyyy-MM-dd"), " ", "T") & "' "
+                DateTo = CDate(Trim(pModDateTo & " " & pModTimeTo))
+                TheSQL = TheSQL & WhereAnd & " MetaData.LastUpdatedTime <='" & Replace(Format(DateTo, If(pModTimeTo = "", "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss")), " ", "T") & "' "
                 WhereAnd = " AND "
             End If
-        ElseIf String.IsNullOrEmpty(pName) AndAlso String.IsNullOrEmpty(pId) AndAlso String.IsNullOrEmpty(pDocNum) Then
+        Else
             TheLimit = QBOGetLimit
             TheSQL = "SELECT * FROM SalesReceipt "
         End If
@@ -141,7 +141,7 @@ Partial Public Class QBAPIV3Cl
         TheReceipt = Nothing
         PageNo = 0
         Do
-            PageSQL = TheSQL.Replace("%start%", Format(PageNo * PageSize, "0"))
+            PageSQL = TheSQL.Replace("%start%", Format(PageNo * PageSize + 1, "0"))
             CommonStubNew.fnDebug("AB API Sales Receipt Query Sub SQL=" & PageSQL, 5, False, True, True, False, False)
             QueryResult = TheQueryService.ExecuteIdsQuery(PageSQL)
             If QueryResult IsNot Nothing AndAlso QueryResult.count > 0 Then
@@ -164,7 +164,7 @@ Partial Public Class QBAPIV3Cl
             PageNo += 1
         Loop While PageNo <= 99999
 
-        If pId <> "" Then
+        If pId <> "" AndAlso TheList.Count = 0 Then
             FoundReceipt = TheQueryService.ExecuteIdsQuery(TheSQL).FirstOrDefault()
             If FoundReceipt IsNot Nothing Then
                 TheList.Add(FoundReceipt)
@@ -218,7 +218,7 @@ ErrHandler:
                 If Not String.IsNullOrEmpty(pId) Then
                     TheSQL = Convert.ToString("SELECT * FROM Company WHERE Id = '") & Replace(pId, "'", "\'") & "' MaxResults 2"
                 ElseIf Not String.IsNullOrEmpty(pName) Then
-                    TheSQL = Convert.ToString("SELECT * FROM Company WHERE Name = '") & Replace(pName, "'", "\'") & "'  MaxResults 1000 "
+                    TheSQL = Convert.ToString("SELECT * FROM Company WHERE Name = '") & Replace(pName, "'", "\'") & "' "
                     TheSQL &= " MaxResults 2"
                 ElseIf String.IsNullOrEmpty(pName) AndAlso String.IsNullOrEmpty(pId) Then
                     TheSQL = "SELECT * FROM Company  MaxResults 1000 "
@@ -276,7 +276,7 @@ ExitFunc:
                 If Not String.IsNullOrEmpty(pId) Then
                     TheSQL = Convert.ToString("SELECT * FROM CompanyInfo WHERE Id = '") & Replace(pId, "'", "\'") & "' MaxResults 2"
                 ElseIf Not String.IsNullOrEmpty(pName) Then
-                    TheSQL = Convert.ToString("SELECT * FROM CompanyInfo WHERE Name = '") & Replace(pName, "'", "\'") & "'  MaxResults 1000 "
+                    TheSQL = Convert.ToString("SELECT * FROM CompanyInfo WHERE Name = '") & Replace(pName, "'", "\'") & "' "
                     TheSQL &= " MaxResults 2"
                 ElseIf String.IsNullOrEmpty(pName) AndAlso String.IsNullOrEmpty(pId) Then
                     TheSQL = "SELECT * FROM CompanyInfo  MaxResults 1000 "
@@ -352,7 +352,7 @@ ExitFunc:
         ElseIf pType = "" Then
             TheCustNdx = Array.IndexOf(CustFldAR, pCFName)
             pCFName = UCase(pCFName)
-            For I = 0 To CustFld4CustAR.Length - 1
+            For I = 0 To CustFldAR.Length - 1
                 If pCFName = UCase(CustFldAR(I)) Then
                     TheCustNdx = I
                     Exit For
