@@ -86,7 +86,7 @@ Partial Public Class QBAPIV3Cl
             If Not (pBAddrAR Is Nothing) Then .PrimaryAddr = DoCommonAddr(pBAddrAR)
             If aIsNotNil(pWeb) Then 'FOr Emp, the .webaddr is the web addr, not a collection
                 .WebAddr = New WebSiteAddress
-                If Not pWeb.ToLower.StartsWith("http://") Then
+                If Not pWeb.ToLower.StartsWith("http://") AndAlso Not pWeb.ToLower.StartsWith("https://") Then
                     pWeb = "http://" & pWeb
                 End If
                 .WebAddr.URI = pWeb
@@ -317,7 +317,7 @@ err_tag:
 
             xString.Serialize(writer, pMyAddObj)
             writer.Close()
-            RetStr = writer.ToString
+            RetStr = writer2.ToString()
 
         Else
             pOutReason = "Object is nothing "
@@ -412,7 +412,7 @@ err_tag:
             If pOutRet IsNot Nothing AndAlso pAddToARandCol = True Then
                 ' add the new customer to the arrays
                 If AddCustomerToARFromRet(pOutRet, CustomerNdx, True, Nothing, True, "", pOutReason) Then
-                    GetCustomerNdx = CustomerNdx - 1
+                    GetCustomerNdx = Array.IndexOf(CustomerIDAR, pOutRet.Id)
                 End If
             Else
                 GetCustomerNdx = -9992999
@@ -421,7 +421,7 @@ err_tag:
             If pDoQueryAlways <> False AndAlso GetCustomerNdx > -1 Then
                 ' need to get pOutID and pOutSynctoken
                 LL = QBAPICustomerQuerySub(pName, pID, pOutRet, pOutId, pOutSyncToken, pOutReason)
-                If Not aIsNothingOrEmpty(LL, "") Then
+                If aIsNothingOrEmpty(LL, "") Then
                     pOutReason = "Cound not query exiting customer " & pOutReason
                     GoTo exit_label
                 End If
@@ -429,8 +429,6 @@ err_tag:
                 If Not AddCustomerToARFromRet(pOutRet, GetCustomerNdx, True, Nothing, True, "", pOutReason) Then
                     pOutReason = "Cound not update exiting customer;s AR " & pOutReason
                     GoTo exit_label
-                Else
-                    GetCustomerNdx = CustomerNdx - 1
                 End If
             End If
         End If
