@@ -194,12 +194,14 @@ ErrorHandler:
             i1 = Array.IndexOf(DepartmentIDAR, pId)
             If i1 < 0 Then
                 If pDoQueryIfNotInNdx Then
-                    Lst1 = QBAPIDepartmentQuerySub(pName, Nothing, "", "", Nothing, pOutReason)
+                    Lst1 = QBAPIDepartmentQuerySub(pName, pId, "", "", Nothing, pOutReason)
                     If aIsNothingOrEmpty(Lst1, "") Then
                         i1 = -1
                         GoTo ExitFunction
                     End If
                     If Not AddDepartmentToARFromObj(Lst1(0), True, pOutReason) Then
+                        i1 = -1
+                        GoTo ExitFunction
                     End If
                     i1 = DepartmentNdx - 1
                 End If
@@ -243,7 +245,7 @@ ErrorHandler:
                 If flg = UCase(DepartmentNameAR(x)) Then
                     i1 = x
                     Exit For
-                ElseIf i1 < 0 Then
+                ElseIf i1 < 0 AndAlso x = DepartmentNdx - 1 Then
                     If pDoQueryIfNotInNdx Then
 
                         Lst1 = QBAPIDepartmentQuerySub(pName, Nothing, "", "", Nothing, pOutReason)
@@ -252,9 +254,11 @@ ErrorHandler:
                             Exit For
                         End If
                         If Not AddDepartmentToARFromObj(Lst1(0), True, pOutReason) Then
+                            i1 = -1
+                            Exit For
                         End If
-                        i1 = x
-                        DepartmentNdx = x + 1
+                        i1 = DepartmentNdx - 1
+                        Exit For
                     End If
 
                 End If
@@ -361,7 +365,7 @@ ErrorHandler:
                 If flg = UCase(CurrencyNameAR(x)) Then
                     i1 = x
                     Exit For
-                ElseIf i1 < 0 Then
+                ElseIf i1 < 0 AndAlso x = CurrencyNdx - 1 Then
                     If pDoQueryIfNotInNdx Then
                         Lst1 = QBAPICurrencyQuerySub(pName, Nothing, "", "", Nothing, pOutReason)
                         If aIsNothingOrEmpty(Lst1, "") Then
@@ -369,9 +373,11 @@ ErrorHandler:
                             Exit For
                         End If
                         If Not AddCurrencyToARFromObj(Lst1(0), True, True, pOutReason) Then
+                            i1 = -1
+                            Exit For
                         End If
-                        i1 = x
-                        CurrencyNdx = x + 1
+                        i1 = CurrencyNdx - 1
+                        Exit For
                     End If
 
                 End If
@@ -495,7 +501,7 @@ DoQuery:
                         Exit For
                     End If
                 End If
-                If i1 < 0 Then
+                If i1 < 0 AndAlso x = TermNdx - 1 Then
                     If pDoQueryIfNotInNdx Then
                         Dim xInTerms As Term = Nothing
 
@@ -510,9 +516,10 @@ DoQuery:
                             If RetB = 2 Then
                                 Exit For
                             End If
+                        Else
+                            i1 = TermNdx - 1
                         End If
-                        i1 = x
-                        TermNdx = x + 1
+                        Exit For
                     End If
                 End If
             Next
