@@ -219,10 +219,12 @@ NsDone:
 
         If pName.Contains("·") Then
             lNs = Split(pName, ":", , CompareMethod.Binary)
-            lNsLastItem = Split(lNs(UBound(lNs)), "·", , CompareMethod.Binary)
-            lTmp = (lNsLastItem.Length - 1) / 2
-            lNsAcctNum = lNsLastItem(lTmp).Trim
-            pName = lNsLastItem(lTmp + 1).Trim
+            If lNs(UBound(lNs)).Contains("·") Then
+                lNsLastItem = Split(lNs(UBound(lNs)), "·", , CompareMethod.Binary)
+                lTmp = (lNsLastItem.Length - 1) / 2
+                lNsAcctNum = lNsLastItem(lTmp).Trim
+                pName = lNsLastItem(lTmp + 1).Trim
+            End If
         End If
         If Not lNs Is Nothing AndAlso lNs.Length > 0 Then
             If lNs(lNs.Length - 1).Contains("·") Then
@@ -284,10 +286,11 @@ NsDone:
                 End If
                 If lNdx < 0 Then
                     ' look in collecction
+                    lUCaseName = UCase(pName)
                     lTmp = 0
                     For Each lAccount In AccountCollection
                         If lUCaseName = lAccount.FullyQualifiedName.ToUpper Then
-                            lNdx = lTmp
+                            lNdx = Array.IndexOf(AccountIDAR, lAccount.Id)
                             GoTo FoundNewX
                         End If
                         lTmp = lTmp + 1
@@ -322,7 +325,11 @@ FoundNewX:
                 AccountIDAR(lNdx) = lV(0).Id
                 AccountsListOf(lNdx) = lV(0)
                 AccountCollection.Remove(lNdx + 1)
-                AccountCollection.Add(lV(0), lV(0).FullyQualifiedName, , lNdx)
+                If lNdx < AccountCollection.Count Then
+                    AccountCollection.Add(lV(0), lV(0).FullyQualifiedName, lNdx + 1)
+                Else
+                    AccountCollection.Add(lV(0), lV(0).FullyQualifiedName)
+                End If
             Else
                 If Not AddToAccountArrayFromObj(lV(0), True, True, pOutReason) Then
                     lTmp = lTmp
@@ -401,7 +408,7 @@ ErrorHandler:
         If pAddToCollection Then
             ' 6/29/11
             If VendorCollection.Contains(VendorFNAR(lNdx)) = False Then
-                VendorCollection.Add(pOutReason, VendorFNAR(lNdx))
+                VendorCollection.Add(pVendor, VendorFNAR(lNdx))
             Else
                 pOutReason = "Vendor already in collection " & VendorFNAR(lNdx)
             End If
