@@ -142,7 +142,7 @@ L0:
         For i = ThisVal To (CustomerNdx - 1)
             ThisName = UCase(CustomerFNAR(i))
             If (pListID <> "") Then
-                ThisFld = CustomerIDAR(i)
+                ThisName = CustomerIDAR(i)
             End If
             If (ThisFld = ThisName) Then
                 ThisCustomerNdx = i
@@ -190,7 +190,7 @@ L0:
 
                         pOutReason = "Add Customer To AR From Ret failed "
                     Else
-                        Ndx = CustomerNdx - 1
+                        Ndx = Array.IndexOf(CustomerIDAR, CustomerRet.Id)
                     End If
                 End If
             End If
@@ -235,6 +235,7 @@ L4:
         Dim i As Integer
         Dim j As Short
         Dim NewAR As Boolean
+        Dim OrigNdx As Integer
 
         Dim ErrorA As Intuit.Ipp.Exception.IdsException
 
@@ -253,6 +254,7 @@ L4:
 
         j = System.Array.IndexOf(CustomerIDAR, pRet.Id)
         If (j > -1) Then
+            OrigNdx = pNdx
             pNdx = j
             NewAR = True
         End If
@@ -299,6 +301,9 @@ L4:
         AddCustomerToARFromRet = True
 
 L0:
+        If (NewAR = True) Then
+            pNdx = OrigNdx
+        End If
         fnDebug("Add Customer to AR from Ret Exit " & AddCustomerToARFromRet & " " & pOutReason & " ndx=" & pNdx, 5, False, True, True, False, False)
         Exit Function
 
