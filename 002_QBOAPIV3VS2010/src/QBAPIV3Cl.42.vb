@@ -49,6 +49,7 @@ Partial Public Class QBAPIV3Cl
                 VendorTermsAR(i1), VendorTermsIdAR(i1)
         Else
             i2 = VendorNdx
+            If pVal > 0 Then i2 = pVal
             i2Int = VendorNdx + pIncrVal
             If (i2 >= UBound(VendorNameAR)) Or pForceReDim Then
                 If pForceReDim OrElse (i2 > i2Int) Then
@@ -178,7 +179,7 @@ PROC_ERR:
                 If pForceReDim OrElse (i2 > i2Int) Then
                     i2Int = i2
                 End If
-                If pForceReDim AndAlso (pVal < DepartmentNdx) Then
+                If pForceReDim AndAlso (pVal >= 0) AndAlso (pVal < DepartmentNdx) Then
                     DepartmentNdx = pVal
                 End If
                 WhereAt = "CVD, pForceReDim " & i2Int
@@ -267,7 +268,7 @@ PROC_ERR:
                 If pForceReDim OrElse (i2 > i2Int) Then
                     i2Int = i2
                 End If
-                If pForceReDim AndAlso (pVal < CurrencyNdx) Then
+                If pForceReDim AndAlso (pVal >= 0) AndAlso (pVal < CurrencyNdx) Then
                     CurrencyNdx = pVal
                 End If
                 WhereAt = "CVD, pForceReDim " & i2Int
@@ -354,7 +355,7 @@ PROC_ERR:
                 For j = 0 To EmployeeNameAR.Length - 1
                     If pName = UCase(EmployeeNameAR(j)) Then
                         i = j
-                        GoTo Exit_Function
+                        Exit For
                     End If
                 Next j
             End If
