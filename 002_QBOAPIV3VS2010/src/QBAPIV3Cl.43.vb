@@ -103,7 +103,7 @@ L0:
 
         ElseIf pIndex >= UBound(EmployeeNameAR) OrElse pForceReDim = True Then
             'Expand dynamic variable table
-            If pForceReDim = True AndAlso pVal < EmployeeNdx Then EmployeeNdx = pVal
+            If pForceReDim = True AndAlso pVal >= 0 AndAlso pVal < EmployeeNdx Then EmployeeNdx = pVal
             pNewVal = pIndex + pIncrVal
             If pForceReDim = True Or pIndex > pNewVal Then pNewVal = pIndex
             ReDim Preserve EmployeeNameAR(pNewVal)
