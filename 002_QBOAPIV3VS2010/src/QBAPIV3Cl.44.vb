@@ -74,7 +74,7 @@ PROC_ERR:
         If pAsString Then
             pObj.SetAsString(aDat)
         Else
-            pObj = pDat
+            pObj = aDat
         End If
 
 PROC_EXIT:
@@ -173,7 +173,7 @@ Optional ByVal pBlankOK As Boolean = False) As Boolean
             If pAsString Then
                 pObj.SetAsString(aDat)
             Else
-                pObj = pDat
+                pObj = IIf(pFormatAmt OrElse pFormatPrice, aDat, pDat)
             End If
         End If
         Return (True)
