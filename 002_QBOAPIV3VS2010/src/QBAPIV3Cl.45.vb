@@ -68,7 +68,7 @@ Partial Public Class QBAPIV3Cl
             NewMax = TempNdx + pIncrVal
             If TempNdx >= UBound(CustomerFNAR, 1) Or pForceReDim Then
                 If pForceReDim Or TempNdx > NewMax Then
-                    If pForceReDim AndAlso pVal < CustomerNdx Then
+                    If pForceReDim AndAlso pVal > -1 AndAlso pVal < CustomerNdx Then
                         CustomerNdx = pVal
                     End If
                     NewMax = TempNdx
@@ -232,7 +232,7 @@ ErrorHandler:
                 NewMax = TempNdx + pIncrVal
                 NewMax = TempNdx
 
-                If pVal < TermNdx Then TermNdx = pVal
+                If pVal > -1 AndAlso pVal < TermNdx Then TermNdx = pVal
                 ReDim Preserve TermNameAR(NewMax)
                 ReDim Preserve TermIDAR(NewMax)
                 ReDim Preserve TermSyncTokenAR(NewMax)
@@ -257,6 +257,7 @@ ErrorHandler:
                 ReDim Preserve TermSyncTokenAR(NewMax)
                 ReDim Preserve TermConfirmedAR(NewMax)
                 ReDim Preserve TermTypeStrAR(NewMax)
+                ReDim Preserve TermDaysAR(NewMax)
             End If
         End If
 
