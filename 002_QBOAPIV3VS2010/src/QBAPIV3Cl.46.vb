@@ -83,8 +83,8 @@ Partial Public Class QBAPIV3Cl
                     c = i3
                 End If
                 If Not CBool(pForceReDim) Then
-                ElseIf pVal < AccountNdx Then
-                    AccountNdx = pVal
+                ElseIf c < ItemXndx Then
+                    ItemXndx = c
                 End If
 
                 ReDim Preserve ItemXNameAR(c)
