@@ -198,7 +198,9 @@ Partial Public Class QBAPIV3Cl
             QBGetVal(pItemRet.UnitPrice, PriceStr, False, False, False)
 
             WhereAt = "GIRFOT Try Sales tax code "
-            ItemXTaxCodeAR(ItemXndx) = GetItemTaxCode(pItemRet, "")
+            If pUpdateItemX Or pAddItemX Then
+                ItemXTaxCodeAR(ItemXndx) = GetItemTaxCode(pItemRet, "")
+            End If
 
 
             fnDebug("Get ItemRet From Or Type new  tax code=" & ItemXTaxCodeAR(ItemXndx) & " tax=" & ItemXTaxableAR(ItemXndx) & " item=" & pFullyName & " ndx=" & ItemXndx, 8, False, True, True, False, False)
@@ -214,7 +216,9 @@ Partial Public Class QBAPIV3Cl
             On Error Resume Next
             On Error GoTo ErrorHandler
             Call CheckItemXBounds(False, 200, 100, -33, False, False, "")
-            ItemXTypeAR(ItemXndx) = pOrItemRet.Type
+            If pUpdateItemX Or pAddItemX Then
+                ItemXTypeAR(ItemXndx) = pOrItemRet.Type
+            End If
             If Not (pUpdateItemX = False And pAddItemX = False) Then
                 ItemXDescAR(ItemXndx) = pDesc
                 ItemXDescPurchAR(ItemXndx) = pDescOfPurch
@@ -314,9 +318,11 @@ ErrorHandler:
 
         If pAddToORCol = True Then
             Dim fq As Collection
-            If ItemCollection Is Nothing Then
+            If ItemCollection Is Nothing And pCol Is Nothing Then
                 If pCol Is Nothing Then
                     CollectionClear(ItemCollection)
+                    If ItemCollection Is Nothing Then ItemCollection = New Collection
+                    ItemCollection.Add(pOrItemObj)
                 Else
                     CollectionClear(pCol)
                 End If
@@ -336,9 +342,9 @@ ErrorHandler:
                 For i = ndx To k - 1
                     x = fq.Item(i + 1)
                     If Not x Is Nothing Then
-                        pFQNM = qitem.FullyQualifiedName
+                        pFQNM = x.FullyQualifiedName
                     End If
-                    If pFQNM = UCase(pItem) Then
+                    If UCase(pFQNM) = UCase(pItem) Then
                         If pCol Is Nothing Then
                             ItemCollection.Remove(i + 1)
                         Else
@@ -346,7 +352,11 @@ ErrorHandler:
                         End If
                         On Error GoTo ErrorHandler
                         If pCol Is Nothing Then
-                            ItemCollection.Add(pOrItemObj, , i + 1)
+                            If i < ItemCollection.Count Then
+                                ItemCollection.Add(pOrItemObj, , i + 1)
+                            Else
+                                ItemCollection.Add(pOrItemObj)
+                            End If
                         Else
                             If pCol.Count = 0 Then
                                 pCol.Add(pOrItemObj)
@@ -403,7 +413,7 @@ abc:
         ItemXDescAR(n) = ""
         ItemXPriceAR(n) = ""
         ItemXCostAR(n) = ""
-        ItemXSKUAR(ItemXndx) = ""
+        ItemXSKUAR(n) = ""
         If ItemXTypeAR(n) = Intuit.Ipp.Data.ItemTypeEnum.Inventory _
             Or ItemXTypeAR(n) = Intuit.Ipp.Data.ItemTypeEnum.Assembly Then
 
