@@ -158,6 +158,7 @@ EH:
                             GoTo FoundItem
                         End If
                     Next
+                    ITem1Val = -1
                 End If
 
 
@@ -244,7 +245,7 @@ FoundItem:
         myMatchCriterionValue = ""
         ItemQCnt = 0
         If pDoQuery = False Then
-            If pDoQueryIfNotRecent AndAlso ARConBool Then
+            If pDoQueryIfNotRecent AndAlso Not ARConBool Then
                 GoTo DoQuery
             End If
             If GetThisItemNdx >= 0 OrElse pDoQueryIfNotInArray = False Then
