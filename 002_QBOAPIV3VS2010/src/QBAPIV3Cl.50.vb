@@ -53,7 +53,7 @@ Partial Public Class QBAPIV3Cl
 
             If myStrU = myStrU2 Then
 
-              GetAccntTypeFromArray = i
+              pOutNdx = i
               Exit For
 
             End If
@@ -80,7 +80,7 @@ Partial Public Class QBAPIV3Cl
 
                 If myStrU = myStrU2 Then
 
-                  GetAccntTypeFromArray = j
+                  GetAccntTypeFromArray = thisAccount.AccountType
                   Exit For
 
                 End If
@@ -97,7 +97,7 @@ Partial Public Class QBAPIV3Cl
 
       End If
 
-      If pOutNdx > 0 Then
+      If pOutNdx > -1 Then
 
         GetAccntTypeFromArray = AccountTypeAR(pOutNdx)
 
@@ -150,7 +150,6 @@ Partial Public Class QBAPIV3Cl
           QBGetVal(AccountRet.Description, AccountDescAR(ndxToUse), False, False, False)
 
           GetAccntTypeFromArray = AccountTypeAR(ndxToUse)
-          pOutNdx = ndxToUse
           pOutAccntTypeStr = AccountTypeStrAR(ndxToUse)
 
           If pOutNdx > -1 Then
@@ -162,6 +161,7 @@ Partial Public Class QBAPIV3Cl
             AccountNdx = AccountNdx + 1
 
           End If
+          pOutNdx = ndxToUse
 
         End If
 
@@ -241,8 +241,6 @@ DoErr:
 
         If j < 0 Then
 
-          pOutDelCnt = pOutDelCnt + 1
-
           i = i + 1
 
           Continue For
@@ -254,9 +252,9 @@ DoErr:
       If Not QBAPIDeleteObjectSub(anObj, pFormat, mylocReason) Then
 
         pOutReason = pOutReason + mylocReason & " "
-        If pStopOnFirstErr = True Then pOutReason = myMsg
 
         pOutNotDelCnt = pOutNotDelCnt + 1
+        If pStopOnFirstErr = True Then Exit For
 
       Else
 
@@ -416,7 +414,7 @@ DoErr:
 
         If pForceReDim OrElse TheVal > TopNdx Then
 
-          If pForceReDim AndAlso pVal < TaxCodeNdx Then
+          If pForceReDim AndAlso pVal > -1 AndAlso pVal < TaxCodeNdx Then
 
             TaxCodeNdx = pVal
 
@@ -507,7 +505,7 @@ DoErr:
 
         If pForceReDim OrElse TheVal > TopNdx Then
 
-          If pForceReDim AndAlso pVal < TaxRateNdx Then
+          If pForceReDim AndAlso pVal > -1 AndAlso pVal < TaxRateNdx Then
 
             TaxRateNdx = pVal
 
