@@ -299,10 +299,10 @@ ErrHandler:
                     Exit Function
                 Else
                     pOutInPaymentMethodId = lOppsRefModes.Item(0).Id
-                    pOutRefundReceipt.PaymentMethodRef = New ReferenceType
-                    pOutRefundReceipt.PaymentMethodRef.Value = pOutInPaymentMethodId
                 End If
             End If
+            pOutRefundReceipt.PaymentMethodRef = New ReferenceType
+            pOutRefundReceipt.PaymentMethodRef.Value = pOutInPaymentMethodId
         End If
 
         If aIsNotNil(pShipDate) Then
@@ -353,6 +353,10 @@ ErrHandler:
 
                 Try
                     q = lQS.ExecuteIdsQuery(lFilter).FirstOrDefault()
+                    If q Is Nothing Then
+                        pOutReason = "Department not found " & pDepartment
+                        Return False
+                    End If
                     lDepartmentID = q.Id
                 Catch ex As Exception
                     pOutReason = " Dept/loc query failed " & ex.Message
@@ -377,6 +381,10 @@ ErrHandler:
 
                 Try
                     q = lQS.ExecuteIdsQuery(lFilter).FirstOrDefault()
+                    If q Is Nothing Then
+                        pOutReason = "Terms not found " & pTerms
+                        Return False
+                    End If
                     lTermsID = q.Id
                 Catch ex As Exception
                     pOutReason = " pOutRefundReceipt Terms query failed " & ex.Message
@@ -399,6 +407,10 @@ ErrHandler:
         lFilter = "Select * From Item Where Name='Test'  MaxResults 1"
 
         lItem = lQS2.ExecuteIdsQuery(lFilter).FirstOrDefault()
+        If lItem Is Nothing Then
+            pOutReason = "Item not found Test"
+            Return False
+        End If
 
         lIndex = 3
 
