@@ -314,7 +314,7 @@ LocalError:
                 plineAR = New Generic.List(Of Intuit.Ipp.Data.Line)
             End If
 
-            unitprice = 0
+            unitprice = pAmtDec
             Dim lnkList As List(Of Intuit.Ipp.Data.LinkedTxn)
             Dim t As LinkedTxn
             Dim lineex As Collections.Generic.List(Of Intuit.Ipp.Data.Line)
