@@ -76,7 +76,7 @@ Partial Public Class QBAPIV3Cl
         Dim line As Line
         Dim Lines As List(Of Line)
         Dim pos As Integer
-        Dim SalesLineItemDetail As SalesItemLineDetail
+        Dim SalesLineItemDetail As ItemBasedExpenseLineDetail
         Dim DeptId As String, TermsId As String
         Dim VendorId As String = pVendorId
 
@@ -112,8 +112,11 @@ Partial Public Class QBAPIV3Cl
                 pIncludeQueryParam.Add("allowduplicatedocnum")
                 theContext.Include = pIncludeQueryParam
             Else
-                theContext.Include = pIncludeQueryParam
+                theContext.Include = New List(Of String)(pIncludeQueryParam)
+                If pAllowDupDocNum AndAlso Not theContext.Include.Contains("allowduplicatedocnum") Then theContext.Include.Add("allowduplicatedocnum")
             End If
+        Else
+            theContext.Include = Nothing
         End If
 
         ' Do pBill AP Account
@@ -127,13 +130,13 @@ Partial Public Class QBAPIV3Cl
                     GoTo ExitFunction
                 End If
                 pAccntAccPayId = QBOAcctList.Item(0).Id
-
-                pBill.APAccountRef = New ReferenceType
-                pBill.APAccountRef.Value = pAccntAccPayId
-
-                QBSetVal(pBill.APAccountRef.name, pAccntAccPay, False, False, False, True, False, "")
-
             End If
+
+            pBill.APAccountRef = New ReferenceType
+            pBill.APAccountRef.Value = pAccntAccPayId
+
+            If pAccntAccPay <> "" Then QBSetVal(pBill.APAccountRef.name, pAccntAccPay, False, False, False, True, False, "")
+
         End If
 
         Try
@@ -156,7 +159,7 @@ Partial Public Class QBAPIV3Cl
         Catch ex As Exception
             pOutReason = "AB API BIll Add sub Err=" & ex.Message & vbNewLine
 
-            Dim myIdsException As IdsException = CType(ex.InnerException, IdsException)
+            Dim myIdsException As IdsException = TryCast(ex.InnerException, IdsException)
             If myIdsException IsNot Nothing AndAlso myIdsException.InnerExceptions IsNot Nothing AndAlso myIdsException.InnerExceptions.Count > 0 Then
                 pOutReason &= vbNewLine & myIdsException.Message & vbNewLine & myIdsException.InnerExceptions(0).Detail
             End If
@@ -273,6 +276,7 @@ Partial Public Class QBAPIV3Cl
                     TermsId = qboTerm.Id
                 Catch ex As Exception
                     pOutReason = " pBill Terms query failed " & ex.Message
+                    Return Retb
                 End Try
             End If
 
@@ -293,18 +297,22 @@ Partial Public Class QBAPIV3Cl
         TheQuery = "Select * From Item StartPosition 1 MaxResults 1"
         TheQuery = "Select * From Item Where Name='Test'  MaxResults 1"
         qboItem = svcItem.ExecuteIdsQuery(TheQuery).FirstOrDefault()
+        If qboItem Is Nothing Then
+            pOutReason = "Bill line item not found Test"
+            Return Retb
+        End If
         mypos = 3
 
         Lines = New List(Of Line)
         line = New Line()
-        SalesLineItemDetail = New SalesItemLineDetail()
+        SalesLineItemDetail = New ItemBasedExpenseLineDetail()
         pos = 0
 
         line.Amount = 100D
         line.AmountSpecified = True
         line.Description = "line 1"
 
-        line.DetailType = LineDetailTypeEnum.SalesItemLineDetail
+        line.DetailType = LineDetailTypeEnum.ItemBasedExpenseLineDetail
         line.DetailTypeSpecified = True
 
 
@@ -338,7 +346,7 @@ Partial Public Class QBAPIV3Cl
         Catch ex As Exception
             pOutReason = "AB API Bill Add Sub=" & ex.Message & vbNewLine
 
-            Dim myIdsException As IdsException = CType(ex.InnerException, IdsException)
+            Dim myIdsException As IdsException = TryCast(ex.InnerException, IdsException)
             If myIdsException IsNot Nothing AndAlso myIdsException.InnerExceptions IsNot Nothing AndAlso myIdsException.InnerExceptions.Count > 0 Then
                 pOutReason &= vbNewLine & myIdsException.Message & vbNewLine & myIdsException.InnerExceptions(0).Detail
             End If
