@@ -52,6 +52,8 @@ Partial Public Class QBAPIV3Cl
         pVendorCredit.APAccountRef = New ReferenceType()
         pVendorCredit.APAccountRef.Value = pAccntAccPayId
         QBSetVal(pVendorCredit.APAccountRef.name, pAccntAccPay, False, False, False, True, False, "")
+      Else
+        pVendorCredit.APAccountRef = New ReferenceType With {.Value = pAccntAccPayId}
       End If
     End If
 
@@ -168,19 +170,22 @@ Partial Public Class QBAPIV3Cl
       chkString = "Select * From Item StartPosition 1 MaxResults 1"
       chkString = "Select * From Item Where Name='Test'  MaxResults 1"
       Dim qbItem As Intuit.Ipp.Data.Item = qsList.ExecuteIdsQuery(chkString).FirstOrDefault()
+      If qbItem Is Nothing Then
+        pOutReason = "VendorCredit test item not found" : Return retval
+      End If
 
       _setTax = 3
 
       Dim billLines As New List(Of Line) 'bill
       Dim oneBillLine As New Line
-      Dim lineDetail As New SalesItemLineDetail
+      Dim lineDetail As New ItemBasedExpenseLineDetail
       Dim nextLine As Integer = 0
 
       oneBillLine.Amount = 100D
       oneBillLine.AmountSpecified = True
 
       oneBillLine.Description = "line 1"
-      oneBillLine.DetailType = LineDetailTypeEnum.SalesItemLineDetail
+      oneBillLine.DetailType = LineDetailTypeEnum.ItemBasedExpenseLineDetail
       oneBillLine.DetailTypeSpecified = True
 
       lineDetail.Qty = 4D
