@@ -228,6 +228,7 @@ Public Partial Class QBAPIV3Cl
                     lDeptId = Department0.Id
                 Catch ex As Exception
 					pOutReason = " Dept/loc query failed " & ex.Message
+					Return False
 				End Try
 			End If
 			If Not String.IsNullOrEmpty(lDeptId) Then
@@ -249,6 +250,7 @@ Public Partial Class QBAPIV3Cl
 
                 Catch ex As Exception
 					pOutReason = " pOutSalesReceipt Terms query failed " & ex.Message
+					Return False
 				End Try
 			End If
 			If Not String.IsNullOrEmpty(lTermsID) Then
@@ -269,6 +271,10 @@ Public Partial Class QBAPIV3Cl
 		mQuery = "Select * From Item Where Name='Test'  MaxResults 1"
 
 		Item0 = ItemQueryService.ExecuteIdsQuery(mQuery, QueryOperationType.query).FirstOrDefault()
+		If Item0 Is Nothing Then
+			pOutReason = "Item not found Test"
+			GoTo UnHook
+		End If
 
 		qbErrNumber = 3
 		mListOfLines = New List(Of Intuit.Ipp.Data.Line)()
