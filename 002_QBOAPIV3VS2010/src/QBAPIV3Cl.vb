@@ -442,6 +442,8 @@ Partial Public Class QBAPIV3Cl
                 GetTaxCodeNdx = -34
                 GoTo L1
             End If
+            GetTaxCodeNdx = -1
+            GoTo L2
         End If
         If pId <> "" Then
             GetTaxCodeNdx = Array.IndexOf(TaxCodeIDAR, pId)
@@ -464,6 +466,7 @@ Partial Public Class QBAPIV3Cl
             Next
         End If
 
+L2:
         If GetTaxCodeNdx < 0 And pDoQuery Then
             Dim aTaxCode As List(Of Intuit.Ipp.Data.TaxCode) = QBAPITaxCodeQuerySub(pName, Nothing, pOutReason)
             If CommonStubNew.aIsNothingOrEmpty(aTaxCode, "") Then
@@ -482,6 +485,7 @@ Partial Public Class QBAPIV3Cl
             TaxCodeIDAR(TaxCodeNdx) = aTaxCode(0).Id
             If TaxCodeCollection Is Nothing Then TaxCodeCollection = New Collection
             TaxCodeCollection.Add(aTaxCode(0))
+            GetTaxCodeNdx = TaxCodeNdx
 
             TaxCodeNdx += 1
         End If
