@@ -84,7 +84,7 @@ Partial Public Class QBAPIV3Cl
                     pOutSyncToken = pOutEmployee.SyncToken
                 End If
             Catch ex As Exception
-                oIdsErr = CType(ex.InnerException, IdsException)
+                oIdsErr = TryCast(ex.InnerException, IdsException)
                 If oIdsErr IsNot Nothing AndAlso oIdsErr.InnerExceptions IsNot Nothing AndAlso oIdsErr.InnerExceptions.Count > 0 Then
                     CommonStubNew.Msg = vbCrLf & oIdsErr.Message & vbCrLf & oIdsErr.InnerExceptions(0).Detail
                 End If
@@ -150,6 +150,7 @@ ErrHandler:
             pCustomer.sparseSpecified = pSparse
             If pSyncToken <> "" Then
                 pCustomer.sparse = True
+                pCustomer.sparseSpecified = True
             End If
         End If
 
@@ -158,6 +159,11 @@ ErrHandler:
                 pOutReason = "Not object and ID or SyncToken is blank "
                 GoTo QuitSub
             End If
+            pCustomer = New Intuit.Ipp.Data.Customer()
+            pCustomer.Id = pId
+            pCustomer.SyncToken = pSyncToken
+            pCustomer.sparse = True
+            pCustomer.sparseSpecified = True
         End If
 
         If Not QBAPICustomerAddModCommonSub(pCustomer, pName, pLName, pFName, pMName, pTitle, pSuffix, "", False, pCompany, pParent, pParentId, Nothing, pPhone, pPhoneAlt, pPhoneMobile, pFax, pBAddrAR, pSAddrAR, pEmail, pWeb, pActive, pContact, pContactAlt, pTaxCode, pTaxCodeId, pIsTaxableStr, pNotes, pIsJob, pBillWithParent, pPaymentMethod, pPaymentMethodId, pTerms, pTermsId, pDeliveryMethod, pResaleNum, pAccntNo, "", "", True, True, Nothing, pOutReason) Then
@@ -176,7 +182,7 @@ ErrHandler:
             End If
         Catch ex As Exception
             pOutReason = "AB API Customer Mod Sub Err=" & ex.Message
-            oIdsErr = CType(ex.InnerException, IdsException)
+            oIdsErr = TryCast(ex.InnerException, IdsException)
             If MyTesting Then
                 CommonStubNew.L = 0
                 Stop
@@ -216,7 +222,7 @@ QuitSub:
         pOutReason = ""
         sConnector = " WHERE "
 
-        If String.IsNullOrEmpty(pName) AndAlso String.IsNullOrEmpty(pId) AndAlso ThisIsAWebApp Then
+        If String.IsNullOrEmpty(pName) AndAlso String.IsNullOrEmpty(pId) AndAlso pDateTimeCreateFromStr = "" AndAlso pDateTimeCreateToStr = "" AndAlso pDateTimeLastUpdatedFromStr = "" AndAlso pDateTimeLastUpdatedToStr = "" AndAlso ThisIsAWebApp Then
             sSQL = "SELECT * FROM Vendor "
             If ThisIsAWebApp Then
                 lstVendors = RestHelper.getVendorList(GetMyRestProfile())
@@ -241,7 +247,7 @@ QuitSub:
                 pOutReason = "Invalid Date Time Create From " & pDateTimeCreateFromStr
                 GoTo QuitSub
             End If
-            sSQL = sSQL & sConnector & " TxnDate >='" & Replace(Format(CommonStubNew.DT1, "yyyy-MM-dd HH:mm:ss"), " ", "T") & "' "
+            sSQL = sSQL & sConnector & " MetaData.CreateTime >='" & Replace(Format(CommonStubNew.DT1, "yyyy-MM-dd HH:mm:ss"), " ", "T") & "' "
             sConnector = " AND "
         End If
 
@@ -250,7 +256,7 @@ QuitSub:
                 pOutReason = "Invalid Date Time Create To " & pDateTimeCreateToStr
                 GoTo QuitSub
             End If
-            sSQL = sSQL & sConnector & " TxnDate <='" & Replace(Format(CommonStubNew.DT1, "yyyy-MM-dd HH:mm:ss"), " ", "T") & "' "
+            sSQL = sSQL & sConnector & " MetaData.CreateTime <='" & Replace(Format(CommonStubNew.DT1, "yyyy-MM-dd HH:mm:ss"), " ", "T") & "' "
             sConnector = " AND "
         End If
 
@@ -282,7 +288,7 @@ QuitSub:
         iLimit = CInt(Val(sLimit))
 
         For iPage As Integer = 0 To 99999
-            sQuery = sSQL.Replace("%start%", Format(iPage * iLimit, "0"))
+            sQuery = sSQL.Replace("%start%", Format(iPage * iLimit + 1, "0"))
             Try
                 oResult = oQueryService.ExecuteIdsQuery(sQuery, QueryOperationType.query)
             Catch ex As IdsException
