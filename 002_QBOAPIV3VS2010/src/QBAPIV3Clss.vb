@@ -89,12 +89,14 @@ Optional ByRef pOutReason As String = ""
         myVendor.sparseSpecified = pSparse
 
         If Not QBAPIVendorAddModCommonSub(myVendor, pName, pLName, pFName, pMName, "", "", "", False, "", _
-            Nothing, Nothing, Nothing, pPhone, pPhoneAlt, pPhonePager, _
+            pCompany, pParent, pParentId, pPhone, pPhoneAlt, pPhonePager, _
             pPhoneMobile, pFax, pBAddrAR, pEmail, pWeb, pActive, _
             pContact, pContactAlt, _
-            , , , pNotes, , , , pTerms, pTermsId, _
-            , pTaxNumber, pAccntNo, p1099str) Then
-            pOutReason = " Add/Mod failed"
+            TaxCode, TaxCodeId, , pNotes, , , , pTerms, pTermsId, _
+            , pTaxNumber, pAccntNo, p1099str, , , pSparse, pOutReason) Then
+            pOutReason = " Add/Mod failed " + pOutReason
+            QBAPIVendorAddSubXX = IsItOK
+            Exit Function
         End If
 
         Try
@@ -205,7 +207,7 @@ Optional ByRef pOutReason As String = ""
         If aIsNotNil(pWeb) Then
             pVendor.WebAddr = New WebSiteAddress
             ' Check for http:// prefix , and add if needed
-            If Not pWeb.ToLower.StartsWith("http://") Then
+            If Not (pWeb.ToLower.StartsWith("http://") OrElse pWeb.ToLower.StartsWith("https://")) Then
                 pWeb = "http://" + pWeb
             End If
             pVendor.WebAddr.URI = pWeb
@@ -307,7 +309,10 @@ ErrHandler:
             Stop
             Resume
         End If
-        If WhereAt IsNot Nothing AndAlso WhereAt.EndsWith("RESUME") Then Resume
+        If WhereAt IsNot Nothing AndAlso WhereAt.EndsWith("RESUME") Then
+            WhereAt = WhereAt + " RETRIED"
+            Resume
+        End If
         Resume ExitHere
 
     End Function
@@ -451,6 +456,7 @@ ErrHandler:
             End If
         End If
 
+        IsItOK = True
         Return IsItOK
     End Function
 
