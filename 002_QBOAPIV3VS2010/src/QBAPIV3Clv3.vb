@@ -28,7 +28,7 @@ Partial Public Class QBAPIV3Cl
             DepartmentIDAR(DepartmentNdx) = pDepartment.Id
             DepartmentSyncTokenAR(DepartmentNdx) = pDepartment.SyncToken
             If Not (DepartmentCollection.Contains(DepartmentFNAR(DepartmentNdx))) Then
-                DepartmentCollection.Add(DepartmentCollection, DepartmentFNAR(DepartmentNdx))
+                DepartmentCollection.Add(pDepartment, DepartmentFNAR(DepartmentNdx))
             Else
                 pOutReason = "Department already in collection " & DepartmentFNAR(DepartmentNdx)
             End If
@@ -84,7 +84,7 @@ ErrHandler:
         CurrencySyncTokenAR(CurrencyNdx) = pCurrency.SyncToken
 
         If Not (CurrencyCollection.Contains(CurrencyFNAR(CurrencyNdx))) Then
-            CurrencyCollection.Add(CurrencyCollection, CurrencyFNAR(CurrencyNdx))
+            CurrencyCollection.Add(pCurrency, CurrencyFNAR(CurrencyNdx))
         Else
             pOutReason = "Currency already in collection " & CurrencyFNAR(CurrencyNdx)
         End If
@@ -142,7 +142,7 @@ ErrHandleR:
             CurrencySyncTokenAR(CurrencyNdx) = pCurrency.SyncToken
 
             If Not (CurrencyCollection.Contains(CurrencyFNAR(CurrencyNdx))) Then
-                CurrencyCollection.Add(CurrencyCollection, CurrencyFNAR(CurrencyNdx))
+                CurrencyCollection.Add(pCurrency, CurrencyFNAR(CurrencyNdx))
             Else
                 pOutReason = "Currency already in collection " & CurrencyFNAR(CurrencyNdx)
             End If
