@@ -63,7 +63,7 @@ Partial Public Class QBCommonCL
 
         QBOpen("", True, False, "", False, True, "XML", "")
 
-        pOutInvoiceRetList = QBAPIV3Cl.QBAPIInvoiceQuerySub(pName, pTxnID, pListID, Nothing, pRefNo, pFromTxnDate, pToTxnDate, pFromModTime,
+        pOutInvoiceRetList = QBAPIV3Cl.QBAPIInvoiceQuerySub(pName, pTxnID, pListID, Nothing, pRefNo, pFromTxnDate, pToTxnDate, pFromModDate,
                                            pFromModTime, pToModDate, pToModTime, Nothing, Nothing, Nothing, Nothing, pTxnIDAR, pPaidStatus, pOutTxnID, pOutEditSequence, Nothing, pOutInvoiceReadOnlyColObj, pOutReason)
         HaveRecord = Not aIsNothingOrEmpty(pOutInvoiceRetList, "")
         If HaveRecord Then
