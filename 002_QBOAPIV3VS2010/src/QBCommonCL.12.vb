@@ -333,6 +333,7 @@ ErrHandler:
         pOutReason = Msg
         DoErrorsNoReturnStdCancel(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
         SalesReceiptQuerySub = False
+        eRet = False
         If MyTesting Then
             On Error GoTo 0
             Resume
