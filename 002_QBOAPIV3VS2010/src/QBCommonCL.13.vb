@@ -106,7 +106,7 @@ Partial Public Class QBCommonCL
         End If
 
         InvoiceAddSub = QBAPICommonSalesAddSub("I", pOutAddObj, pOutInListID, pName, pDate, pRefNo, False, pMemo, pCustomerMsg, pBAddrAR, pSAddrAR, pClass, pClassListID, Nothing, Nothing, _
-                                        pDueDate, pShipDate, pShipMethod, Nothing, pPrintStatus, pEmailStatus, pAccntRec, pOutInAccntRecId, "", "", False, pEmailAddr, True, _
+                                        pDueDate, pShipDate, pShipMethod, Nothing, pPrintStat, pEmailStat, pAccntRec, pOutInAccntRecId, "", "", False, pEmailAddr, True, _
                                         pDepartment, pDepartmentId, True, pTerms, Nothing, UseCustTaxCode, pTaxCodeId, pTaxAmt, pTaxLetQBODo, pTaxIncludedStr, False, pDoTax, _
                                         Nothing, Nothing, Nothing, pTemplate, pTemplateListid, pPending, FormMainchkRefNoBlankOKChecked, pPONum, pRep, False, _
                                         Nothing, "", "", "", "", "", pTrackingNum, pAllowDupDocNum, pIncludeQueryParam, pAllowIPNPayment, True, True, True, pCFAR, pOutReason)
@@ -208,7 +208,7 @@ Err1:
         End If
 
         SalesCommonAddSub = QBAPICommonSalesAddSub(pType, SalesCommonAdd, pOutInListId, pName, pDate, pRefNo, False, pMemo, Nothing, Nothing, Nothing, pClass, pClassListID, Nothing, Nothing, _
-           Nothing, Nothing, pShipMethod, Nothing, pPrintStatus, pEmailStatus, Nothing, Nothing, "", "", False, Nothing, True, _
+           Nothing, Nothing, pShipMethod, Nothing, pPrintStat, pEmailStat, Nothing, Nothing, "", "", False, Nothing, True, _
            Nothing, Nothing, True, pTerms, Nothing, UseCustTaxCode, Nothing, 0D, False, "", False, True, _
            Nothing, Nothing, Nothing, pTemplate, pTemplateListid, pPending, FormMainchkRefNoBlankOKChecked, pPONum, pRep, True, _
            Nothing, "", "", "", "", "", "", False, Nothing, True, True, True, True, pCFAR, pOutReason)
