@@ -100,8 +100,8 @@ Partial Public Class QBCommonCL
         End If
 
 
-        Return QBAPIV3Cl.QBAPICommonSalesAddSub("I", pOutAddObj, pOutInListID, pName, pDate, pRefNo, False, pMemo, pCustomerMsg, pBAddrAR, pSAddrAR,
-                                           pClass, pClassListID, Nothing, Nothing, Nothing, pShipDate, pShipMethod, Nothing, pPrintStatus, pEmailStatus, pAccntRec, pOutInAccntRecId, "", "", False, Nothing, True, Nothing, Nothing, True, pTerms, Nothing, UseCustTaxCode,
+        Return QBAPIV3Cl.QBAPICommonSalesAddSub("CreditMemo", pOutAddObj, pOutInListID, pName, pDate, pRefNo, False, pMemo, pCustomerMsg, pBAddrAR, pSAddrAR,
+                                           pClass, pClassListID, Nothing, Nothing, Nothing, pShipDate, pShipMethod, Nothing, objGeneric2, objGeneric1, pAccntRec, pOutInAccntRecId, "", "", False, Nothing, True, Nothing, Nothing, True, pTerms, Nothing, UseCustTaxCode,
                                            Nothing, 0D, False, "", False, True, Nothing, Nothing, Nothing, pTemplate, pTemplateListid, pPending, CommonStubNew.FormMainchkRefNoBlankOKChecked, pPONum, pRep, False,
                                            Nothing, pLinkedId, pLinkedAmt, pLinkedType, pOutTxnId, pOutEditSequence, "", pAllowDups, Nothing, True, True, True, True, pCFAR, pOutReason)
 L0:
@@ -183,7 +183,7 @@ L1:
         pOutReason = ""
         TaxValue = CommonStubNew.FixVal(pTaxAmt, False, True)
 
-        lReturn = QBAPIV3Cl.QBAPICommonSalesAddSub("CreditMemo", pOutAddObj, pOutInListID, pName, pDate, pRefNo, False, pMemo, pCustomerMsg, Nothing, Nothing, pClass, pClassListID, Nothing, Nothing, Nothing, pShipDate, pShipMethod, Nothing, Nothing, Nothing, Nothing, Nothing, "", "", False, Nothing, True, Nothing, Nothing, True, pTerms, Nothing, pTaxCode, pTaxCodeId, TaxValue, False, "", False, True, Nothing, Nothing, Nothing, pTemplate, pTemplateListid, pPending, CommonStubNew.FormMainchkRefNoBlankOKChecked,
+        lReturn = QBAPIV3Cl.QBAPICommonSalesAddSub("CreditMemo", pOutAddObj, pOutInListID, pName, pDate, pRefNo, False, pMemo, pCustomerMsg, Nothing, Nothing, pClass, pClassListID, Nothing, Nothing, Nothing, pShipDate, pShipMethod, Nothing, lPrintStatus, lEmailStatus, Nothing, Nothing, "", "", False, Nothing, True, Nothing, Nothing, True, pTerms, Nothing, pTaxCode, pTaxCodeId, TaxValue, False, "", False, True, Nothing, Nothing, Nothing, pTemplate, pTemplateListid, pPending, CommonStubNew.FormMainchkRefNoBlankOKChecked,
 pPONum, pRep, True, pLineAR, "", "", "", pOutTxnId, pOutEditSequence, "", False, Nothing, True, True, True, True, pCFAR, pOutReason)
 
         CreditMemoAddSubX = lReturn
