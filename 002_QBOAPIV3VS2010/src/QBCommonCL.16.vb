@@ -69,7 +69,7 @@ Partial Public Class QBCommonCL
         Return True
 
 FINISHED:
-        Return True
+        Return False
 
 ErrHandler:
         Ern = Err.Number
