@@ -293,6 +293,7 @@ HandlerQUIET:
                 lReopened = True
 
                 QBOpen()
+                Resume
 SkipOnce:
 
             End If
@@ -333,14 +334,17 @@ SkipOnce:
 
         CustomerAddSub = False : lDataSvc = Nothing : lServiceContext = Nothing : pOutReason = "" : pOutListID = "" : pOutEditSequence = "" : pOutCustomer = Nothing : pOutRetObj = Nothing
 
+        On Error GoTo HandlerQUIET
+
         QBOpen()
 
         lPOF = QBAPIV3Cl.QBAPICustomerAddSub(pName, "", pOutCustomer, pLName, pFName, pMName, pSalutation, pSuffix, _
                                      pCompany, pParent, pParentId, pPhone, pPhoneAlt, pPhoneMobile, pFax, pBAddrAR, pSAddrAR, pEmail, pWeb, pActive, pContact, pContactAlt, pTaxCode, pTaxCodeId, pIsTaxableStr, _
-                                    pNotes, False, False, pPaymentMethod, Nothing, pTerms, pTermsId, _
+                                    pNotes, pIsJob, pBillWithParent, pPaymentMethod, pPaymentMethodId, pTerms, pTermsId, _
                                     pDeliveryMethod, pResaleNum, pAccntNo, "", "", pLimit, _
                                     pOpenBalStr, pOpenBalDate, "", "", True, True, pAddToARandCol, pOutReason)
         CustomerAddSub = (Not pOutCustomer Is Nothing) : pOutRetObj = pOutCustomer
+        If Not pOutCustomer Is Nothing Then pOutListID = pOutCustomer.Id : pOutEditSequence = pOutCustomer.SyncToken
 
 ExitFunction:
         fnDebug("Customer Add Sub Exit " & CustomerAddSub & " " & pOutReason)
