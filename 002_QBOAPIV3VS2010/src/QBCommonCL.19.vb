@@ -113,7 +113,7 @@ Partial Public Class QBCommonCL
                                pSAddrAR, _
                                pEmail, _
                                pWeb, _
-                               Nothing, _
+                               pActive, _
                                pContact, _
                                pContactAlt, _
                                pTaxCode, _
@@ -268,7 +268,7 @@ L1:
                              pClassListID, _
                              "", "", "", "", "", _
                              "", _
-                             "", _
+                             pRefno, _
                              Nothing, _
                              False, _
                              True, _
