@@ -66,12 +66,13 @@ DoError:
             pInventoryDateStr = Format(Today, "yyyy-MM-dd")
         ElseIf Not IsDate(pInventoryDateStr) Then
             pOutReason = "Start Inventory date is invalid " & pInventoryDateStr
+            GoTo ExitItemAdd
         End If
         'cleanup
         If pTax = "" Then pTax = pTaxCode   'assume if no tax code, tax applies to taxable
         If pTaxCode = "" Then pTaxCode = pTax
         'add it
-        ItemInventoryAddSub = QBAPIV3Cl.QBAPIItemAddSub(pOutItemRet, pName, ItemTypeEnum.NonInventory, pAccnt, pAccntId, pAccntCOGS, _
+        ItemInventoryAddSub = QBAPIV3Cl.QBAPIItemAddSub(pOutItemRet, pName, ItemTypeEnum.Inventory, pAccnt, pAccntId, pAccntCOGS, _
             pAccntCOGSId, pAccntAsset, pAccntAssetId, pDesc, pDescPurchase, pPrice, pCost, _
             pTaxCode, Nothing, Nothing, Nothing, pTaxIncludedStr, ThisQBIsNonTaxable, Nothing, Nothing, Nothing, Nothing, pParent, Nothing, _
             pQty, Nothing, False, True, "", CDate(pInventoryDateStr), Nothing, pOutId, pOutSyncToken, pSKU, pOutReason)
