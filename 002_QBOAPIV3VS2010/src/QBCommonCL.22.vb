@@ -111,18 +111,22 @@ LocalError:
         Dim vRet As Boolean
         Dim vRetHold As Boolean
 
+        On Error GoTo LocalError
+
 
         CommonStubNew.fnDebug("Item Discount Add Sub Entered " & pName & "/" & pParent, 5, False, True, True, False, False)
 
 
         vRet = QBAPIV3Cl.QBAPIItemAddSub(QBAPIV3Cl.ItemServiceRet, pName, ItemTypeEnum.Discount, pAccnt, Nothing, Nothing, Nothing,
-                                         Nothing, Nothing, Nothing, Nothing, pPrice, Nothing, Nothing,
+                                         Nothing, Nothing, pDesc, Nothing, pPrice, Nothing, pTax,
                                          Nothing, Nothing, Nothing, "", Nothing, Nothing,
                                          Nothing, Nothing, Nothing, pParent, Nothing, Nothing, Nothing, False,
                                          True, "", System.DateTime.MinValue, Nothing, "", "", "", pOutReason)
 
         CommonStubNew.fnDebug("Items Discount add sub - exit " & CStr(vRet), 5, False, True, True, False, False)
         Return vRet
+
+LocalError:
 
         CommonStubNew.Ern = Err.Number
         CommonStubNew.Erd = Err.Description
@@ -240,6 +244,7 @@ Skip:
             On Error GoTo LocalError
             Resume SkipDone
 SkipDone:
+            On Error GoTo LocalError
             If pAddToCol = False Then pCol = New Collection
 
         End If
