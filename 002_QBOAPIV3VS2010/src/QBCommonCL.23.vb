@@ -104,7 +104,7 @@ ERH:
             rtn = True
             pOutReason = "Continue"
         Else
-            rtn = QBAPIV3Cl.QBAPIPaymentAddSub(pOutRetObj, pOutReceivePaymentAdd, pListID, pName, pDate, pRefNo, False, pMemo, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, pAccntRec, Nothing, False, Nothing, True, Nothing, Nothing, pTotalAmt, pPaymentMethod, Nothing, pDepositTo, pDepositToId, pTxnID, Nothing, False, pDoQBReq, pOutTxnID, pOutEditSequence, pAddLine, pOutReason)
+            rtn = QBAPIV3Cl.QBAPIPaymentAddSub(pOutRetObj, pOutReceivePaymentAdd, pListID, pName, pDate, pRefNo, False, pMemo, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, pAccntRec, pARAccntListID, False, Nothing, True, Nothing, Nothing, pTotalAmt, pPaymentMethod, Nothing, pDepositTo, pDepositToId, pTxnID, Nothing, False, pDoQBReq, pOutTxnID, pOutEditSequence, pAddLine, pOutReason)
             Doing = "L"
             If Not rtn Then
                 If RetB = 2 Then GoTo xit   ' if cancel terminate everything
