@@ -280,7 +280,7 @@ Optional ByRef pName As String = "", Optional ByVal pListID As String = "", Opti
 Optional ByRef pOutAR() As String = Nothing,
 Optional ByRef pOutRetObj As Intuit.Ipp.Data.Department = Nothing,
 Optional ByRef pOutListID As String = Nothing,
-Optional ByVal pOutEditSequence As String = "",
+Optional ByRef pOutEditSequence As String = "",
 Optional ByRef pOutListOf As List(Of Intuit.Ipp.Data.Department) = Nothing,
 Optional ByRef pFNAR() As String = Nothing,
 Optional ByRef pNameAR() As String = Nothing,
@@ -330,7 +330,9 @@ Optional ByRef pOutReason As String = "") As Boolean
 
         End If
 
-        If pCol Is Nothing Then
+        If pName <> "" OrElse pListID <> "" Then
+            retval = (pOutListOf IsNot Nothing AndAlso pOutListOf.Count > 0)
+        ElseIf pCol Is Nothing Then
             retval = 0
         Else
             If pCol.Count <= 0 Then
@@ -372,7 +374,7 @@ Optional ByRef pName As String = "", Optional ByVal pListID As String = "", Opti
 Optional ByRef pOutAR() As String = Nothing,
 Optional ByRef pOutRetObj As Intuit.Ipp.Data.[Class] = Nothing,
 Optional ByRef pOutListID As String = Nothing,
-Optional ByVal pOutEditSequence As String = "",
+Optional ByRef pOutEditSequence As String = "",
 Optional ByRef pOutListOf As List(Of Intuit.Ipp.Data.[Class]) = Nothing,
 Optional ByRef pFNAR() As String = Nothing,
 Optional ByRef pNameAR() As String = Nothing,
@@ -422,7 +424,9 @@ Optional ByRef pOutReason As String = "") As Boolean
 
         End If
 
-        If pCol Is Nothing Then
+        If pName <> "" OrElse pListID <> "" Then
+            retval = (pOutListOf IsNot Nothing AndAlso pOutListOf.Count > 0)
+        ElseIf pCol Is Nothing Then
             retval = 0
         Else
             If pCol.Count <= 0 Then
