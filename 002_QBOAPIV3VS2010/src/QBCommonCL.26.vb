@@ -90,7 +90,7 @@ Partial Public Class QBCommonCL
                     S3 = S3 / 100
                     B3 = -Val(pAmt)
                     TmpNetTrnsAmt = (TmpTrnsTotalAmt - B3)
-                    TmpSTaxAmt = (S3 * TmpNetTrnsAmt)
+                    TmpSTaxAmt = Math.Round(S3 * TmpNetTrnsAmt, 2)
 
                     TmpSubTotAmt = (TmpTrnsTotalAmt - TmpNetTrnsAmt) / TmpNetTrnsAmt
                     J = TmpNetTrnsAmt + B3
