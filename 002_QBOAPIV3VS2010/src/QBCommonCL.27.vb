@@ -156,7 +156,7 @@ ItemServiceModSubErr:
         pOutReason = ""
 
         CostDbl = FixVal(pCostStr, False, True)
-        If CostStr <> "" AndAlso CostDbl <> 0 Then CostStr = Format(CostDbl, FormatPrice)
+        If pCostStr <> "" AndAlso CostDbl <> 0 Then pCostStr = Format(CostDbl, FormatPrice)
 
         If pDescPurchase = "" Then pDescPurchase = pDesc
         If pDesc = "" Then pDesc = pDescPurchase
@@ -237,9 +237,9 @@ doItemInventoryCommonErr:
                       Nothing, _
                       pColTrns, _
                       pOutReason)
-        ReceivePaymentQuerySub = aIsNothingOrEmpty(colRET, "")
+        ReceivePaymentQuerySub = Not aIsNothingOrEmpty(colRET, "")
         If ReceivePaymentQuerySub Then
-            pOutCnt = pColTrns.Count
+            pOutCnt = colRET.Count
         End If
         Dim CntStr = "none"
         If Not colRET Is Nothing Then
@@ -301,10 +301,11 @@ ReceivePaymentQuerySubErr:
             pAR(iA) = objRET.Name
             iA = iA + 1
         Next
-        iA = 0
-        ReDim pAR(iA)
-        ReDim pTaxableAR(iA)
-        ReDim pActiveAR(iA)
+        i = iA
+        ReDim Preserve pAR(iA)
+        ReDim Preserve pTaxableAR(iA)
+        ReDim Preserve pActiveAR(iA)
+        SalesTaxCodeQuerySub = True
 SalesTaxCodeQuerySuba:
 
 syncExit:
