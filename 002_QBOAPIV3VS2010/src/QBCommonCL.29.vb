@@ -149,7 +149,7 @@ TheExit:
                 pCol.Add(Term)
             Next
         End If
-        TermsQuerySub = CBool(Not pCol Is Nothing AndAlso pCol.Count > 0)
+        TermsQuerySub = CBool(pOutListOf IsNot Nothing AndAlso pOutListOf.Count > 0 AndAlso Not pCol Is Nothing AndAlso pCol.Count > 0)
         If TermsQuerySub = True Then
             If pName <> "" OrElse pListID <> "" Then
                 ListID = pOutListOf(0).Id
