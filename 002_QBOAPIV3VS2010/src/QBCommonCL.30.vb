@@ -68,13 +68,14 @@ Partial Public Class QBCommonCL
                                                     True, True, False, QBAPIV3Cl.ENMatchCriterion.mcNone,
                                                     "", "", False, "", False, Nothing, 0,
                                                     -33, CType(-3, Intuit.Ipp.Data.ItemTypeEnum), Nothing, Nothing, False, "", "", pOutReason)
+            If ResponseMsgSetI IsNot Nothing Then
             Response = ResponseMsgSetI.ResponseList(0)
             StatusCode = Response.StatusCode
             StatusMessage = Response.StatusMessage
             StatusSeverity = Response.StatusSeverity
             Msg = Response.Type.ToString & " Status: Code = " & StatusCode & ", Message = " & StatusMessage & ", Severity = " & StatusSeverity & vbNewLine
 
-            item1 = CType(CType(Response, Object).Detail(), List(Of Intuit.Ipp.Data.Item))
+            If item1 Is Nothing Then item1 = CType(CType(Response, Object).Detail(), List(Of Intuit.Ipp.Data.Item))
             ResponseType = Response.Type
             If StatusCode = 1 Or StatusCode = 500 Then Return ItemInventoryQuerySub
 
@@ -84,6 +85,7 @@ Partial Public Class QBCommonCL
                 Else
                     GoTo ExitWithError
                 End If
+            End If
             End If
 
             If item1 Is Nothing Then GoTo ExitWithError
