@@ -46,7 +46,7 @@ Partial Public Class QBCommonCL
 
         pOutBillRetList = QBAPIV3Cl.QBAPIBillQuerySub(pName, pTxnID, pRefNo,
                      pFromTxnDate, pToTxnDate, pFromModDate, pFromModTime,
-                     pToModDate, Nothing, Nothing, Nothing, Nothing, Nothing, QBAPIV3Cl.enPaidStatus.psAll,
+                     pToModDate, pToModTime, Nothing, Nothing, Nothing, Nothing, CType(pPaidStatus, QBAPIV3Cl.enPaidStatus),
                      "", "", Nothing, pTxnIDAR, "", pOutReason)
 
         If aIsNothingOrEmpty(pOutBillRetList, "") Then
