@@ -54,7 +54,7 @@ Partial Public Class QBCommonCL
             Return False
         End If
 
-        If QBAPIV3Cl.QBAPIBillAddSub(pBillAdd, , pName, pTxnDate, pRefNo, ,,,,,, pClass, pClassListId, pDueDate,,,,,,, False, , True, pDepartment, pDepartment, pTerms, pTermsListId, , , 0,, , , , pCust, pCust, , pAmt, pAllowDupDocNum, pIncludeQueryParam, pOutReason) Then
+        If QBAPIV3Cl.QBAPIBillAddSub(pBillAdd, , pName, pTxnDate, pRefNo, ,,,,,, pClass, pClassListId, pDueDate,,,,,,, False, , True, pDepartment, pDepartmentListId, pTerms, pTermsListId, , , 0,, , , , pCust, pCustListId, , pAmt, pAllowDupDocNum, pIncludeQueryParam, pOutReason) Then
             Return True
         End If
         Exit Function
@@ -121,7 +121,7 @@ fnErr:
             Return False
         End If
 
-        If QBAPIV3Cl.QBAPIVendorCreditAddSub(pOutVendorCreditAdd, , pName, pTxnDate, pRefNo, , , , , , , pClass, pClassListId, pDueDate, , , , , , , False, , True, pDepartment, pDepartment, pTerms, pTermsListId, , , 0,, , , , pCust, pCust, , pOutReason) Then
+        If QBAPIV3Cl.QBAPIVendorCreditAddSub(pOutVendorCreditAdd, , pName, pTxnDate, pRefNo, , , , , , , pClass, pClassListId, pDueDate, , , , , , , False, , True, pDepartment, pDepartmentListId, pTerms, pTermsListId, , , 0,, , , , pCust, pCustListId, , pOutReason) Then
             Return True
         End If
 
@@ -213,7 +213,7 @@ fnErr:
 
         On Error GoTo fnErr
 
-        If Item <> "" OrElse pAccnt <> "" Then
+        If pItem <> "" OrElse pAccnt <> "" Then
             G2 = 0
         Else
             G2 = 1
@@ -221,13 +221,13 @@ fnErr:
 
         G2 = G2 And Not pDescOnly
 
-        If Item = "" Then
+        If pItem <> "" Then
             If QBAPIV3Cl.QBAPIAddItemBasedExpenseLine(pLineAR, pItem, pListID, pDesc, pCost, pQty, pAmt,, pTaxCode, , pClass, pOutInClassListId, , , , , pCust, pOutInCustListId, pClear, pBillable, pOutReason) Then
                 Return True
             End If
             Exit Function
         Else
-            If QBAPIV3Cl.QBAPIAccountBasedExpenseLineAdd(pLineAR, pAmt, pAccnt, pOutInAccntId, pDesc, pTaxCode, Nothing, pClass, pOutInClassListId, Nothing, Nothing, Nothing, "", pClear, pBillable, pOutReason) Then
+            If QBAPIV3Cl.QBAPIAccountBasedExpenseLineAdd(pLineAR, pAmt, pAccnt, pOutInAccntId, pDesc, pTaxCode, Nothing, pClass, pOutInClassListId, pCust, pOutInCustListId, Nothing, "", pClear, pBillable, pOutReason) Then
                 Return True
             End If
             Exit Function
