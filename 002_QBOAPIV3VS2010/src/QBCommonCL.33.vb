@@ -70,7 +70,7 @@ ErrorHandler:
         If Err.Number = qbErrNotInVer Then
             Resume Next
         End If
-        Msg = "Unable to process JE Debit Line row#=& row"
+        Msg = "Unable to process JE Debit Line row#=& row " + Msg
         pOutReason = Msg
         DoErrorsNoReturn(Msg, "ERROR" & vbTab & vbTab & Msg, "Hit YES to continue, NO to terminate", 4, 7, False, False, True, 1, True, Nothing)
         Return ExitBool
