@@ -48,7 +48,7 @@ Partial Public Class QBCommonCL
 
         If pAccntFrom = "" Then
             pOutReason = "Bank from is missing "
-            pOutReason = Msg
+            Msg = pOutReason
 
             DoErrorsNoReturnCancelStop(pOutReason, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
             GoTo ExitFunction
@@ -219,6 +219,8 @@ QBAddErrorHandler:
                 pTempOutXML = "Change the default to always turn off email flag for invalid/missing email addresses?" & vbCrLf & _
                   "Must save the settings to make 'permanent'"
                 pOutReason = Msg
+                DoEmailFixRetry = True
+                pOutMsg = pMsg
             Else
                 DoEmailFixRetry = True
                 pOutMsg = pMsg
