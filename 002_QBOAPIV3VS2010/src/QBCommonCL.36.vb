@@ -95,7 +95,6 @@ L2:
 
         On Error GoTo L2
         pOutReason = ""
-        pTALines0a = pTransRet.type.ToString()
         pOutLineFnAR = Nothing
         pOutLineNamesAR = Nothing
         pOutLineOrTypeAR = Nothing
@@ -117,6 +116,7 @@ L2:
         End If
 
         pTALines0b = 0
+        pTALines0a = pTransRet.type.ToString()
         If pTALines0a.StartsWith("I") Then
             pTALines0 = pTransRet.ORInvoiceLineRetList
         ElseIf pTALines0a.StartsWith("SalesR") Then
@@ -218,7 +218,7 @@ L2:
             Debugger.Break()
             Resume
         End If
-        pOutReason = Msg
+        If pOutReason = "" Then pOutReason = Msg
         DoErrorsNoReturn(pOutReason, "CRITICAL" & vbTab & pOutReason, "Hit YES to continue, NO to terminate", 4, 7, False, False, True, 1, True, Nothing)
         Resume L1
 
