@@ -162,8 +162,7 @@ vbDoErrorHandler:
 
             ItemXTypeStrAR(ndx) = pItemType
             If pNdx < 0 Then
-                ndx = ndx + 1
-                ThisItemNdx = ndx - 1
+                ThisItemNdx = ndx
             End If
 
             If pAddToCol Then
