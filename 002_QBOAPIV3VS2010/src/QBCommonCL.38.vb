@@ -177,7 +177,7 @@ Partial Public Class QBCommonCL
             pOutObj = QBAPIV3Cl.ItemInventoryAssemblyRet
         ElseIf UCase(Left(pItemTypeStr, 1)) = "N" Then
             pOutOrItemType = Intuit.Ipp.Data.ItemTypeEnum.NonInventory
-            AddOne = ItemNonInventoryAddSub(ItemSR, ItemParent, QBAPIV3Cl.Desc, "", QBAPIV3Cl.PriceStr, pAI, "", pAE, "", SalesTax, pTaxIncludedStr, Cost, pOutObj, pOutId, pOutSyncToken, "", "", pOutReason)
+            AddOne = ItemNonInventoryAddSub(ItemSR, ItemParent, QBAPIV3Cl.Desc, "", Price, pAI, "", pAE, "", SalesTax, pTaxIncludedStr, Cost, pOutObj, pOutId, pOutSyncToken, "", "", pOutReason)
             If Not AddOne Then
                 If RetB = MsgBoxResult.Cancel Then GoTo errorhandlerBatchX
             End If
@@ -239,7 +239,7 @@ Partial Public Class QBCommonCL
             ItemRetTest = pOutObj
 
             ''dose NOT contain???  bad in VS, good in VB6
-            [Type] = pOutObj.Type
+            If pOutObj IsNot Nothing Then [Type] = pOutObj.Type Else [Type] = ""
 
             If InStr(UCase([Type]), "ITEM") > 0 Then
 
