@@ -40,6 +40,7 @@ Partial Public Class QBCommonCL
     Optional ByRef pOutVendor As Vendor = Nothing, Optional ByRef pOutListId As String = "", Optional ByRef pOutEditSequence As String = "", _
     Optional ByVal pAddObj As Object = Nothing, _
     Optional ByVal pTaxCode As String = "", Optional ByVal pTaxItem As String = "", Optional ByVal pPager As String = "", Optional ByVal pType As Object = Nothing, Optional ByVal pReportErr As Boolean = False, Optional ByRef pOutReason As String = "") As Boolean
+        On Error GoTo ErrHandler
         VendorAddSub = False
 
         Dim cnt As Integer = 0
@@ -94,7 +95,7 @@ ErrHandler:
         VendorMod.Id = pListID
         VendorMod.SyncToken = pEditSequence
         VendorModSub = QBAPIV3Cl.QBAPIVendorModSub(pListID, pEditSequence, VendorRet, pName, pLName, pFName, pMName, pSalutation, pSuffix, "", pCompany, _
-            Nothing, Nothing, pPhone, pPhoneAlt, pPhoneMobile, pPager, pFax, pBAddrAR, Nothing, Email, pWeb, Nothing, _
+            Nothing, Nothing, pPhone, pPhoneAlt, pPhoneMobile, pPager, pFax, pBAddrAR, Nothing, pEmail, pWeb, Nothing, _
             pContact, pContactAlt, Nothing, Nothing, _
             pNotes, pTaxNumber, pAccntNo, pTerms, pTermsId, p1099Str, True, pOutListId, pOutEditSequence, pOutReason)
 ExitHandler:
@@ -132,6 +133,7 @@ ErrHandler:
         Optional ByVal pOpenBalStr As String = "", Optional ByVal pOpenBalDate As DateTime = Nothing, Optional ByVal pSSN As String = "", _
         Optional ByRef pOutListId As String = "", Optional ByRef pOutEditSequence As String = "", Optional ByRef pOutReason As String = "") As Boolean
 
+        On Error GoTo ErrHandler
         EmployeeAddSub = False
         Dim cnt As Integer = 0
         Dim cntMsg As String = ""
@@ -177,6 +179,10 @@ ErrHandler:
         pOutNdx = QBAPIV3Cl.GetCustomerNdx(pName, True, False, "", True, "", "", pOutObj, pOutReason)
         If pOutNdx > -1 Then
             pOutTypeStr = "Customer"
+            If Not pOutObj Is Nothing Then
+                pOutListID = pOutObj.id
+                pOutEditSequence = pOutObj.synctoken
+            End If
         Else
             pOutNdx = QBAPIV3Cl.GetVendorNdx(pName, False, True, pOutListID, pOutEditSequence, pOutObj, "", pOutReason)
             If pOutNdx > -1 Then
@@ -211,7 +217,10 @@ ExitHandler:
         Exit Function
 ErrHandler:
         Ern = Err.Number : Erd = Err.Description
-        Msg = "Enti"
+        Msg = "Entity Query Sub Err=" & Ern & " " & Erd
+        pOutReason = Msg
+        EntityQuerySub = False
+        Resume ExitHandler
     End Function
 
 #End Region
