@@ -141,6 +141,7 @@ GetIt:
   End Function
   Public Function GetQBPreferences(Optional ByRef pOutReason As String = "") As Boolean
 
+    On Error GoTo ErrHandler
     pOutReason = ""
     PreferencesRet = Nothing
     If ProdPathGlobal = "" Then ProdPathGlobal = ProdPath
@@ -189,6 +190,7 @@ ErrHandler:
       fnDebug("QuickBooks Close Profile deleted " & QBAPIV3Cl.OAuthProfileFFn, 5, False, True, True, False, False)
 
     End If
+ClearContext:
     On Error Resume Next
     theContext = Nothing
     TheDataService = Nothing
@@ -223,6 +225,7 @@ ErrHandler:
       End If
     End If
     fnDebug(pOutReason, 5, False, True, True, False, False)
+    Resume ClearContext
 
   End Sub
 
@@ -333,7 +336,7 @@ ErrHandler:
         CompanyPostalCode = pCompanyRet.CompanyAddr.PostalCode
       End If
 
-      If pCompanyRet.CompanyAddr.CountryCode Is Nothing Then
+      If pCompanyRet.CompanyAddr.Country Is Nothing Then
       Else
 
         CompanyCountry = pCompanyRet.CompanyAddr.Country
