@@ -49,6 +49,7 @@ Partial Public Class QBCommonCL
                     pOutReason = "Invalid from Mod time " & pFromModTime
                     GoTo TheExit
                 End If
+                FromModDateTime = Format(DT1, "yyyy-MM-dd'T'HH:mm:ss")
             End If
         End If
         If pToModDate <> "" Then
@@ -62,6 +63,7 @@ Partial Public Class QBCommonCL
                     pOutReason = "Invalid To Mod time " & pToModTime
                     GoTo TheExit
                 End If
+                ToModDateTime = Format(DT1, "yyyy-MM-dd'T'HH:mm:ss")
             End If
         End If
 
