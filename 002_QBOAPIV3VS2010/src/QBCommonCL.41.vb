@@ -142,7 +142,7 @@ Er:
         Dim writer As New System.Xml.Serialization.XmlSerializer(pMyAddObj.GetType())
         writer.Serialize(file, pMyAddObj)
         file.Close()
-        XmlSerializeObj = file.ToString
+        XmlSerializeObj = System.IO.File.ReadAllText(pFFn)
 
 
     End Function
@@ -160,7 +160,7 @@ Er:
 
 
     Sub saveProfileToDiskOld() '65
-        Using datasource As System.IO.FileStream = System.IO.File.OpenWrite(ProdPath & QBAPIV3Cl.OAuthProfileFn)
+        Using datasource As System.IO.FileStream = System.IO.File.Create(ProdPath & QBAPIV3Cl.OAuthProfileFn)
             Dim serializer As New System.Xml.Serialization.XmlSerializer(_IppRealmOAuthProfile.GetType())
             Dim textWriter As New System.IO.StringWriter
             serializer.Serialize(textWriter, _IppRealmOAuthProfile)
@@ -248,7 +248,7 @@ Er:
             GoTo ExitTry
         End If
 
-        If pName.ToUpper.StartsWith("NET") AndAlso Len(pName) > 4 AndAlso pDueDays = "" Then
+        If pName.ToUpper.StartsWith("NET") AndAlso Len(pName) > 3 AndAlso pDueDays = "" Then
             rID = Val(Mid(pName, 4))
             If rID > 0 Then
                 pDueDays = rID
@@ -346,7 +346,7 @@ Er:
 
         QBOpen("", True, False, "", False, True, "XML", "")
 
-        If pName.ToUpper.StartsWith("NET") AndAlso Len(pName) > 4 AndAlso pDueDays = "" Then
+        If pName.ToUpper.StartsWith("NET") AndAlso Len(pName) > 3 AndAlso pDueDays = "" Then
             rID = Val(Mid(pName, 4))
             If rID > 0 Then
                 pDueDays = rID
