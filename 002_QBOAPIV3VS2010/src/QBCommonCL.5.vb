@@ -339,7 +339,7 @@ SkipCmp:
 
             Msg = Msg & vbCrLf _
               & "ItemInventoryRet: FullyQualifiedName = " & ItemInventoryRet.FullyQualifiedName
-            If ItemInventoryRet.QtyOnHandSpecified = False Then
+            If ItemInventoryRet.QtyOnHandSpecified = True Then
               Msg = Msg & ", QuantityOnHand = " & ItemInventoryRet.QtyOnHand.ToString
             End If
 
