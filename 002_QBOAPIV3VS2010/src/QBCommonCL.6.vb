@@ -327,7 +327,7 @@ zErrHandler:
         If pAsString Then
             pObj.SetAsString(mDat)
         Else
-            pObj = pDat
+            pObj = mDat
         End If
         mMaxLen = mMaxLen
 zExit:
