@@ -66,7 +66,7 @@ Partial Public Class QBCommonCL
         If pAsString = True Then
             pObj.SetAsString(lcData)
         Else
-            pObj = pDat
+            pObj = IIf(pFormatAmt OrElse pFormatPrice, lcData, pDat)
         End If
     
         idx = idx
@@ -142,7 +142,7 @@ L0:
 
         If Len(pDat) = 0 And pBlanksOK = False Then Exit Sub
         On Error Resume Next
-        lc = pObj.FullyQualifiedName.GetMaxLength()
+        lc = pObj.GetMaxLength()
         Ern = Err.Number : Erd = Err.Description
         If Ern <> 0 Then lc = -3
         On Error GoTo 0
