@@ -118,6 +118,7 @@ Partial Public Class QBCommonCL
 
             If formSpecialchkRepSpecCharsB4DoChecked AndAlso (formSpecialchkRepSpecCharsChecked OrElse frmSpecialchkRepAllSpecCharsChecked) AndAlso Doit Then
                 RespXML = Nothing
+                If MyRequestXML <> "" Then SendXML = MyRequestXML Else SendXML = tempRequestMsgSet.ToXMLString()
                 fnDebug("QuickBooks Do Request - Doing the Request XML string " & SendXML, 5, False, True, True, False, False)
                 pResponseMsgSet = QBSessionManager.DoRequestsFromXMLString(SendXML)
             ElseIf MyRequestXML <> "" Then
