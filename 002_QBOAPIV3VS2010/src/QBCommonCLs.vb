@@ -44,7 +44,7 @@ Partial Public Class QBCommonCL
         End If
 
 
-        If Item = "" Then
+        If pItem <> "" Then
             rVal = QBAPIAddItemBasedExpenseLine(pLineAR, pItem, pListID, pDesc, pCost, pQty, pAmt, Nothing, pTaxCode, Nothing, pClass, pOutInClassListId, Nothing, Nothing, Nothing, Nothing, pCust, pOutInCustListId, pClear, pBillable, pOutReason)
         Else
             rVal = QBAPIAccountBasedExpenseLineAdd(pLineAR, pAmt, pAccnt, pOutInAccntId, pDesc, pTaxCode, Nothing, pClass, pOutInClassListId, Nothing, Nothing, Nothing, "", pClear, pBillable, pOutReason)
@@ -159,7 +159,7 @@ ErrHandler:
 
 ExitNow:
         fnDebug("Item Line Add Sub Exit " & rVal & " " & pOutReason, 5, False, True, True, False, False)
-        Return True
+        Return rVal
 
 
 ErrHandler:
@@ -212,14 +212,14 @@ ErrHandler:
         End If
 
         rVal = QBAPIJournalEntryAddSub(pJournalEntryAdd, pDate, pRefNo, Nothing, Nothing, Nothing, pMemo, pClass, pClassListId, pDepartment, pDepartmentId, False, pOutReason)
-        rVal = True
+        If Not rVal Then GoTo ExitNow
 ExitNow:
         fnDebug("Journal Entry Add Sub Exit " & rVal & " " & pOutReason, 5, False, True, True, False, False)
         Return rVal
 
 ErrHandler:
         Ern = Err.Number : Erd = Err.Description
-        pOutReason = "JEAS Err=" & Erd & " " & Erd
+        pOutReason = "JEAS Err=" & Ern & " " & Erd
         If MyTesting Then Stop : Resume
         If Err.Number = qbErrNotInVer Then Resume Next
         pOutReason = ("Unable to process JE " & pOutReason)
@@ -276,9 +276,9 @@ ErrHandler:
             pOutReason = "Amt 0" : GoTo ExitNow
         ElseIf Val(pAmt) < 0 OrElse pDC = "C" Then ' Credit
 
-            rVal = JournalEntryCreditLineAddSub(-CDbl(pAmt), pLineAR, pDate, pMemo, pAccnt, pOutInAccntID, pName, pNameID, pNameTypeStr, pClass, pClassID, pDepartment, pDepartmentId, "", "", Nothing, False, pOutReason)
+            rVal = JournalEntryCreditLineAddSub(-CDbl(pAmt), pLineAR, pDate, pMemo, pAccnt, pOutInAccntID, pName, pNameID, pNameTypeStr, pClass, pClassID, pDepartment, pDepartmentId, "", "", Nothing, pAllowZero, pOutReason)
         Else
-            rVal = JournalEntryDebitLineAddSub(pAmt, pLineAR, pAccnt, pOutInAccntID, pDate, pMemo, pName, pNameID, pNameTypeStr, pClass, pClassID, pDepartment, pDepartmentId, "", "", Nothing, False, pOutReason)
+            rVal = JournalEntryDebitLineAddSub(pAmt, pLineAR, pAccnt, pOutInAccntID, pDate, pMemo, pName, pNameID, pNameTypeStr, pClass, pClassID, pDepartment, pDepartmentId, "", "", Nothing, pAllowZero, pOutReason)
         End If
 
 
