@@ -122,7 +122,8 @@ Partial Public Class QBCommonCL
             End If
             QBSetVal(lSaleItemLine.ServiceDate, lSDate, False, False, False, True, False, "")
 
-            If Right(pPrice, 1) <> "%" Then
+            If Len(pPrice) = 0 Then
+            ElseIf Right(pPrice, 1) <> "%" Then
                 lSaleItemLine.AnyIntuitObject = CDec(pPrice)
                 lSaleItemLine.ItemElementName = Intuit.Ipp.Data.ItemChoiceType.UnitPrice
             Else
@@ -146,10 +147,12 @@ Partial Public Class QBCommonCL
 
             If (pDoTax = True) OrElse DoingQBOE Then
                 lTDT = New Intuit.Ipp.Data.TxnTaxDetail
-                pAddObj.TxnTaxDetail = New Intuit.Ipp.Data.ReferenceType
+                pAddObj.TxnTaxDetail = lTDT
+                lTDT.TxnTaxCodeRef = New Intuit.Ipp.Data.ReferenceType
 
-                pAddObj.TxnTaxDetail.TxnTaxCodeRef.name = pTaxCode
+                lTDT.TxnTaxCodeRef.name = pTaxCode
             End If
+            lRetB = True
         End If   'end of detail part
         If bQBLineDEsNotSupported = False Then
             If Not IsNothing(pCFAR) Then
