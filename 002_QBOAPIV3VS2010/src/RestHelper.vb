@@ -73,8 +73,8 @@ Public NotInheritable Class RestHelper
 
     Dim context As New ServiceContext(profile.RealmId, CType(profile.DataSource, Intuit.Ipp.Core.IntuitServicesType), qboReqVal)
 
-    ' log every request/response (so we can view them in the file system for debugging):
-    context.IppConfiguration.Logger.RequestLog.EnableRequestResponseLogging = True
+    ' request/response logging to the file system is off by default:
+    context.IppConfiguration.Logger.RequestLog.EnableRequestResponseLogging = False
 
     context.IppConfiguration.Logger.RequestLog.ServiceRequestLoggingLocation = "c:\000logsProdv3"
     Return context
