@@ -844,6 +844,7 @@ namespace IIFImporterQBO
 			bool result = default(bool);
 			string a = Conversions.ToString(pFn);
 			retB = SetFileAttributes(ref a, Conversions.ToInteger(pAttr));
+			result = retB != 0;
 			return result;
 		}
 
@@ -1449,11 +1450,11 @@ namespace IIFImporterQBO
 			T = X.Top;
 			L = X.Left;
 			int tempRefParam = HWND_TOPMOST;
-			int tempRefParam2 = (int) X.Top;
-			int tempRefParam3 = (int) X.Left;
+			int tempRefParam2 = (int) X.Left;
+			int tempRefParam3 = (int) X.Top;
 			int tempRefParam4 = (int) 0;
 			int tempRefParam5 = (int) 0;
-			int tempRefParam6 = (int) 0;
+			int tempRefParam6 = (int) (conSwpNoMove | conSwpNoSize);
             SetWindowPos(X.Handle.ToInt32(), tempRefParam, tempRefParam2, tempRefParam3, tempRefParam4, tempRefParam5, tempRefParam6);
 
 			X.Height = H;
