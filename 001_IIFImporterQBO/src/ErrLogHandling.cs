@@ -49,7 +49,7 @@ namespace IIFImporterQBO
             // passed.
             bool doDontAsk = true;
             object retBDefault = 1;
-            return DoErrorsNoReturnStd(ref pMsg, ref pTrout2, ref pMsgYesNo, ref pVbYesNo, ref pTermOn, ref pForce, ref pUseMyBox, ref doDontAsk, ref retBDefault, ref pSetSkip);
+            return DoErrorsNoReturn(ref pMsg, ref pTrout2, ref pMsgYesNo, ref pVbYesNo, ref pTermOn, ref pForce, ref pUseMyBox, ref doDontAsk, ref pSetSkip);
         }
 
         /// <summary>
@@ -220,7 +220,7 @@ namespace IIFImporterQBO
                 int tabPos = Strings.InStr(Msg2File, "\t", CompareMethod.Binary);
                 if (tabPos > 0 && Operators.CompareString(Strings.Mid(str, tabPos + 1, 1), "=", false) == 0)
                 {
-                    CommonM.Msg = Conversions.ToString(false);
+                    CommonM.Msg = str;
                     debugLevel = 5;
                     debugFlag1 = false;
                     debugFlag2 = true;
@@ -292,11 +292,11 @@ namespace IIFImporterQBO
                     CommonM.CMD.Text = "No";
                     CommonM.CMD.Visible = true;
                     CommonM.CMD.Tag = MsgBoxResult.No;
-                    CommonM.CMD = My.MyProject.Forms.frmBox.cmds[1];
+                    CommonM.CMD = My.MyProject.Forms.frmBox.cmds[2];
                     CommonM.CMD.Text = "OK";
                     CommonM.CMD.Visible = true;
                     CommonM.CMD.Tag = MsgBoxResult.Ok;
-                    CommonM.CMD = My.MyProject.Forms.frmBox.cmds[1];
+                    CommonM.CMD = My.MyProject.Forms.frmBox.cmds[3];
                     CommonM.CMD.Text = "CANCEL";
                     CommonM.CMD.Visible = true;
                     CommonM.CMD.Tag = MsgBoxResult.Cancel;
