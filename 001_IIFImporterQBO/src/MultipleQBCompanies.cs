@@ -52,7 +52,7 @@ namespace IIFImporterQBO
 					}
 					for (Ndx = Ndx; Ndx <= (short)(aIIFImporterM.CompaniesNdx - 1); Ndx++)
 					{
-						if (Operators.LikeString(us, Strings.UCase(aIIFImporterM.CompaniesIIFFolderAR[Ndx]), CompareMethod.Binary))
+						if (Operators.LikeString(us, Strings.UCase(aIIFImporterM.CompaniesIIFFnAR[Ndx]), CompareMethod.Binary))
 						{
 							GetFileQBFFnRet = aIIFImporterM.CompaniesQBFFNAR[Ndx];
 							CommonM.sAR = Strings.Split(aIIFImporterM.CompaniesQBFFNAR[Ndx], "\\", -1, CompareMethod.Binary);
