@@ -42,7 +42,7 @@ namespace IIFImporterQBO
 			{
 				lFlds = pFlds;
 			}
-			return QBSetValCommon(pObj, Conversions.ToShort(pDat), tempNdxAR, lFlds, pBlanksOK, false, pFormatPrice, pFormatAmt);
+			return QBSetValCommon(pObj, Conversions.ToShort(pDat), tempNdxAR, lFlds, pBlanksOK, pExceedsMaxLenIsErr, pFormatPrice, pFormatAmt);
 		}
 
 		public static int QBSetValT(object pObj, object pDat, bool pBlanksOK = false, bool pExceedsMaxLenIsErr = false)
