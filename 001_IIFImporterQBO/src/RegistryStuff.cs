@@ -238,14 +238,13 @@ namespace IIFImporterQBO
                 switch (lngRootKey)
                 {
                     case HKEY_LOCAL_MACHINE:
-                        // strRegKeyName is not a key name here; it is converted to an integer and
-                        // used as the permission-check mode, so a non-numeric value throws and the
-                        // method returns null. FullControl needs write rights, which the machine
+                        // strRegKeyName is appended to the path as the subkey to open.
+                        // FullControl needs write rights, which the machine
                         // root usually denies to standard users.
-                        oReg = IIFImporterQBO.My.MyProject.Computer.Registry.LocalMachine.OpenSubKey(strRegKeyPath, (Microsoft.Win32.RegistryKeyPermissionCheck)Microsoft.VisualBasic.CompilerServices.Conversions.ToInteger(strRegKeyName), System.Security.AccessControl.RegistryRights.FullControl);
+                        oReg = IIFImporterQBO.My.MyProject.Computer.Registry.LocalMachine.OpenSubKey(CommonM.SlashAdd(ref strRegKeyPath) + strRegKeyName, Microsoft.Win32.RegistryKeyPermissionCheck.Default, System.Security.AccessControl.RegistryRights.FullControl);
                         break;
                     case HKEY_CURRENT_USER:
-                        oReg = IIFImporterQBO.My.MyProject.Computer.Registry.CurrentUser.OpenSubKey(strRegKeyPath, (Microsoft.Win32.RegistryKeyPermissionCheck)Microsoft.VisualBasic.CompilerServices.Conversions.ToInteger(strRegKeyName), System.Security.AccessControl.RegistryRights.FullControl);
+                        oReg = IIFImporterQBO.My.MyProject.Computer.Registry.CurrentUser.OpenSubKey(CommonM.SlashAdd(ref strRegKeyPath) + strRegKeyName, Microsoft.Win32.RegistryKeyPermissionCheck.Default, System.Security.AccessControl.RegistryRights.FullControl);
                         break;
                 }
                 functionReturnValue = oReg;
@@ -320,7 +319,9 @@ namespace IIFImporterQBO
             // intFileLastWrite receives the new key handle, not a time value; it is closed right
             // away because only the key's existence is needed.
             m_lngRetVal = RegCreateKey(lngRootKey, ref strRegKeyPath, ref intFileLastWrite);
-            m_lngRetVal = RegCloseKey(intFileLastWrite);
+            if (m_lngRetVal != ERROR_SUCCESS)
+                return m_lngRetVal;
+            RegCloseKey(intFileLastWrite);
             return functionReturnValue;
         }
         #endregion
