@@ -83,9 +83,13 @@ namespace IIFImporterQBO
 				num2 = num3;
 				while (num2 <= num4)
 				{
-					array = Strings.Replace(array, SpecCharRepAR[num2], SpecCharRepAR[num2 + 1], 1, -1, Microsoft.VisualBasic.CompareMethod.Binary);
+					if (Operators.CompareString(SpecCharRepAR[num2], "&amp;", false) != 0)
+					{
+						array = Strings.Replace(array, SpecCharRepAR[num2], SpecCharRepAR[num2 + 1], 1, -1, Microsoft.VisualBasic.CompareMethod.Binary);
+					}
 					num2 = num2 + 2;
 				}
+				array = Strings.Replace(array, "&amp;", "&", 1, -1, Microsoft.VisualBasic.CompareMethod.Binary);
 				if (Operators.CompareString(pConvertQ2, "", false) != 0)
 				{
 					array = Strings.Replace(array, "?", pConvertQ2, 1, -1, Microsoft.VisualBasic.CompareMethod.Binary);
@@ -111,9 +115,13 @@ namespace IIFImporterQBO
 				var num7 = 0;
 				var num8 = (int)SpecCharNdx;
 				num2 = num7;
+				array = Strings.Replace(array, "&", "&amp;", 1, -1, Microsoft.VisualBasic.CompareMethod.Binary);
 				while (num2 <= num8)
 				{
-					array = Strings.Replace(array, SpecCharRepAR[num2 + 1], SpecCharRepAR[num2], 1, -1, Microsoft.VisualBasic.CompareMethod.Binary);
+					if (Operators.CompareString(SpecCharRepAR[num2], "&amp;", false) != 0)
+					{
+						array = Strings.Replace(array, SpecCharRepAR[num2 + 1], SpecCharRepAR[num2], 1, -1, Microsoft.VisualBasic.CompareMethod.Binary);
+					}
 					num2 = num2 + 2;
 				}
 			}
