@@ -94,6 +94,7 @@ namespace IIFImporterQBO
                             textBox.Text = "Downloading " + pURL + " failed - incorrect data received - web page ";
                             textBox.Refresh();
                             textBox = null;
+                            downloadFailed = true;
                         }
                         else
                         {
@@ -121,7 +122,10 @@ namespace IIFImporterQBO
 
         private static void client_DownloadProgressChanged(object eventSender, DownloadProgressChangedEventArgs e)
         {
-            CommonM.D = ((double)e.BytesReceived) / ((double)e.TotalBytesToReceive);
+            if (e.TotalBytesToReceive > 0)
+            {
+                CommonM.D = ((double)e.BytesReceived) / ((double)e.TotalBytesToReceive);
+            }
             CommonM.D2 = e.ProgressPercentage;
             var textBox = MyProject.Forms.frmMain.lblMsg;
             textBox.Text = "Downloading Progress " + Strings.Format((object)(((double)e.ProgressPercentage) / 100.0), "00.00%");
@@ -129,8 +133,11 @@ namespace IIFImporterQBO
             textBox = null;
             frmHTTPSettings settings = MyProject.Forms.frmHTTPSettings;
             settings.ToolTip1.SetToolTip(settings.PB, Strings.Format((object)(((double)e.ProgressPercentage) / 100.0), "00.00% complete url=") + HTTPURLRinUse);
-            settings.PB.Maximum = checked((int)e.TotalBytesToReceive);
-            settings.PB.Value = checked((int)e.BytesReceived);
+            if (e.TotalBytesToReceive > 0)
+            {
+                settings.PB.Maximum = checked((int)e.TotalBytesToReceive);
+                settings.PB.Value = checked((int)e.BytesReceived);
+            }
             settings.PB.Refresh();
             settings = null;
         }
