@@ -97,7 +97,7 @@ namespace IIFImporterQBO {
             // On a machine that is not MyComputer and not Vista, the executable path is rebased
             // onto the application's drive when the two drive names differ. Only the drive prefix
             // is swapped. Mid keeps the rest, starting one character after the length of the
-            // shared drive name.
+            // executable's original drive name.
             if (!CommonM.MyComputer & !OSCommon.OsIsVista)
             {
                 drive = ((Scripting.IFileSystem3)CommonM.SysFileObj).GetDriveName(OSCommon.AaaTeXEXEPath);
@@ -105,7 +105,7 @@ namespace IIFImporterQBO {
                 string shared = ((Scripting.IFileSystem3)CommonM.SysFileObj).GetDriveName(OSCommon.AppPath);
                 if (Microsoft.VisualBasic.CompilerServices.Operators.CompareString(drive, shared, false) != 0)
                 {
-                    OSCommon.AaaTeXEXEPath = shared + Microsoft.VisualBasic.Strings.Mid(OSCommon.AaaTeXEXEPath, checked(Microsoft.VisualBasic.Strings.Len(shared) + 1));
+                    OSCommon.AaaTeXEXEPath = shared + Microsoft.VisualBasic.Strings.Mid(OSCommon.AaaTeXEXEPath, checked(Microsoft.VisualBasic.Strings.Len(drive) + 1));
                 }
             }
 
