@@ -303,8 +303,8 @@ namespace IIFImporterQBO {
             dbgLevel = 5; dbgB1 = false; dbgB2 = true; dbgB3 = true;
             CommonM.fnDebug(ref Dt, ref dbgLevel, ref dbgB1, ref dbgB2, ref dbgB3);
 
-            qbCommon.AccntAR = new string[checked(aNdx + 10 + 1)];
-            qbCommon.AccntNumAR = new string[checked(aNdx + 10 + 1)];
+            System.Array.Resize<string>(ref qbCommon.AccntAR, checked(aNdx + 10 + 1));
+            System.Array.Resize<string>(ref qbCommon.AccntNumAR, checked(aNdx + 10 + 1));
             lFile = qbPth + "Chart.iif";
             // A missing folder or a missing file is fatal. EndApp ends the process.
             if (!IIFImporterQBO.My.MyProject.Computer.FileSystem.DirectoryExists(qbPth)) {
@@ -329,11 +329,11 @@ namespace IIFImporterQBO {
             while (!Microsoft.VisualBasic.FileSystem.EOF(7)) {
                 RecordSVI = Microsoft.VisualBasic.FileSystem.LineInput(7);
                 iH = checked(iH + 1);
-                Ndx = (int)Microsoft.VisualBasic.Strings.InStr(Microsoft.VisualBasic.CompilerServices.Conversions.ToString(RecordSVI), "\r", Microsoft.VisualBasic.CompareMethod.Binary);
-                // LineInput removes line breaks, so this check matches when the line holds no
-                // carriage return. The file is then treated as LF-only: an error is reported and
+                Ndx = (int)Microsoft.VisualBasic.Strings.InStr(Microsoft.VisualBasic.CompilerServices.Conversions.ToString(RecordSVI), "\n", Microsoft.VisualBasic.CompareMethod.Binary);
+                // LineInput removes line breaks, so this check matches only when the line still
+                // holds a line feed. The file is then treated as LF-only: an error is reported and
                 // reading stops.
-                if (Ndx == 0) {
+                if (Ndx != 0) {
                     sRecordHasNoCR = true;
                     sRecordAR = Microsoft.VisualBasic.Strings.Split(Microsoft.VisualBasic.CompilerServices.Conversions.ToString(RecordSVI), "\n", -1, Microsoft.VisualBasic.CompareMethod.Binary);
                     iRecMax = checked((short)Microsoft.VisualBasic.Information.UBound(sRecordAR, 1));
