@@ -143,7 +143,7 @@ namespace IIFImporterQBO
 		{
 			int i = default, lDataBufSize = default, lValueType = default;
 
-			int lRetVal = RegOpenKeyEx(KeyRoot, ref KeyName, 0, 131135, ref i);
+			int lRetVal = RegOpenKeyEx(KeyRoot, ref KeyName, 0, READ_CONTROL | KEY_QUERYValue | KEY_ENUMERATE_SUB_KEYS | KEY_NOTIFY, ref i);
 			if (lRetVal == 0) {
 				//did we open the key
 				string sDataBuf = new string('\0', 1024);
@@ -244,9 +244,9 @@ namespace IIFImporterQBO
 					string q = CommonM.sAR2[jj];
 					CommonM.sAR = Strings.Split(q, ".", -1, CompareMethod.Binary);
 					CommonM.sarCnt = (short)(Information.UBound(CommonM.sAR, 1));
-					k = (short)(Strings.InStr(pat, "_", CompareMethod.Binary));
+					k = (short)(Strings.InStr(q, "_", CompareMethod.Binary));
 					if (k == 0)
-						k = (short)(Strings.InStr(pat, "*", CompareMethod.Binary));
+						k = (short)(Strings.InStr(q, "*", CompareMethod.Binary));
 					if (k > 0) {
 						object dateArg = pDateStr;
 						object formatArg = null;
@@ -258,7 +258,7 @@ namespace IIFImporterQBO
 						if (j > 0) {
 							temp = Strings.Trim(Strings.Left(temp, j - 1));
 						}
-						pat = Strings.Left(pat, k - 1);
+						pat = Strings.Left(q, k - 1);
 						CommonM.sAR[0] = pat + temp + "*";
 						CommonM.sAR2[jj] = string.Join(".", CommonM.sAR);
 						DoShowFilesByDate_ = true;
