@@ -68,10 +68,13 @@ namespace IIFImporterQBO
 			FTP.UserName = txtFTPUser.Text;
 			FTP.Password = txtFTPPw.Text;
 			
-			if (FTP.Download("00TestGoingUp.txt", @"z:\Temp\Text.Dat", null, null, ref FTPMessage)) {
+			string RemoteFn = txtRemoteFFn.Text.Trim();
+			if (FTP.Download(RemoteFn, System.IO.Path.Combine(System.IO.Path.GetTempPath(), System.IO.Path.GetFileName(RemoteFn)), null, null, ref FTPMessage)) {
 				pErrorReturnS = 0;
+				lblMsg.Text = "Worked";
 			} else {
 				pErrorReturnS = 0;
+				lblMsg.Text = FTPMessage;
 			}
 			
 			SetCtls(true);
@@ -80,14 +83,19 @@ namespace IIFImporterQBO
 		//-------------------------------------------------------------------------------------
 		private void cmdUpload_Click(System.Object sender, System.EventArgs e)
 		{
-			string FTPURLBase = null;
-			string FTPUserName = null;
+			string RemoteFn = txtRemoteFFn.Text.Trim();
+			string LocalFFn = System.IO.Path.Combine(System.IO.Path.GetTempPath(), System.IO.Path.GetFileName(RemoteFn));
 			
 			int pErrorReturnS = 0;
 			
 			SetCtls(false);
 			
-			if (FTP.Upload(FTPURLBase, FTPUserName)) {
+			FTP = new AaaTeXFTPClass.FTPClass();
+			FTP.URLBase = txtFTPURL.Text;
+			FTP.UserName = txtFTPUser.Text;
+			FTP.Password = txtFTPPw.Text;
+			
+			if (FTP.Upload(LocalFFn, RemoteFn)) {
 				pErrorReturnS = 0;
 			} else {
 				pErrorReturnS = 0;
