@@ -2677,10 +2677,11 @@ namespace IIFImporterQBO
 		
 		/// <summary>
 		/// Returns how many files to fetch under the Mon Wed Fri rule, from the weekday of the last
-		/// file's date. DayOfWeek runs from Sunday = 0 to Saturday = 6. Only Sunday (0), Tuesday
-		/// (2) and Thursday (4) are matched. Every other weekday gives 2 and sets pOutReason. For
-		/// example, a last file dated on a Thursday with pIsDayBefore false gives 3. The same
-		/// Thursday with pIsDayBefore true gives 2.
+		/// file's date. DayOfWeek runs from Sunday = 0 to Saturday = 6. With pIsDayBefore true only
+		/// Sunday (0), Tuesday (2) and Thursday (4) are matched; otherwise only Monday (1),
+		/// Wednesday (3) and Friday (5). Every other weekday gives 2 and sets pOutReason. For
+		/// example, a last file dated on a Friday with pIsDayBefore false gives 3. A Thursday with
+		/// pIsDayBefore true gives 2.
 		/// </summary>
 		private short GetRuleMWFNoOfFiles(DateTime pLastFileDate, [Optional, DefaultParameterValue(false)] bool pIsDayBefore, [Optional, DefaultParameterValue(null)] ref string pOutReason)
 		{
@@ -2692,9 +2693,8 @@ namespace IIFImporterQBO
 			// The reason is cleared first, so a caller only sees text when the weekday fell
 			// outside the matched days.
 			pOutReason = NIL;
-			// The two branches give different counts for Sunday and Thursday. Sunday gives 3 when
-			// the file date is the day before and 2 when it is not. Thursday gives 2 when the file
-			// date is the day before and 3 when it is not. Tuesday gives 2 in both.
+			// When the file date is the day before, Sunday gives 3 and Tuesday and Thursday give 2.
+			// Otherwise Friday gives 3 and Monday and Wednesday give 2.
 			if (pIsDayBefore) {
 				//Mon Wed Fri File Date is in fact the day before if it is a Day before
 				if (pLstFileDateDayOfWkSun2Sat == 0) {
@@ -2714,17 +2714,17 @@ namespace IIFImporterQBO
 				}
 			} else {
 				//Not Day before
-				if (pLstFileDateDayOfWkSun2Sat == 0) {
-					//Sunday
+				if (pLstFileDateDayOfWkSun2Sat == 1) {
+					//Monday
 					vRuleMWFnoOfFilesConst = 2;
-				} else if (pLstFileDateDayOfWkSun2Sat == 4) {
-					//Thursday
+				} else if (pLstFileDateDayOfWkSun2Sat == 5) {
+					//Friday
 					vRuleMWFnoOfFilesConst = 3;
-				} else if (pLstFileDateDayOfWkSun2Sat == 2) {
-					//Tuesday
+				} else if (pLstFileDateDayOfWkSun2Sat == 3) {
+					//Wednesday
 					vRuleMWFnoOfFilesConst = 2;
 				} else {
-					// This is the fallback for Mon, Wed, Fri and Sat when the date is not the day
+					// This is the fallback for Sun, Tue, Thu and Sat when the date is not the day
 					// before. The count stays 2 and the reason text is set.
 					pOutReason = "Last day of week not matching Mon, Weds, Fri - using 2";
 					vRuleMWFnoOfFilesConst = 2;
