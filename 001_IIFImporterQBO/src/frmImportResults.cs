@@ -489,7 +489,14 @@ namespace IIFImporterQBO
 			get { return _mnuViweClearAll; }
 			[MethodImpl(MethodImplOptions.Synchronized)]
 			set {
+				EventHandler eventHandler = mnuViweClearAll_Click;
+				if (_mnuViweClearAll != null) {
+					_mnuViweClearAll.Click -= eventHandler;
+				}
 				_mnuViweClearAll = value;
+				if (_mnuViweClearAll != null) {
+					_mnuViweClearAll.Click += eventHandler;
+				}
 			}
 		}
 		public virtual ToolStripMenuItem mnuClose
@@ -1635,7 +1642,7 @@ namespace IIFImporterQBO
 				PrevWidth = this.Width;
 				// This records the non-list width, for example a form Width of 771 minus a list
 				// width of 578 gives 193. checked makes an overflow throw instead of wrapping.
-				WDiffFromOrig = checked(this.Width - lstImportResults[0].Width);
+				WDiffFromOrig = checked(this.Width - _lstImportResults_0.Width);
 				// The original left edge of the close button is kept so the button column can be
 				// placed again relative to it.
 				cmdOrigLeft = cmdClose.Left;
@@ -1730,15 +1737,17 @@ namespace IIFImporterQBO
 
 		private void frmImportResults_FormClosing(System.Object eventSender, System.Windows.Forms.FormClosingEventArgs eventArgs)
 		{
-			// Cancel and UnloadMode are read but nothing uses them. Only eventArgs.Cancel being
-			// set matters.
+			// Cancel is read but nothing uses it. UnloadMode decides whether the close is
+			// cancelled.
 			bool Cancel = eventArgs.Cancel;
 			CloseReason UnloadMode = eventArgs.CloseReason;
 			// Cancelling every close and hiding instead keeps this instance and its list contents
-			// alive, so later imports keep adding to the same lists. Every close reason is
-			// cancelled, including those not started by the user.
-			eventArgs.Cancel = true;
-			Hide();
+			// alive, so later imports keep adding to the same lists. Only closes started by the
+			// user are cancelled.
+			if (UnloadMode == CloseReason.UserClosing) {
+				eventArgs.Cancel = true;
+				Hide();
+			}
 		}
 		private void frmImportResults_Resize(System.Object eventSender, System.EventArgs eventArgs)
 		{
@@ -1768,6 +1777,10 @@ namespace IIFImporterQBO
 			// The menu reuses the button handler and passes the button as sender, so the shared
 			// "All Clear" message is shown.
 			cmdClearAll_Click(cmdClearAll, new System.EventArgs());
+		}
+		private void mnuViweClearAll_Click(System.Object eventSender, System.EventArgs eventArgs)
+		{
+			mnuClearAll_Click();
 		}
 		public void mnuClose_Click(System.Object eventSender, System.EventArgs eventArgs)
 		{
