@@ -488,7 +488,8 @@ namespace IIFImporterQBO
             {
                 {
 
-                    CommonM.retB = (int) Interaction.MsgBox (FileName + " not available. Try downloading from our web site?", MsgBoxStyle.OkOnly, null);
+                    CommonM.retB = (int) Interaction.MsgBox (FileName + " not available. Try downloading from our web site?", MsgBoxStyle.YesNo, null);
+                    if (CommonM.retB != (int) MsgBoxResult.Yes) return;
 
                     FileName = "http://www.softwarevendor.example/Doc/IIFImporterQBO/" + FileName;
                     CommonM.retB = CommonM.ShellExecute(0, ref operation, ref FileName, ref parameters, ref OSCommon.AaaTeXEXEPath, 1);
