@@ -540,6 +540,7 @@ namespace IIFImporterQBO
 				SetCtls(ref bEnable);
 				lblMsg.Text = "Opening " + CommonM.AccntAP;
 				lblMsg.Refresh();
+				CommonM.retB = (int)Interaction.MsgBox("Show the " + CommonM.AccntAP + " Connect screen?", MsgBoxStyle.YesNo);
 				if (CommonM.retB == (int)MsgBoxResult.Yes) {
 					My.MyProject.Forms.frmQBConnectDist.ShowDialog();
 				}
