@@ -574,13 +574,13 @@ namespace IIFImporterQBO
             bool argbNoStamp = true;
             bool argbOutputOnly = true;
             CommonM.fnDebug(ref sMsg, ref argLevel, ref argbNoCRLF, ref argbNoStamp, ref argbOutputOnly);
-            if (!ProcessFoldersFile(ref Folders))
+            arretCode = ProcessFoldersFile(ref Folders);
+            if (!arretCode)
             {
                 ret = ret;
             }
 
             aIIFImporterM.DoingCompanies = false;
-            arretCode = true;
             sMsg = "cmd Process Folders file exit " + Conversions.ToString(arretCode) + " " + Folders;
             argLevel = 5;
             argbNoCRLF = false;
