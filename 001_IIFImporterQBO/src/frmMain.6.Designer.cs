@@ -220,13 +220,14 @@ namespace IIFImporterQBO
 
             int i = 0;
             if (CommonM.thisPV >= 9) {
-                if (cboCompanyCurr.Items.Count == 0)
+                if (cboCompanyCurr.Items.Count == 0 || cboCompanyCurr.SelectedIndex < 0)
                     return;
                 CommonM.retB = (int)Interaction.MsgBox("Are your sure you want to close and remove " + cboCompanyCurr.Text + " from the company list? It doesn't delete your QuickBooks data.", MsgBoxStyle.YesNo);
                 if (CommonM.retB == 6) {
-                    TheCompany = qbCommon.QBCompanyName;
+                    TheCompany = cboCompanyCurr.Text;
                     CommonM.TheFFN = OSCommon.ProdPath + CommonM.MakeCleanFileName(cboCompanyCurr.Text, "\\/:*?\"<>|", "_") + "_" + qbCommon.OAuthProfileFn;
-                    FileSystem.Kill(CommonM.TheFFN);
+                    if (IIFImporterQBO.My.MyProject.Computer.FileSystem.FileExists(CommonM.TheFFN))
+                        FileSystem.Kill(CommonM.TheFFN);
                     cboCompanyCurr.Items.RemoveAt(cboCompanyCurr.SelectedIndex);
 
                     for (i = 0; i <= qbCommon.QBCompanySelectedFromFormAR.Length - 1; i++) {
@@ -245,8 +246,8 @@ namespace IIFImporterQBO
                     }
                     FileSystem.FileClose(new[] { theFFN });
 
-                    lblMsg.Text = "Company " + qbCommon.QBCompanyName + " removed from the list.  Re-connection will be required to access that company again.";
-                    if (Operators.CompareString(Strings.UCase(cboCompanyCurr.Text), Strings.UCase(qbCommon.QBCompanyName), false) == 0) {
+                    lblMsg.Text = "Company " + TheCompany + " removed from the list.  Re-connection will be required to access that company again.";
+                    if (Operators.CompareString(Strings.UCase(TheCompany), Strings.UCase(qbCommon.QBCompanyName), false) == 0) {
                         if (qbCommon.QBClose(false))
                             qbCommon.QBClose(false);
                     }
@@ -272,9 +273,11 @@ namespace IIFImporterQBO
 			if (IIFImporterQBO.My.MyProject.Computer.FileSystem.FileExists(TheParms)) {
 				CommonM.retB = CommonM.ShellExecute(0, ref shellVerb, ref TheParms, ref shellArgs, ref OSCommon.AaaTeXEXEPath, 1);
 			} else {
-				CommonM.retB = (int)Interaction.MsgBox(TheFFN + " not available. Try downloading from our web site?", MsgBoxStyle.OkOnly);
-				TheParms = "http://www.docs-vendor.example" + "/doc/IIFImporterQBO/" + TheFFN;
-				CommonM.retB = CommonM.ShellExecute(0, ref shellVerb, ref TheParms, ref shellArgs, ref OSCommon.AaaTeXEXEPath, 1);
+				CommonM.retB = (int)Interaction.MsgBox(TheFFN + " not available. Try downloading from our web site?", MsgBoxStyle.YesNo);
+				if (CommonM.retB == 6) {
+					TheParms = "http://www.docs-vendor.example" + "/doc/IIFImporterQBO/" + TheFFN;
+					CommonM.retB = CommonM.ShellExecute(0, ref shellVerb, ref TheParms, ref shellArgs, ref OSCommon.AaaTeXEXEPath, 1);
+				}
 			}
 		}
 
@@ -443,8 +446,8 @@ namespace IIFImporterQBO
                     if (!Information.IsNumeric(txtAutoIncInvoices.Text)) {
 
                         int i = 0;
-                        for (i = Strings.Len(txtAutoIncInvoices.Text); i >= 0; i--) {
-                            if (Information.IsNumeric(Strings.Mid(txtAutoIncInvoices.Text, i, 1)) == false)
+                        for (i = Strings.Len(txtAutoIncInvoices.Text); i >= 1; i--) {
+                            if (Information.IsNumeric(Strings.Mid(txtAutoIncInvoices.Text, i, 1)) == true)
                                 break;
                         }
                         if (i == 0) {
@@ -472,8 +475,8 @@ namespace IIFImporterQBO
                     if (!Information.IsNumeric(txtAutoIncEstimates.Text)) {
 
                         int i = 0;
-                        for (i = Strings.Len(txtAutoIncEstimates.Text); i >= 0; i--) {
-                            if (Information.IsNumeric(Strings.Mid(txtAutoIncEstimates.Text, i, 1)) == false)
+                        for (i = Strings.Len(txtAutoIncEstimates.Text); i >= 1; i--) {
+                            if (Information.IsNumeric(Strings.Mid(txtAutoIncEstimates.Text, i, 1)) == true)
                                 break;
                         }
                         if (i == 0) {
@@ -501,8 +504,8 @@ namespace IIFImporterQBO
                     if (!Information.IsNumeric(txtAutoIncSalesReceipts.Text)) {
 
                         int i = 0;
-                        for (i = Strings.Len(txtAutoIncSalesReceipts.Text); i >= 0; i--) {
-                            if (Information.IsNumeric(Strings.Mid(txtAutoIncSalesReceipts.Text, i, 1)) == false)
+                        for (i = Strings.Len(txtAutoIncSalesReceipts.Text); i >= 1; i--) {
+                            if (Information.IsNumeric(Strings.Mid(txtAutoIncSalesReceipts.Text, i, 1)) == true)
                                 break;
                         }
                         if (i == 0) {
@@ -529,8 +532,8 @@ namespace IIFImporterQBO
                     if (!Information.IsNumeric(txtAutoIncSalesOrders.Text)) {
 
                         int i = 0;
-                        for (i = Strings.Len(txtAutoIncSalesOrders.Text); i >= 0; i--) {
-                            if (Information.IsNumeric(Strings.Mid(txtAutoIncSalesOrders.Text, i, 1)) == false)
+                        for (i = Strings.Len(txtAutoIncSalesOrders.Text); i >= 1; i--) {
+                            if (Information.IsNumeric(Strings.Mid(txtAutoIncSalesOrders.Text, i, 1)) == true)
                                 break;
                         }
                         if (i == 0) {
