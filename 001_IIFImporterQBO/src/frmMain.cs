@@ -261,14 +261,26 @@ namespace IIFImporterQBO
             {
                 fUsedStr = "C";
             }
+            else
+            {
+                fUsedStr = "";
+            }
             if (Operators.CompareString(vendUsed, "Y", false) == 0)
             {
                 vendUsed = "V";
+            }
+            else
+            {
+                vendUsed = "";
             }
 
             if (Operators.CompareString(emplUsed, "Y", false) == 0)
             {
                 emplUsed = "E";
+            }
+            else
+            {
+                emplUsed = "";
             }
 
             fUsedStr = Strings.Trim(fUsedStr + vendUsed + emplUsed);
@@ -498,6 +510,10 @@ namespace IIFImporterQBO
 
                         aIIFImporterM.RecsThisTrnsAR[aIIFImporterM.RecsThisTrnsNdx] = aIIFImporterM.AllRecsAR[T];
                         aIIFImporterM.RecsThisTrnsNdx = aIIFImporterM.RecsThisTrnsNdx + 1;
+                        if (Operators.CompareString(Strings.Left(Strings.Trim(aIIFImporterM.AllRecsAR[T]), Strings.Len("ENDTRNS")), "ENDTRNS", false) == 0)
+                        {
+                            break;
+                        }
                     }
 
                     // Trims the array to the used length plus one slot, keeping the 0..Ndx sizing
