@@ -242,7 +242,7 @@ namespace IIFImporterQBO
 			string lpOperation = null;
 			string lpParameters = null;
 			CommonM.retB = CommonM.ShellExecute(Hwnd, ref lpOperation, ref Dir, ref lpParameters, ref OSCommon.AaaTeXEXEPath, 1);
-			return true;
+			return CommonM.retB > 32;
 		}
 	}
 }
