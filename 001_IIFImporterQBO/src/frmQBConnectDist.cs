@@ -818,6 +818,12 @@ namespace IIFImporterQBO
 			string getUrl = "https://appcenter.intuit.com/api/v1/Connection/Reconnect";
 			string outReason = "";
 			string resp = callPlatform(getUrl, ref outReason);
+			if (string.IsNullOrEmpty(resp))
+			{
+				lblMsg.Text = "Reconnect failed " + outReason;
+				return;
+			}
+			bool lbGotToken = false;
 
 			XmlDocument doc = new XmlDocument();
 			// Clearing the resolver stops LoadXml from fetching external DTDs or entities named in
@@ -833,15 +839,23 @@ namespace IIFImporterQBO
 					case "OAuthToken":
 						{
 							qbCommon._ippRealmOAuthProfile.accessToken = node.InnerText;
+							lbGotToken = true;
 							break;
 						}
 
 					case "OAuthTokenSecret":
 						{
 							qbCommon._ippRealmOAuthProfile.accessSecret = node.InnerText;
+							lbGotToken = true;
 							break;
 						}
 				}
+			}
+
+			if (!lbGotToken)
+			{
+				lblMsg.Text = "Reconnect failed " + outReason;
+				return;
 			}
 
 			// The expiration is set locally to six months from now, not read from the reply, and
