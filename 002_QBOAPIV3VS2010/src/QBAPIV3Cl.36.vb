@@ -390,7 +390,7 @@ Partial Public Class QBAPIV3Cl
     End Function 'saveProfileToDisk
 
     Public Shared Sub saveProfileToDiskOld()
-        Using stream As FileStream = File.OpenWrite(CommonStubNew.ProdPathGlobal + OAuthProfileFn)
+        Using stream As FileStream = File.Create(CommonStubNew.ProdPathGlobal + OAuthProfileFn)
 
             Dim serializer As XmlSerializer = New XmlSerializer(_ippRealmOAuthProfile.GetType())
 

@@ -77,7 +77,7 @@ Partial Public Class QBAPIV3Cl
                 sSQL = Convert.ToString("SELECT * FROM VendorCredit WHERE Id = '") & pId.Replace("'", "\'") & "' MaxResults 2"
 
             ElseIf Not String.IsNullOrEmpty(pDocNum) Then
-                sSQL = Convert.ToString("SELECT * FROM VendorCredit WHERE DocNumber = '") & pDocNum.Replace("'", "\'") & "'  MaxResults 1000 "
+                sSQL = Convert.ToString("SELECT * FROM VendorCredit WHERE DocNumber = '") & pDocNum.Replace("'", "\'") & "' "
                 sSQL = sSQL & " MaxResults 2"
 
             ElseIf Not String.IsNullOrEmpty(pTxnDateFrom) OrElse Not String.IsNullOrEmpty(pTxnDateTo) Then
@@ -127,7 +127,7 @@ Partial Public Class QBAPIV3Cl
                     Else
                         vSQLFromDate = Trim(pCreateDateFrom & " " & pCreateTimeFrom)
                     End If
-                    sSQL = sSQL & pDate & " MetaData.LastUpdatedTime >='" & Replace(Format(vSQLFromDate, "yyyy-MM-dd"), " ", "T") & "' "
+                    sSQL = sSQL & pDate & " MetaData.CreateTime >='" & Replace(Format(vSQLFromDate, "yyyy-MM-dd"), " ", "T") & "' "
                     pDate = " AND "
                 End If
 
@@ -138,7 +138,7 @@ Partial Public Class QBAPIV3Cl
                     Else
                         vSQLToDate = Trim(pCreateDateTo & " " & pCreateTimeTo)
                     End If
-                    sSQL = sSQL & pDate & " MetaData.LastUpdatedTime <='" & Replace(Format(vSQLToDate, "yyyy-MM-dd"), " ", "T") & "' "
+                    sSQL = sSQL & pDate & " MetaData.CreateTime <='" & Replace(Format(vSQLToDate, "yyyy-MM-dd"), " ", "T") & "' "
                     pDate = " AND "
                 End If
 
@@ -156,9 +156,9 @@ Partial Public Class QBAPIV3Cl
                         pOutReason = "Date From is not a proper date " & pModDateFrom
                         GoTo GetOut
                     Else
-                        vSQLFromDate = pModDateFrom
+                        vSQLFromDate = Trim(pModDateFrom & " " & pModTimeFrom)
                     End If
-                    sSQL = sSQL & pDate & " MetaData.LastUpdatedTime >='" & Replace(Format(vSQLFromDate, "yyyy-MM-dd"), " ", "T") & "' "
+                    sSQL = sSQL & pDate & " MetaData.LastUpdatedTime >='" & Replace(Format(vSQLFromDate, If(pModTimeFrom = "", "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss")), " ", "T") & "' "
                     pDate = " AND "
                 End If
 
@@ -167,10 +167,10 @@ Partial Public Class QBAPIV3Cl
                         pOutReason = "Date To is not a proper date " & pModDateTo
                         GoTo GetOut
                     Else
-                        vSQLToDate = pModDateTo
+                        vSQLToDate = Trim(pModDateTo & " " & pModTimeTo)
                     End If
 
-                    sSQL = sSQL & pDate & " MetaData.LastUpdatedTime <='" & Replace(Format(vSQLToDate, "yyyy-MM-dd"), " ", "T") & "' "
+                    sSQL = sSQL & pDate & " MetaData.LastUpdatedTime <='" & Replace(Format(vSQLToDate, If(pModTimeTo = "", "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss")), " ", "T") & "' "
                     pDate = " AND "
 
                 End If
@@ -212,7 +212,7 @@ Partial Public Class QBAPIV3Cl
 
             Do While True
 
-                sSQLOriginal = sSQL.Replace("%start%", Format(vRowStart * vRowCount, "0"))
+                sSQLOriginal = sSQL.Replace("%start%", Format(vRowStart * vRowCount + 1, "0"))
                 fnDebug("AB API Vendor Credit Query Sub SQL=" & sSQLOriginal, 5, False, True, True, False, False)
                 responseEntities = qboQueryService.ExecuteIdsQuery(sSQLOriginal)
 
@@ -410,7 +410,7 @@ GetOut:
 
         vRowStart = 0
         While True
-            SQL_OriginalParameterized = sSQL.Replace("%start%", Format(vRowStart * vRowCount, "0"))
+            SQL_OriginalParameterized = sSQL.Replace("%start%", Format(vRowStart * vRowCount + 1, "0"))
             fnDebug("AB API Credit Memo Query Sub SQL=" & SQL_OriginalParameterized, 5, False, True, True, False, False)
 
             EntitiesResponseEntities = qboQueryService.ExecuteIdsQuery(SQL_OriginalParameterized)
