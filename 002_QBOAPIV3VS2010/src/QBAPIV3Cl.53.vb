@@ -91,13 +91,14 @@ Partial Public Class QBAPIV3Cl
 
         If pAllowDupDocNum OrElse pIncludeQueryParam IsNot Nothing Then
             If pIncludeQueryParam Is Nothing Then
-                If pAllowDupDocNum AndAlso pIncludeQueryParam Is Nothing AndAlso Not theContext.Include.Contains("allowduplicatedocnum") Then
+                If pAllowDupDocNum AndAlso pIncludeQueryParam Is Nothing AndAlso (theContext.Include Is Nothing OrElse Not theContext.Include.Contains("allowduplicatedocnum")) Then
                     pIncludeQueryParam = New List(Of String)
                     pIncludeQueryParam.Add("allowduplicatedocnum")
                     theContext.Include = pIncludeQueryParam
                 End If
             Else
-                theContext.Include = pIncludeQueryParam
+                theContext.Include = New List(Of String)(pIncludeQueryParam)
+                If pAllowDupDocNum AndAlso Not theContext.Include.Contains("allowduplicatedocnum") Then theContext.Include.Add("allowduplicatedocnum")
             End If ' pIncludeQueryParam Is Nothing Then
         Else ' If pAllowDupDocNum OrElse pIncludeQueryParam IsNot Nothing Then
             If Not pAllowDupDocNum Then
