@@ -109,6 +109,8 @@ namespace IIFImporterQBO.Tests
             Assert.Equal(175m, invoice.TotalAmt);
             Assert.Equal(75m, invoice.Balance);
             Assert.Equal("Smith Co", invoice.CustomerRef.name);
+            Assert.Equal(Stored<Account>().Single(a => a.Name == "Accounts Receivable").Id, invoice.ARAccountRef?.Value);
+            Assert.Equal(AccountTypeEnum.OtherCurrentAsset, Stored<Account>().Single(a => a.Name == "Undeposited Funds").AccountType);
 
             Bill bill = Stored<Bill>().Single(b => b.DocNumber == "B-77");
             Assert.Equal(1200m, bill.TotalAmt);
