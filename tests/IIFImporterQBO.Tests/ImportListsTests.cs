@@ -112,6 +112,15 @@ namespace IIFImporterQBO.Tests
         }
 
         [Fact]
+        public void PreDoIt_TermNamedNetAndOneDigit_WithoutDueDays_TakesTheDaysFromItsName()
+        {
+            Assert.True(ImportFile("terms.iif", "!TERMS|NAME\r\nTERMS|Net7\r\n"));
+
+            Intuit.Ipp.Data.Term term = new Intuit.Ipp.QueryFilter.QueryService<Intuit.Ipp.Data.Term>(qbCommon.aQBCom.theContext).ExecuteIdsQuery("Select * From Term").Single(t => t.Name == "Net7");
+            Assert.Equal(7, Convert.ToInt32(term.AnyIntuitObjects[Array.IndexOf(term.ItemsElementName, Intuit.Ipp.Data.ItemsChoiceType.DueDays)]));
+        }
+
+        [Fact]
         public void PreDoIt_PaymentMethods_AreAddedAndFoundByTheLibrarysQuery()
         {
             Assert.True(ImportFile("paymeth.iif", "!PAYMETH|NAME\r\nPAYMETH|Check\r\nPAYMETH|Visa\r\n"));
