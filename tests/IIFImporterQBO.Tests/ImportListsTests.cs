@@ -121,6 +121,25 @@ namespace IIFImporterQBO.Tests
         }
 
         [Fact]
+        public void PreDoIt_InventoryItem_IsStoredAsAnInventoryItemWithItsQuantity()
+        {
+            string iif =
+                "!ACCNT|NAME|ACCNTTYPE\r\n" +
+                "ACCNT|Parts Sales|INC\r\n" +
+                "ACCNT|Parts Cost|COGS\r\n" +
+                "ACCNT|Stock|OCASSET\r\n" +
+                "!INVITEM|NAME|INVITEMTYPE|ACCNT|PRICE|COST|COGSACCNT|ASSETACCNT|QNTY\r\n" +
+                "INVITEM|Bolt|INVENTORY|Parts Sales|2|1|Parts Cost|Stock|40\r\n";
+
+            Assert.True(ImportFile("inventory.iif", iif));
+
+            var items = new Intuit.Ipp.QueryFilter.QueryService<Intuit.Ipp.Data.Item>(qbCommon.aQBCom.theContext).ExecuteIdsQuery("Select * From Item");
+            Intuit.Ipp.Data.Item bolt = items.Single(i => i.Name == "Bolt");
+            Assert.Equal(Intuit.Ipp.Data.ItemTypeEnum.Inventory, bolt.Type);
+            Assert.Equal(40m, bolt.QtyOnHand);
+        }
+
+        [Fact]
         public void PreDoIt_PaymentMethods_AreAddedAndFoundByTheLibrarysQuery()
         {
             Assert.True(ImportFile("paymeth.iif", "!PAYMETH|NAME\r\nPAYMETH|Check\r\nPAYMETH|Visa\r\n"));
