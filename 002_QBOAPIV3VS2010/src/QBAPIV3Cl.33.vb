@@ -183,7 +183,7 @@ Partial Public Class QBAPIV3Cl 'V3
                         GoTo exitingit
                     End If
 
-                    sql &= concatFlag & "LastUpdate >=  '" & Format(CommonStubNew.DT1, "yyyy-MM-dd") & "' "
+                    sql &= concatFlag & "MetaData.LastUpdatedTime >=  '" & Format(CommonStubNew.DT1, If(pDateTimeLastUpdatedFromStr.Length > 10, "yyyy-MM-dd'T'HH:mm:ss", "yyyy-MM-dd")) & "' "
                     concatFlag = " AND "
                 End If
 
@@ -192,7 +192,7 @@ Partial Public Class QBAPIV3Cl 'V3
                         pOutReason = "Invalid LastUpdate To date " & pDateTimeLastUpdatedToStr
                         GoTo exitingit
                     End If
-                    sql &= concatFlag & "LastUpdateDate <=  '" & Format(CommonStubNew.DT1, "yyyy-MM-dd") & "' "
+                    sql &= concatFlag & "MetaData.LastUpdatedTime <=  '" & Format(CommonStubNew.DT1, If(pDateTimeLastUpdatedToStr.Length > 10, "yyyy-MM-dd'T'HH:mm:ss", "yyyy-MM-dd")) & "' "
                     concatFlag = " AND "
                 End If
 
