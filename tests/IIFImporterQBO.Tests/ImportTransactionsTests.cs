@@ -53,7 +53,7 @@ namespace IIFImporterQBO.Tests
 
         public void Dispose()
         {
-            main.chkVerifyAll.Checked = main.chkDynaAddAccnts.Checked = main.chkRPMulti.Checked = false;
+            main.chkVerifyAll.Checked = main.chkDynaAddAccnts.Checked = main.chkRPMulti.Checked = main.optAddIfErrCustomer.Checked = false;
             qbCommon.QBOpened = false;
             Environment.SetEnvironmentVariable("IPP_STANDIN_STORE", null);
         }
@@ -223,6 +223,24 @@ namespace IIFImporterQBO.Tests
             Assert.Contains(Results(), l => l.StartsWith("Error\tInvoice\t3001\t"));
             Purchase check = Assert.Single(Stored<Purchase>());
             Assert.Equal(Stored<Account>().Single(a => a.Name == "Travel").Id, ((AccountBasedExpenseLineDetail)check.Line.Single().AnyIntuitObject).AccountRef.Value);
+        }
+
+        // A TRNS name "Parent:Job" that is not there, with customers added when missing: the parent goes in first and the job under it.
+        [Fact]
+        public void PreDoIt_InvoiceForAMissingJob_AddsItsParent_AndTheJobUnderIt()
+        {
+            main.optAddIfErrCustomer.Checked = true;
+            string iif = Lists +
+                "TRNS|INVOICE|07/05/2024|Accounts Receivable|Jones Co:Kitchen|100.00|4001|\r\n" +
+                "SPL|INVOICE|07/05/2024|Consulting Income||-100.00||Kitchen work|Consulting|-1|100\r\n" +
+                "ENDTRNS\r\n";
+
+            Assert.True(ImportFile("job.iif", iif));
+
+            Customer parent = Stored<Customer>().Single(c => c.DisplayName == "Jones Co");
+            Customer job = Stored<Customer>().Single(c => c.DisplayName == "Kitchen");
+            Assert.Equal(parent.Id, job.ParentRef?.Value);
+            Assert.Equal(job.Id, Assert.Single(Stored<Invoice>()).CustomerRef.Value);
         }
 
         [Fact]
