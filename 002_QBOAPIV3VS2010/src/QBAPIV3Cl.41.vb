@@ -366,8 +366,7 @@ Check_Mate:
             QBGetVal(cItem.QtyOnPurchaseOrder, ItemXQtyOnOrderDblAR(myArNdx), False, False, False)
             ItemXTypeStrAR(myArNdx) = CStr(pItemType)
             If pNdx < 0 Then
-                myArNdx = myArNdx + 1
-                ThisItemNdx = myArNdx - 1
+                ThisItemNdx = myArNdx
             End If
             If pAddToCol = True Then
                 tmpNdx = tmpNdx
