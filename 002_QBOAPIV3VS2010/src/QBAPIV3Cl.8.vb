@@ -203,6 +203,7 @@ Partial Public Class QBAPIV3Cl
                     sDepartmentID = lDept.Id
                 Catch ex As Exception
                     pOutReason = " Dept/loc query failed " & ex.Message
+                    Return False
                 End Try
             End If
             If Not String.IsNullOrEmpty(sDepartmentID) Then
@@ -224,6 +225,7 @@ Partial Public Class QBAPIV3Cl
                     sTermsID = lTerm.Id
                 Catch ex As Exception
                     pOutReason = " pOutPurchaseOrder Terms query failed " & ex.Message
+                    Return False
                 End Try
             End If
             If Not String.IsNullOrEmpty(sTermsID) Then
@@ -246,6 +248,10 @@ Partial Public Class QBAPIV3Cl
         sQuery = "Select * From Item StartPosition 1 MaxResults 1"
         sQuery = "Select * From Item Where Name='Test'  MaxResults 1"
         lItem = lItemQueryService.ExecuteIdsQuery(sQuery).FirstOrDefault()
+        If lItem Is Nothing Then
+            pOutReason = "Item not found Test"
+            Return False
+        End If
 
         i = 3
         lLine_List = New List(Of Intuit.Ipp.Data.Line)
