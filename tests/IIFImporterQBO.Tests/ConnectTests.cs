@@ -121,6 +121,25 @@ namespace IIFImporterQBO.Tests
             Assert.NotEqual(oldToken, qbCommon._ippRealmOAuthProfile.accessToken);
         }
 
+        [Fact]
+        public void AuthorizationInItsLastMonth_WhoseRenewalIsRefused_KeepsItsExpiry()
+        {
+            Connect(new frmQBConnectDist(), "");
+            // A token the service no longer knows, as when the authorization was renewed from another PC.
+            qbCommon._ippRealmOAuthProfile.accessToken = "renewed-elsewhere";
+            DateTime expires = DateTime.Now.AddDays(10);
+            qbCommon._ippRealmOAuthProfile.expirationDateTime = expires;
+            string fn = "", reason = "";
+            qbCommon.saveProfileToDisk("", false, ref fn, ref reason);
+            qbCommon.QBClose(false);
+
+            var form = new frmQBConnectDist();
+            form.Logical_Form_Load(false, false, false, ref reason);
+
+            Assert.Contains("Reconnect failed", form.lblMsg.Text);
+            Assert.True(qbCommon.aQBCom.readProfileFromDisk("", ref reason).expirationDateTime <= expires.AddSeconds(1));
+        }
+
         // Connects, imports the lists, closes and starts again from the saved authorization; gives the import for the rest.
         private Action<string, string> ListsThenRestart(string pLists)
         {
