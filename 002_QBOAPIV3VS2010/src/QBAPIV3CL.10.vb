@@ -44,7 +44,7 @@ Partial Public Class QBAPIV3Cl
         Dim ServContext As ServiceContext = Nothing : Dim DService As DataService = Nothing
         Dim TxnDate As DateTime
         Dim CustObj As Customer
-        Dim aQWCr As String = ""
+        Dim TermSQL As String = ""
         Dim TaxLnDetObj As TaxLineDetail
         Dim TxnTaxDetailObj As TxnTaxDetail
         Dim pObjType As String = ""
@@ -321,10 +321,10 @@ SkipDept:
             If Not String.IsNullOrEmpty(pTerms) OrElse Not String.IsNullOrEmpty(pTermsID) Then
                 TermsRefID = pTermsID
                 If String.IsNullOrEmpty(TermsRefID) Then
-                    aQWCr = Convert.ToString("SELECT * FROM Term WHERE Name = '") & Replace(pTerms, "'", "\'") & "' MaxResults 1"
+                    TermSQL = Convert.ToString("SELECT * FROM Term WHERE Name = '") & Replace(pTerms, "'", "\'") & "' MaxResults 1"
                     Dim TermQuery As New QueryService(Of Term)(theContext)
                     WhereAt = "Terms Not Found " & pTerms
-                    Dim TermObj As Term = TermQuery.ExecuteIdsQuery(aQWCr).FirstOrDefault()
+                    Dim TermObj As Term = TermQuery.ExecuteIdsQuery(TermSQL).FirstOrDefault()
                     WhereAt = "Terms Found"
                     TermsRefID = TermObj.Id
                 End If

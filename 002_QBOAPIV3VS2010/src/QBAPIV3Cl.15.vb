@@ -161,8 +161,8 @@ Partial Public Class QBAPIV3Cl
             If pNameTypeStr.StartsWith("C") Then
 
                 If pNameId = "" Then
-                    Dim Tmpus As Intuit.Ipp.Data.Customer = Nothing
-                    DeptNdx = GetCustomerNdx(pName, True, False, "", True, pNameId, "", Tmpus, pOutReason)
+                    Dim OutCustomer As Intuit.Ipp.Data.Customer = Nothing
+                    DeptNdx = GetCustomerNdx(pName, True, False, "", True, pNameId, "", OutCustomer, pOutReason)
                     If DeptNdx < 0 Then
                         pOutReason = "Customer Not found " & pName & " " & pOutReason
                         GoTo ExitFunction
@@ -172,8 +172,8 @@ Partial Public Class QBAPIV3Cl
 
             ElseIf pNameTypeStr.StartsWith("V") Then
                 If pNameId = "" Then
-                    Dim Tmpus As Intuit.Ipp.Data.Vendor = Nothing
-                    DeptNdx = GetVendorNdx(pName, False, True, pNameId, "", Tmpus, "", pOutReason)
+                    Dim OutVendor As Intuit.Ipp.Data.Vendor = Nothing
+                    DeptNdx = GetVendorNdx(pName, False, True, pNameId, "", OutVendor, "", pOutReason)
                     If DeptNdx < 0 Then
                         pOutReason = "Vendor Not found " & pName & " " & pOutReason
                         GoTo ExitFunction

@@ -158,10 +158,10 @@ Partial Public Class QBAPIV3Cl
                 If (String.IsNullOrEmpty(myClassId)) Then
                     myQSQL = CStr("SELECT * FROM Class WHERE Name = '") & Replace(pClass, "'", "\'") & "' MaxResults 1"
                     Dim BPService As New Intuit.Ipp.QueryFilter.QueryService(Of Intuit.Ipp.Data.Class)(myTheContext)
-                    Dim SafleClass As Intuit.Ipp.Data.Class
+                    Dim FoundClass As Intuit.Ipp.Data.Class
                     Try
-                        SafleClass = BPService.ExecuteIdsQuery(myQSQL).FirstOrDefault()
-                        myClassId = SafleClass.Id
+                        FoundClass = BPService.ExecuteIdsQuery(myQSQL).FirstOrDefault()
+                        myClassId = FoundClass.Id
                     Catch ex As Exception
                         pOutReason = CStr(" class query failed ") & pClass & " " & ex.Message
                     End Try

@@ -36,7 +36,7 @@ Partial Public Class QBAPIV3Cl
         Dim oneTaxCode As TaxCode
         Dim ndx As Integer
         Dim auntList As Object
-        Dim auntListx As Object
+        Dim TaxCodeResults As Object
         Dim theQueryServ As QueryService(Of TaxCode)
         Dim tmpX As String = ""
         Dim tmpY As String = ""
@@ -44,7 +44,7 @@ Partial Public Class QBAPIV3Cl
         QBAPITaxCodeQuerySub = New List(Of TaxCode)
         On Error GoTo L1
         theQueryServ = New QueryService(Of TaxCode)(theContext)
-        auntListx = Nothing
+        TaxCodeResults = Nothing
         auntList = Nothing
         If TaxCodeAR Is Nothing Then
             ReDim TaxCodeAR(5)
@@ -86,11 +86,11 @@ Partial Public Class QBAPIV3Cl
             End If
         Else                                                                        ' ---------------------------- load'em all Query
             '   Note: No specific name or id, get ALL tax codes
-            auntListx = theQueryServ.ExecuteIdsQuery(theQuery)      ' IntuitCollection
-            If Not (auntListx Is Nothing) Then
+            TaxCodeResults = theQueryServ.ExecuteIdsQuery(theQuery)      ' IntuitCollection
+            If Not (TaxCodeResults Is Nothing) Then
                 '       --- this just loads the tax code collection, for abUtilFindTaxCode type ops, etc
                 ndx = 0
-                For Each oneTaxCode In auntListx
+                For Each oneTaxCode In TaxCodeResults
                     ' Is this tax code active: Is Taxable: doesnt come down, smarter to check ??
                     If oneTaxCode.Active Then
                         TaxCodeCollection.Add(oneTaxCode)
@@ -170,7 +170,7 @@ L1:
         Dim theQuery As String = Nothing
         Dim ndx As Integer
         Dim auntList As Object
-        Dim auntListx As Object
+        Dim TaxRateResults As Object
         Dim theQueryServ As QueryService(Of TaxRate)
         Dim tmpValue As String = Nothing
 
@@ -179,7 +179,7 @@ L1:
         Dim oneTaxRate As TaxRate
         CheckTaxRateBounds(True, 10, 20, -33, False, False, pOutReason)
         theQueryServ = New QueryService(Of TaxRate)(theContext)
-        auntListx = Nothing
+        TaxRateResults = Nothing
         auntList = Nothing
         If TaxRateNmAR Is Nothing Then
             CheckTaxRateBounds(False, 20, 20, -33, False, False, "")
@@ -224,11 +224,11 @@ L1:
             End If
         Else                                                                        ' ---------------------------- load'em all Query
             '   Note: No specific name or id, get ALL tax rates
-            auntListx = theQueryServ.ExecuteIdsQuery(theQuery)      ' IntuitCollection
-            If Not (auntListx Is Nothing) Then
+            TaxRateResults = theQueryServ.ExecuteIdsQuery(theQuery)      ' IntuitCollection
+            If Not (TaxRateResults Is Nothing) Then
                 '       --- this just loads the tax rate collection, for abUtilFindTaxRate type ops, etc
                 ndx = 0
-                For Each oneTaxRate In auntListx
+                For Each oneTaxRate In TaxRateResults
                     ' Is this tax Rate active: Is Taxable: doesnt come down, smarter to check ??
                     If oneTaxRate.Active Then
                         TaxRateCollection.Add(oneTaxRate)
