@@ -114,10 +114,10 @@ Partial Public Class QBAPIV3Cl
 
         'CHeck input account:
         If aIsNil(pOutInAccntID) Then
-            Dim tempAcarColl As Collection
-            Dim officeValue As String
+            Dim AccountCol As Collection
+            Dim AccountQueryReason As String
 
-            Dim AccountList As List(Of Intuit.Ipp.Data.Account) = QBAPIAccountQuerySub("", pAccnt, Nothing, Nothing, Nothing, Nothing, Nothing, tmpReason, "", False, True, tempAcarColl, "true", officeValue)
+            Dim AccountList As List(Of Intuit.Ipp.Data.Account) = QBAPIAccountQuerySub("", pAccnt, Nothing, Nothing, Nothing, Nothing, Nothing, tmpReason, "", False, True, AccountCol, "true", AccountQueryReason)
             If AccountList Is Nothing OrElse AccountList.Count < 1 Then
                 pOutReason = "Account not found " & System.Convert.ToString(pAccnt)
                 Exit Function

@@ -31,7 +31,7 @@ Partial Public Class QBAPIV3Cl
 
         Dim lGotName As String = pName
         Dim lGotId As String = pId
-        Dim lSQIR As String = Nothing
+        Dim lSQL As String = Nothing
         Dim lCollection As Object
         Dim lOutList As Object
         Dim lQS As QueryService(Of RefundReceipt)
@@ -49,8 +49,8 @@ Partial Public Class QBAPIV3Cl
         lOutList = Nothing
 
         If pId = "" AndAlso pDocNum = "" Then
-            lSQIR = "SELECT * FROM RefundReceipt  MaxResults 1000 "
-            pOutCollection = lQS.ExecuteIdsQuery(lSQIR)
+            lSQL = "SELECT * FROM RefundReceipt  MaxResults 1000 "
+            pOutCollection = lQS.ExecuteIdsQuery(lSQL)
 
             If pOutCollection Is Nothing Then
             Else
@@ -64,11 +64,11 @@ Partial Public Class QBAPIV3Cl
         End If
 
         If Not String.IsNullOrEmpty(pId) Then
-            lSQIR = "SELECT * FROM RefundReceipt WHERE Id = '" & pId.Replace("'", "\'") & "' MaxResults 2 "
+            lSQL = "SELECT * FROM RefundReceipt WHERE Id = '" & pId.Replace("'", "\'") & "' MaxResults 2 "
         Else
                 If Not String.IsNullOrEmpty(pDocNum) Then
-                    lSQIR = "SELECT * FROM RefundReceipt WHERE DocNumber = '" & pDocNum.Replace("'", "\'") & "'  MaxResults 1000 "
-                    pOutCollection = lQS.ExecuteIdsQuery(lSQIR)
+                    lSQL = "SELECT * FROM RefundReceipt WHERE DocNumber = '" & pDocNum.Replace("'", "\'") & "'  MaxResults 1000 "
+                    pOutCollection = lQS.ExecuteIdsQuery(lSQL)
 
                     If pOutCollection Is Nothing Then
                     Else
@@ -89,8 +89,8 @@ Partial Public Class QBAPIV3Cl
                                         If String.IsNullOrEmpty(pName) Then
                                             If String.IsNullOrEmpty(pId) Then
                                                 If String.IsNullOrEmpty(pDocNum) Then
-                                                    lSQIR = "SELECT * FROM RefundReceipt  MaxResults 1000 "
-                                                    pOutCollection = lQS.ExecuteIdsQuery(lSQIR)
+                                                    lSQL = "SELECT * FROM RefundReceipt  MaxResults 1000 "
+                                                    pOutCollection = lQS.ExecuteIdsQuery(lSQL)
                                                 End If
                                             End If
                                         End If
@@ -105,14 +105,14 @@ Partial Public Class QBAPIV3Cl
 
 
         If pId <> "" Then
-            Dim lOne As RefundReceipt = lQS.ExecuteIdsQuery(lSQIR).FirstOrDefault
+            Dim lOne As RefundReceipt = lQS.ExecuteIdsQuery(lSQL).FirstOrDefault
             If lOne IsNot Nothing Then
                 lOutObjs.Add(lOne)
             End If
         End If
 
-        lCompanyName = " Nothing " & lSQIR
-        If lOutObjs IsNot Nothing Then lCompanyName = " Cnt=" & lOutObjs.Count & " " & lSQIR
+        lCompanyName = " Nothing " & lSQL
+        If lOutObjs IsNot Nothing Then lCompanyName = " Cnt=" & lOutObjs.Count & " " & lSQL
         fnDebug("AB API Refund Receipt Query Sub Exit " & lCompanyName & " " & pOutReason & lCompanyName, 5, False, True, True, False, False)
 
         Return lOutObjs
@@ -288,17 +288,17 @@ ErrHandler:
 
         End If
 
-        Dim lOppsRefModes As List(Of PaymentMethod)
+        Dim lPaymentMethods As List(Of PaymentMethod)
         If pPaymentMethod = "" AndAlso pOutInPaymentMethodId = "" Then
         Else
             If pOutInPaymentMethodId = "" Then
-                lOppsRefModes = QBAPIPaymentMethodQuery(pPaymentMethod, Nothing, pOutInPaymentMethodId, pOutReason)
+                lPaymentMethods = QBAPIPaymentMethodQuery(pPaymentMethod, Nothing, pOutInPaymentMethodId, pOutReason)
 
-                If aIsNothingOrEmpty(lOppsRefModes, "") Then
+                If aIsNothingOrEmpty(lPaymentMethods, "") Then
                     pOutReason = "Payment method not found " & pPaymentMethod
                     Exit Function
                 Else
-                    pOutInPaymentMethodId = lOppsRefModes.Item(0).Id
+                    pOutInPaymentMethodId = lPaymentMethods.Item(0).Id
                 End If
             End If
             pOutRefundReceipt.PaymentMethodRef = New ReferenceType

@@ -318,7 +318,7 @@ LocalError:
             Dim lnkList As List(Of Intuit.Ipp.Data.LinkedTxn)
             Dim t As LinkedTxn
             Dim lineex As Collections.Generic.List(Of Intuit.Ipp.Data.Line)
-            Dim llkdTxn() As LinkedTxn
+            Dim LinkedTxnAR() As LinkedTxn
 
             'write it only if passed
             If Not String.IsNullOrEmpty(pDesc) Then
@@ -339,8 +339,8 @@ LocalError:
                 lineex = New Collections.Generic.List(Of Intuit.Ipp.Data.Line)
 
                 'Create a barebones line and add the linked item to the line.
-                ReDim llkdTxn(0)
-                Line.LinkedTxn = llkdTxn
+                ReDim LinkedTxnAR(0)
+                Line.LinkedTxn = LinkedTxnAR
                 Line.LinkedTxn(0) = t
                 lineex.Add(Line)
             End If

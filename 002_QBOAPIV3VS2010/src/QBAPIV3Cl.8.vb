@@ -80,7 +80,7 @@ Partial Public Class QBAPIV3Cl
         lDataService = Nothing
         lContext = Nothing
 
-        Dim QPV As String = pVendorId
+        Dim VendorRefId As String = pVendorId
 
         Dim sCompanyID As String = ""
         Dim sAPIAccessT As String = ""
@@ -109,7 +109,7 @@ Partial Public Class QBAPIV3Cl
             End If
             Dim lVendor As Intuit.Ipp.Data.Vendor
             lVendor = Nothing
-            If String.IsNullOrEmpty(QPV) Then
+            If String.IsNullOrEmpty(VendorRefId) Then
                 Dim lVendor_List As List(Of Intuit.Ipp.Data.Vendor)
                 Dim sAccountNum As String = ""
                 lVendor_List = QBAPIVendorQuerySub(pVendor, Nothing, "", "", "", "", sAccountNum)
@@ -118,7 +118,7 @@ Partial Public Class QBAPIV3Cl
                     Return QBAPIPurchaseOrderAddSub
                 End If
                 lVendor = lVendor_List(0)
-                QPV = lVendor.Id
+                VendorRefId = lVendor.Id
                 i = 3
             End If
 
@@ -129,7 +129,7 @@ Partial Public Class QBAPIV3Cl
         End Try
 
         pOutPurchaseOrder = New Intuit.Ipp.Data.PurchaseOrder
-        pOutPurchaseOrder.VendorRef = New Intuit.Ipp.Data.ReferenceType With {.Value = QPV}
+        pOutPurchaseOrder.VendorRef = New Intuit.Ipp.Data.ReferenceType With {.Value = VendorRefId}
 
 
         If Not String.IsNullOrEmpty(pDocNum) Then
