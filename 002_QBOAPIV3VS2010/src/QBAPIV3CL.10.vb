@@ -37,7 +37,7 @@ Partial Public Class QBAPIV3Cl
        Optional ByVal pAllowIPNPayment As Boolean = True, Optional ByVal pAllowACHPayment As Boolean = True, Optional ByVal pAllowOnlinePayment As Boolean = True, Optional ByVal pAllowCreditCardPayment As Boolean = True, _
        Optional ByVal pCFAR() As String = Nothing, _
        Optional ByRef pOutReason As String = "") As Boolean
-        Dim TermsNm, TermsID, DiscountAccrnt As String, Template, TemplateListID As String
+        Dim lAccessToken, lAccessTokenSecret, lRealmId As String, lConsumerKey, lConsumerSecret As String
 
         Dim Ndx As Integer = 0
         Dim RtnBool As Boolean = False
@@ -55,7 +55,7 @@ Partial Public Class QBAPIV3Cl
 
         fnDebug("AB API Common Sales Add Sub Entered DoTax=" & pDoTax & " TaxAmt=" & pTaxAmt & " TaxCode=" & pTaxCode & " TaxCodeId=" & pTaxCodeID & " TaxIncl=" & pTaxIncludedStr & " pTaxLetQBODo" & pTaxLetQBODo)
 
-        DiscountAccrnt = "" : TermsNm = "" : TermsID = "" : Template = "" : TemplateListID = ""
+        lRealmId = "" : lAccessToken = "" : lAccessTokenSecret = "" : lConsumerKey = "" : lConsumerSecret = ""
         pOutReason = "" : pOutId = "" : pOutSyncToken = ""
         If pLineAR Is Nothing Then
             pLineAR = New List(Of Line)
@@ -88,7 +88,7 @@ Partial Public Class QBAPIV3Cl
             End If
 
             If theContext Is Nothing Then
-                If Not QBAPIHouseKeeper(DiscountAccrnt, TermsNm, TermsID, Template, TemplateListID, theContext, DService, False, Nothing, pOutReason) Then Return False
+                If Not QBAPIHouseKeeper(lRealmId, lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret, theContext, DService, False, Nothing, pOutReason) Then Return False
             End If
             ServContext = theContext
 

@@ -50,11 +50,11 @@ Partial Public Class QBAPIV3Cl
                                        Optional ByVal pCFAR() As String = Nothing,
                                        Optional ByRef pOutReason As String = "") As Boolean
 
-        Dim strErr As String
-        Dim strMod As String
-        Dim strUser As String
-        Dim strPass As String
-        Dim strApp As String
+        Dim lAccessToken As String
+        Dim lRealmId As String
+        Dim lAccessTokenSecret As String
+        Dim lConsumerKey As String
+        Dim lConsumerSecret As String
         Dim tmpSvcContext As ServiceContext
         Dim tmpDS As DataService
         Dim dTmp As Date
@@ -75,11 +75,11 @@ Partial Public Class QBAPIV3Cl
         bRet = False
         tmpDS = Nothing
         tmpSvcContext = Nothing
-        strMod = ""
-        strErr = ""
-        strUser = ""
-        strPass = ""
-        strApp = ""
+        lRealmId = ""
+        lAccessToken = ""
+        lAccessTokenSecret = ""
+        lConsumerKey = ""
+        lConsumerSecret = ""
         pOutReason = ""
         pOutId = ""
         pOutSyncToken = ""
@@ -88,7 +88,7 @@ Partial Public Class QBAPIV3Cl
         ' if not, then build it now
 
         If theContext Is Nothing Then
-            If Not QBAPIHouseKeeper(strMod, strErr, strUser, strPass, strApp, tmpSvcContext, tmpDS, False, Nothing,
+            If Not QBAPIHouseKeeper(lRealmId, lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret, tmpSvcContext, tmpDS, False, Nothing,
                                     pOutReason) Then Return False
         End If
         tmpSvcContext = theContext

@@ -66,12 +66,12 @@ Partial Public Class QBAPIV3Cl
         pOutPaymentRet = Nothing
 
         If theContext Is Nothing Then
-            Dim tUserbase As String = ""
-            Dim tRealmID As String = ""
-            Dim tUserID As String = ""
-            Dim tUserRights As String = ""
-            Dim tDBID As String = ""
-            If Not QBAPIHouseKeeper(tUserbase, tRealmID, tUserID, tUserRights, tDBID, myService, myDataService, False, Nothing, pOutReason) Then
+            Dim lRealmId As String = ""
+            Dim lAccessToken As String = ""
+            Dim lAccessTokenSecret As String = ""
+            Dim lConsumerKey As String = ""
+            Dim lConsumerSecret As String = ""
+            If Not QBAPIHouseKeeper(lRealmId, lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret, myService, myDataService, False, Nothing, pOutReason) Then
                 Return False
             End If
             theContext = myService
@@ -267,12 +267,12 @@ L2:
         End If
 
         If theContext Is Nothing Then
-            Dim tUserbase As String = ""
-            Dim tUserID As String = ""
-            Dim tUserRights As String = ""
-            Dim tDBID As String = ""
+            Dim lRealmId As String = ""
+            Dim lAccessTokenSecret As String = ""
+            Dim lConsumerKey As String = ""
+            Dim lConsumerSecret As String = ""
 
-            If Not QBAPIHouseKeeper(tUserbase, tRealId, tUserID, tUserRights, tDBID, theContext, TheDataService, False, Nothing, pOutReason) Then
+            If Not QBAPIHouseKeeper(lRealmId, tRealId, lAccessTokenSecret, lConsumerKey, lConsumerSecret, theContext, TheDataService, False, Nothing, pOutReason) Then
                 GoTo Fini
             End If
         End If

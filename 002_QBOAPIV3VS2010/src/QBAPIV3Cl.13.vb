@@ -96,10 +96,10 @@ Partial Public Class QBAPIV3Cl
         Dim lApplyTaxAfterDiscount As Boolean
         Dim lRet2017 As Boolean
         Dim lRealm As String
-        Dim lScope As String
-        Dim lPropStr As String
-        Dim lXMLConnectionCfg As String
-        Dim lXMLCompanyCfg As String
+        Dim lAccessToken As String
+        Dim lAccessTokenSecret As String
+        Dim lConsumerKey As String
+        Dim lConsumerSecret As String
         Dim lServiceContext As ServiceContext
         Dim lDataService As Intuit.Ipp.DataService.DataService
 
@@ -107,13 +107,13 @@ Partial Public Class QBAPIV3Cl
         lDataService = Nothing
         lServiceContext = Nothing
         lRealm = ""
-        lScope = ""
-        lPropStr = ""
-        lXMLConnectionCfg = ""
-        lXMLCompanyCfg = ""
+        lAccessToken = ""
+        lAccessTokenSecret = ""
+        lConsumerKey = ""
+        lConsumerSecret = ""
 
-        If QBAPIHouseKeeper(lRealm, lScope, lPropStr, lXMLConnectionCfg, _
-            lXMLCompanyCfg, lServiceContext, lDataService, _
+        If QBAPIHouseKeeper(lRealm, lAccessToken, lAccessTokenSecret, lConsumerKey, _
+            lConsumerSecret, lServiceContext, lDataService, _
             False, Nothing, pOutReason) = False Then Return False
         Dim lQueryServiceTaxCode As QueryService(Of TaxCode)
         Dim lTaxCode1 As Intuit.Ipp.Data.TaxCode

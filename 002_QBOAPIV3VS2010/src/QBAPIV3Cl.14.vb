@@ -60,17 +60,17 @@ Partial Public Class QBAPIV3Cl
         Dim custId As String
         Dim classId As String
         Dim useDate As Date
-        Dim requestId As String
+        Dim lRealmId As String
         Dim taxCodeRef As String ' ="TAX"
         Dim useDepartmentId As String
         Dim useTermsId As String
 
         Dim sql As String = ""
 
-        Dim spID As String
-        Dim keeperSql As String
-        Dim ret As String
-        Dim keeperCustId As String
+        Dim lAccessToken As String
+        Dim lAccessTokenSecret As String
+        Dim lConsumerKey As String
+        Dim lConsumerSecret As String
 
         Dim theServiceContext As ServiceContext
         Dim theDataSvc As DataService
@@ -83,16 +83,16 @@ Partial Public Class QBAPIV3Cl
         theDataSvc = Nothing
         theServiceContext = Nothing 'We get a new ServiceContext for every request
 
-        requestId = ""
+        lRealmId = ""
 
-        spID = ""
-        keeperSql = ""
-        ret = ""
-        keeperCustId = ""
+        lAccessToken = ""
+        lAccessTokenSecret = ""
+        lConsumerKey = ""
+        lConsumerSecret = ""
 
         'Get the service context.  
         If theContext Is Nothing Then
-            If QBAPIHouseKeeper(requestId, spID, keeperSql, ret, keeperCustId, theServiceContext, theDataSvc, False, Nothing, pOutReason) = False Then
+            If QBAPIHouseKeeper(lRealmId, lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret, theServiceContext, theDataSvc, False, Nothing, pOutReason) = False Then
                 Return goodProcess ' QBAPIHouseKeeper has own message
             End If
         End If
