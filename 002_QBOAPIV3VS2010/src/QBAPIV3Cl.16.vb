@@ -44,7 +44,7 @@ Partial Public Class QBAPIV3Cl
         Dim sld As Intuit.Ipp.Data.SalesItemLineDetail
         Dim SQL2 As String = ""
         Dim IfDetail As String = ""
-        Dim LobjId As String = ""
+        Dim lRealmId As String = ""
         Dim AuthToken As String = ""
         Dim TokenSecret As String = ""
         Dim oauth_consumer_key As String = ""
@@ -58,11 +58,11 @@ Partial Public Class QBAPIV3Cl
         CommonStubNew.fnDebug("AB API Add Sales Line Entered item=" & pItemName & " id=" & pOutInItemId & " Desc=" & pDesc & " TaxCode=" & pTaxCode & " Taxable=" & pTaxableStr, 5, False, True, True, False, False)
 
         If (ThisIsAWebApp) Then
-            LobjId = GetMyRestProfile().RealmId
+            lRealmId = GetMyRestProfile().RealmId
             'Check to see if we have the connection
             If theContext Is Nothing Then
                 Dim lret2 As Boolean = False
-                lret2 = QBAPIHouseKeeper(LobjId, AuthToken, TokenSecret, oauth_consumer_key, oauth_consumer_secret, theContext, adminService, False, Nothing, pOutReason)
+                lret2 = QBAPIHouseKeeper(lRealmId, AuthToken, TokenSecret, oauth_consumer_key, oauth_consumer_secret, theContext, adminService, False, Nothing, pOutReason)
 
                 If lret2 = False Then
                     GoTo alldone
@@ -306,30 +306,30 @@ hell:
         Dim rVal As Boolean = False
 
         Dim lineNum As Integer = 0
-        Dim EntId As String
+        Dim lAccessToken As String
         Dim theItem As Intuit.Ipp.Data.Item
         Dim PricePerUnit As Decimal
         Dim qty As Decimal
         Dim mGroupTotalValue As Decimal
-        Dim LobjId As String
+        Dim lRealmId As String
         Dim theLine As Intuit.Ipp.Data.Line = Nothing
         Dim SQL2 As String = ""
         Dim SQL As String = ""
-        Dim AuthToken As String
+        Dim lAccessTokenSecret As String
         Dim oauth_consumer_key As String
         Dim oauth_consumer_secret As String
         Dim adminService As Intuit.Ipp.DataService.DataService = Nothing
         Dim theContext As ServiceContext = Nothing
         Dim RetB As Boolean
 
-        LobjId = ""
-        EntId = ""
-        AuthToken = ""
+        lRealmId = ""
+        lAccessToken = ""
+        lAccessTokenSecret = ""
         oauth_consumer_key = ""
         oauth_consumer_secret = ""
         theContext = Nothing
         adminService = Nothing
-        RetB = QBAPIHouseKeeper(LobjId, EntId, AuthToken, oauth_consumer_key, oauth_consumer_secret, theContext, adminService, False, Nothing, pOutReason)
+        RetB = QBAPIHouseKeeper(lRealmId, lAccessToken, lAccessTokenSecret, oauth_consumer_key, oauth_consumer_secret, theContext, adminService, False, Nothing, pOutReason)
         If RetB = False Then
             pOutReason = "abapi House Keeper Failed " & pOutReason
             Return False

@@ -302,25 +302,25 @@ errhandler:
         Dim IsOK As Boolean
         Dim CallNdx As Integer
         Dim Billable_choice As String = ""
-        Dim AccntName, OutInAccntID, AccntFulName As String
+        Dim lAccessToken, lConsumerSecret, lAccessTokenSecret As String
         Dim bStatus As Boolean
         Dim AccountRefObjBased As AccountBasedExpenseLineDetail
-        Dim B, TaxCode As String
+        Dim lRealmId, lConsumerKey As String
         Dim TotAmt As Decimal
         Dim AcctObjEntity As Account
         Dim pBillable_upper As String = ""
         Dim ClassList As List(Of [Class])
         Dim myDataService As DataService = Nothing
         Dim myContext As ServiceContext = Nothing
-        B = ""
-        AccntName = ""
-        AccntFulName = ""
-        TaxCode = ""
+        lRealmId = ""
+        lAccessToken = ""
+        lAccessTokenSecret = ""
+        lConsumerKey = ""
         IsOK = False
-        OutInAccntID = ""
+        lConsumerSecret = ""
 
         If theContext Is Nothing Then
-            If QBAPIHouseKeeper(B, AccntName, AccntFulName, TaxCode, OutInAccntID, myContext, myDataService, False, Nothing, pOutReason) = False Then
+            If QBAPIHouseKeeper(lRealmId, lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret, myContext, myDataService, False, Nothing, pOutReason) = False Then
                 pOutReason = "abapi House Keeper Failed " & pOutReason
                 pOutReason = "abapi House Keeper Failed " & pOutReason
                 GoTo DoExit

@@ -47,16 +47,16 @@ Partial Public Class QBAPIV3Cl
         Dim myQSQL As String = ""
         Dim myRJ As String = "" 'debug
         Dim DidOK As Boolean = False
-        Dim Msg As String = ""
-        Dim Ern As String = ""
-        Dim Erd As String = ""
-        Dim ParaXML As String = ""
-        Dim ReturnXML As String = ""
+        Dim lRealmId As String = ""
+        Dim lAccessToken As String = ""
+        Dim lAccessTokenSecret As String = ""
+        Dim lConsumerKey As String = ""
+        Dim lConsumerSecret As String = ""
         Dim myTheDataService As Intuit.Ipp.DataService.DataService = Nothing
         Dim myTheContext As Intuit.Ipp.Core.ServiceContext = Nothing
 
         If theContext Is Nothing Then
-            If Not QBAPIHouseKeeper(Msg, Ern, Erd, ParaXML, ReturnXML, myTheContext, myTheDataService, False, Nothing, pOutReason) Then
+            If Not QBAPIHouseKeeper(lRealmId, lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret, myTheContext, myTheDataService, False, Nothing, pOutReason) Then
                 pOutReason = "abapi House Keeper Failed " & pOutReason
                 Return False
             End If
@@ -197,11 +197,11 @@ Partial Public Class QBAPIV3Cl
         Dim WhereAmI As Integer = 0
         Dim myQSQL As String = ""
         Dim DidOK As Boolean = False
-        Dim Msg As String
-        Dim Ern As String
-        Dim Erd As String
-        Dim ParaXML As String
-        Dim ReturnXML As String
+        Dim lRealmId As String
+        Dim lAccessToken As String
+        Dim lAccessTokenSecret As String
+        Dim lConsumerKey As String
+        Dim lConsumerSecret As String
 
         Dim myRealmID As String = GetMyRestProfile.RealmId
 
@@ -211,16 +211,16 @@ Partial Public Class QBAPIV3Cl
         Dim myTheContext As Intuit.Ipp.Core.ServiceContext = Nothing
 
         pOutReason = ""
-        Msg = ""
-        Ern = ""
-        Erd = ""
-        ParaXML = ""
-        ReturnXML = ""
+        lRealmId = ""
+        lAccessToken = ""
+        lAccessTokenSecret = ""
+        lConsumerKey = ""
+        lConsumerSecret = ""
 
         pOutVendor = Nothing
         'housekeeper stub
         If theContext Is Nothing Then
-            If Not (QBAPIHouseKeeper(Msg, Ern, Erd, ParaXML, ReturnXML, myTheContext, myTheDataService, False, Nothing, "")) Then
+            If Not (QBAPIHouseKeeper(lRealmId, lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret, myTheContext, myTheDataService, False, Nothing, "")) Then
                 Return False
             End If
         End If
@@ -297,11 +297,11 @@ Partial Public Class QBAPIV3Cl
         Dim WhereAmI As Integer = 0
         Dim myQSQL As String = ""
         Dim DidOK As Boolean = False
-        Dim Msg As String
-        Dim Ern As String
-        Dim Erd As String
-        Dim ParaXML As String
-        Dim ReturnXML As String
+        Dim lRealmId As String
+        Dim lAccessToken As String
+        Dim lAccessTokenSecret As String
+        Dim lConsumerKey As String
+        Dim lConsumerSecret As String
 
         'populated by houseKeeper, call
         'in webapp case, realm id is required
@@ -315,17 +315,17 @@ Partial Public Class QBAPIV3Cl
 
         pOutVendor = Nothing
 
-        Msg = ""
-        Ern = ""
-        Erd = ""
-        ParaXML = ""
-        ReturnXML = ""
+        lRealmId = ""
+        lAccessToken = ""
+        lAccessTokenSecret = ""
+        lConsumerKey = ""
+        lConsumerSecret = ""
 
         pOutVendor = Nothing
         'housekeeper stub
         Dim myAcct As New Intuit.Ipp.Data.Vendor
         If theContext Is Nothing Then
-            If Not (QBAPIHouseKeeper(Msg, Ern, Erd, ParaXML, ReturnXML, myTheContext, myTheDataService, False, Nothing, "")) Then
+            If Not (QBAPIHouseKeeper(lRealmId, lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret, myTheContext, myTheDataService, False, Nothing, "")) Then
                 Return False
             End If
         End If
@@ -430,11 +430,11 @@ Partial Public Class QBAPIV3Cl
         Dim WhereAmI As Integer = 0
         Dim myQSQL As String = ""
         Dim DidOK As Boolean = False
-        Dim Msg As String
-        Dim Ern As String
-        Dim Erd As String
-        Dim ParaXML As String
-        Dim ReturnXML As String
+        Dim lRealmId As String
+        Dim lAccessToken As String
+        Dim lAccessTokenSecret As String
+        Dim lConsumerKey As String
+        Dim lConsumerSecret As String
 
         Dim myRealmID As String
 
@@ -447,11 +447,11 @@ Partial Public Class QBAPIV3Cl
         pOutId = ""
         pOutSyncToken = ""
 
-        Msg = ""
-        Ern = ""
-        Erd = ""
-        ParaXML = ""
-        ReturnXML = ""
+        lRealmId = ""
+        lAccessToken = ""
+        lAccessTokenSecret = ""
+        lConsumerKey = ""
+        lConsumerSecret = ""
 
         On Error GoTo L1
         If ThisIsAWebApp Then
@@ -463,7 +463,7 @@ Partial Public Class QBAPIV3Cl
         Dim myVendor As Intuit.Ipp.Data.Vendor
         Dim myVB As Decimal
         If theContext Is Nothing Then
-            If Not (QBAPIHouseKeeper(Msg, Ern, Erd, ParaXML, ReturnXML, myTheContext, myTheDataService, False, Nothing, "")) Then
+            If Not (QBAPIHouseKeeper(lRealmId, lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret, myTheContext, myTheDataService, False, Nothing, "")) Then
                 Return False
             End If
         End If
