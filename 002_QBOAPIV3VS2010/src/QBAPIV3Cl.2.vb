@@ -9,17 +9,17 @@ Partial Public Class QBAPIV3Cl
 
     Private Function DoAddCreditMemo(Optional ByRef pOutReason As String = "") As Boolean
         Dim Realm As String = ""
-        Dim ConsumerKey As String = ""
-        Dim ConsumerSecret As String = ""
-        Dim Token As String = ""
-        Dim TokenSecret As String = ""
+        Dim lAccessToken As String = ""
+        Dim lAccessTokenSecret As String = ""
+        Dim lConsumerKey As String = ""
+        Dim lConsumerSecret As String = ""
         Dim theServiceContext As ServiceContext = Nothing
         Dim CommonServiceTest As DataService = Nothing
         Dim addedCredit As Boolean = False
         Dim QBSItemName As String = "2"
 
         If theContext Is Nothing Then
-            If QBAPIHouseKeeper(Realm, ConsumerKey, ConsumerSecret, Token, TokenSecret, theServiceContext, CommonServiceTest, False, Nothing, pOutReason) = False Then
+            If QBAPIHouseKeeper(Realm, lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret, theServiceContext, CommonServiceTest, False, Nothing, pOutReason) = False Then
                 Return False
             End If
         Else
@@ -365,10 +365,10 @@ L0:
         ' Add the TaxCode Ref 
         Dim TaxCodeId As String = pTaxCodeID
         Dim theRealmId As String = ""
-        Dim theConsumerKey As String = ""
-        Dim theConsumerSecret As String = ""
-        Dim theToken As String = ""
-        Dim theTokenSecret As String = ""
+        Dim lAccessToken As String = ""
+        Dim lAccessTokenSecret As String = ""
+        Dim lConsumerKey As String = ""
+        Dim lConsumerSecret As String = ""
         Dim theServiceContext As ServiceContext = Nothing
         Dim theDataService As DataService = Nothing
 
@@ -379,7 +379,7 @@ L0:
 
         If theContext Is Nothing Then
 
-            If QBAPIHouseKeeper(theRealmId, theConsumerKey, theConsumerSecret, theToken, theTokenSecret, theServiceContext, theDataService, False, Nothing, pOutReason) = False Then
+            If QBAPIHouseKeeper(theRealmId, lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret, theServiceContext, theDataService, False, Nothing, pOutReason) = False Then
                 Return Nothing
             End If
         End If

@@ -238,10 +238,10 @@ QueryErr:
     Optional ByRef pOutReason As String = "") As Boolean
 
 
-        Dim myStr As String
-        Dim myStr2 As String
-        Dim myStr3 As String
-        Dim myStr4 As String
+        Dim lAccessToken As String
+        Dim lAccessTokenSecret As String
+        Dim lConsumerKey As String
+        Dim lConsumerSecret As String
         Dim myContext As Intuit.Ipp.Core.ServiceContext
         Dim ListQ As List(Of Intuit.Ipp.Data.Customer)
         Dim myDataService As Intuit.Ipp.DataService.DataService
@@ -264,7 +264,7 @@ QueryErr:
         Dim PrevParent As String
         Dim PrevParentLevel As Short
         Dim PrevName As String = ""
-        Dim retmsg As String
+        Dim lRealmId As String
         Dim abFoundCustomer As Boolean = False
         Dim LastCustomer As String = ""
         Dim TotBal As Decimal
@@ -279,11 +279,11 @@ QueryErr:
         myContext = Nothing
 
         pOutReason = ""
-        retmsg = ""
-        myStr = ""
-        myStr2 = ""
-        myStr3 = ""
-        myStr4 = ""
+        lRealmId = ""
+        lAccessToken = ""
+        lAccessTokenSecret = ""
+        lConsumerKey = ""
+        lConsumerSecret = ""
         ListQ = Nothing
 
         On Error GoTo AddSubErr
@@ -297,7 +297,7 @@ QueryErr:
             '' First check if the customer exists
 
             If theContext Is Nothing Then
-                If Not QBAPIHouseKeeper(retmsg, myStr, myStr2, myStr3, myStr4, myContext, myDataService, False, Nothing, pOutReason) Then   ''1 call makes all
+                If Not QBAPIHouseKeeper(lRealmId, lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret, myContext, myDataService, False, Nothing, pOutReason) Then   ''1 call makes all
                     Return abFoundCustomer
                 End If
             End If

@@ -335,11 +335,11 @@ ErrorHandler:
         Dim lTheDataService As Intuit.Ipp.DataService.DataService = Nothing
         Dim lContext As Intuit.Ipp.Core.ServiceContext = Nothing
 
-        Dim lErrorMessage As String = ""
-        Dim lErrorSource As String = ""
-        Dim lErrorHelpLink As String = ""
-        Dim lErrorStackTrace As String = ""
-        Dim lErrorTargetSite As String = ""
+        Dim lRealmId As String = ""
+        Dim lAccessToken As String = ""
+        Dim lAccessTokenSecret As String = ""
+        Dim lConsumerKey As String = ""
+        Dim lConsumerSecret As String = ""
         Dim lSubC As Integer = 0
 
         Dim lTDate As Date
@@ -353,7 +353,7 @@ ErrorHandler:
 
         lNameId = pNameId
         If theContext Is Nothing Then
-            If Not QBAPIHouseKeeper(lErrorMessage, lErrorSource, lErrorHelpLink, lErrorStackTrace, lErrorTargetSite, lContext, lTheDataService, False, Nothing, pOutReason) Then
+            If Not QBAPIHouseKeeper(lRealmId, lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret, lContext, lTheDataService, False, Nothing, pOutReason) Then
                 Return False
             End If
 

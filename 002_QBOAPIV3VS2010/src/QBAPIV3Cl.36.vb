@@ -78,17 +78,17 @@ Partial Public Class QBAPIV3Cl
         Dim pServicecontext As Intuit.Ipp.Core.ServiceContext
 
         Dim pBool As Boolean = False
-        Dim pFFnStr, pErrMsgStr, pErrMsgDisplayStr, pAuthDataStr, pGetQBAPIVersionsStr As String
-        pFFnStr = ""
-        pErrMsgStr = ""
-        pErrMsgDisplayStr = ""
-        pAuthDataStr = ""
-        pGetQBAPIVersionsStr = ""
+        Dim lRealmId, lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret As String
+        lRealmId = ""
+        lAccessToken = ""
+        lAccessTokenSecret = ""
+        lConsumerKey = ""
+        lConsumerSecret = ""
         pIppDataService = Nothing
         pServicecontext = Nothing
 
         If theContext Is Nothing Then
-            If Not QBAPIHouseKeeper(pFFnStr, pErrMsgStr, pErrMsgDisplayStr, pAuthDataStr, pGetQBAPIVersionsStr, pServicecontext, pIppDataService, False, Nothing, pOutReason) Then
+            If Not QBAPIHouseKeeper(lRealmId, lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret, pServicecontext, pIppDataService, False, Nothing, pOutReason) Then
                 Return False
             End If
         End If

@@ -18,7 +18,7 @@ Partial Public Class QBAPIV3Cl
     Public Shared Function QBAPIPurchaseAddSub(ByRef pOutPurchase As Purchase, pAmtStr As String, pNameTypeStr As String, pPaymentType As PaymentTypeEnum, Optional pNameId As String = Nothing, Optional pName As String = Nothing, Optional pAccnt As String = Nothing, Optional ByRef pOutInAccntID As String = Nothing, Optional pDepartment As String = Nothing, Optional pDepartmentId As String = Nothing, Optional pTxnDate As String = Nothing, Optional pDocNum As String = Nothing, Optional pDoLineTest As Boolean = False, Optional pPrivateNote As String = Nothing, Optional pMemo As String = Nothing, Optional pClass As String = Nothing, Optional ByRef pOutInClassID As String = Nothing, Optional pPrintStatus As PrintStatusEnum = -1, Optional pAddrAR() As String = Nothing, Optional pCredit As Boolean = False, Optional pSparse As Boolean = False, Optional pAllowDupDocNum As Boolean = False, Optional pIncludeQueryParam As List(Of String) = Nothing, Optional ByRef pOutReason As String = "") As Boolean
         Dim tmpMess As String
         Dim allowDupsIndex As Integer = 0
-        Dim AccountID, ContactId, VendRetAct, VendRetCon As String
+        Dim lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret As String
         Dim tmpRealmID As String
         Dim tmpDataService As Intuit.Ipp.DataService.DataService
         Dim SaveDocNum As String
@@ -36,11 +36,11 @@ Partial Public Class QBAPIV3Cl
         pOutReason = ""
         tmpRealmID = ""
 
-        AccountID = ""
+        lAccessToken = ""
 
-        ContactId = ""
-        VendRetAct = ""
-        VendRetCon = ""
+        lAccessTokenSecret = ""
+        lConsumerKey = ""
+        lConsumerSecret = ""
 
         On Error GoTo Err_Renamed
 
@@ -49,7 +49,7 @@ Partial Public Class QBAPIV3Cl
         End If
 
         If (theContext Is Nothing) Then
-            If (Not QBAPIHouseKeeper(tmpRealmID, AccountID, ContactId, VendRetAct, VendRetCon, theContext, tmpDataService, False, Nothing, pOutReason) = True) Then
+            If (Not QBAPIHouseKeeper(tmpRealmID, lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret, theContext, tmpDataService, False, Nothing, pOutReason) = True) Then
                 pOutReason = " Initialization failed "
                 Return False
             End If
