@@ -174,11 +174,11 @@ ErrHandler:
             Optional ByRef pOutInPaymentMethodId As String = "", _
             Optional ByRef pOutReason As String = "") As Boolean
 
-        Dim lOriginatingApp As String
-        Dim lAppToken As String
-        Dim lSecurityToken As String
         Dim lRealmId As String
-        Dim lDataUrl As String
+        Dim lAccessToken As String
+        Dim lAccessTokenSecret As String
+        Dim lConsumerKey As String
+        Dim lConsumerSecret As String
         Dim lIndex As Integer = 0
         Dim lValid As Date
         Dim lFound As Boolean = False
@@ -197,13 +197,13 @@ ErrHandler:
         Dim lServiceContext As ServiceContext = Nothing
 
         lIndex = Nothing
-        lOriginatingApp = ""
-        lAppToken = ""
-        lSecurityToken = ""
         lRealmId = ""
-        lDataUrl = ""
+        lAccessToken = ""
+        lAccessTokenSecret = ""
+        lConsumerKey = ""
+        lConsumerSecret = ""
 
-        If Not QBAPIHouseKeeper(lOriginatingApp, lAppToken, lSecurityToken, lRealmId, lDataUrl, lServiceContext, lDataService, False, Nothing, pOutReason) Then
+        If Not QBAPIHouseKeeper(lRealmId, lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret, lServiceContext, lDataService, False, Nothing, pOutReason) Then
             Return False
         End If
 

@@ -281,10 +281,10 @@ LocalError:
 
         Dim realmId As String = ""
         Dim errReason As String = ""
-        Dim acao As String = ""
-        Dim acs As String = ""
-        Dim accb As String = ""
-        Dim accc As String = ""
+        Dim lAccessToken As String = ""
+        Dim lAccessTokenSecret As String = ""
+        Dim lConsumerKey As String = ""
+        Dim lConsumerSecret As String = ""
 
         Dim service As DataService = Nothing
         Dim serviceContext As ServiceContext = Nothing
@@ -300,7 +300,7 @@ LocalError:
 
         'if there is no context then go get one
         If theContext Is Nothing Then
-            If Not QBAPIHouseKeeper(realmId, acao, acs, accb, accc, theContext, service, False, Nothing, pOutReason) Then GoTo EndRoutine
+            If Not QBAPIHouseKeeper(realmId, lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret, theContext, service, False, Nothing, pOutReason) Then GoTo EndRoutine
         End If
 
         If pAccountName = "" AndAlso pOutInAccountNameId = "" Then

@@ -55,29 +55,29 @@ Partial Public Class QBAPIV3Cl
        Optional ByRef pOutReason As String = "") As Boolean
         Dim JustInCase As Integer
         Dim iNdx As Integer = 0
-        Dim WhereAt As String
+        Dim lRealmId As String
         Dim buf As String = ""
         Dim aNdx As Integer
         Dim MyDataService As DataService = Nothing
-        Dim wACNdx As String
-        Dim wSUNdx As String
-        Dim pOutACNdx As String
-        Dim pOutSUNdx As String
+        Dim lAccessToken As String
+        Dim lAccessTokenSecret As String
+        Dim lConsumerKey As String
+        Dim lConsumerSecret As String
         Dim wTxnDate As DateTime
 
         pOutReason = ""
 
-        WhereAt = ""
-        wACNdx = ""
-        wSUNdx = ""
-        pOutACNdx = ""
-        pOutSUNdx = ""
+        lRealmId = ""
+        lAccessToken = ""
+        lAccessTokenSecret = ""
+        lConsumerKey = ""
+        lConsumerSecret = ""
 
         On Error GoTo Whoa
 
         If pOutBillPayment Is Nothing Then pOutBillPayment = New Intuit.Ipp.Data.BillPayment
         If (theContext Is Nothing) Then
-            If Not QBAPIHouseKeeper(WhereAt, wACNdx, wSUNdx, pOutACNdx, pOutSUNdx, theContext, MyDataService,
+            If Not QBAPIHouseKeeper(lRealmId, lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret, theContext, MyDataService,
             False, Nothing, pOutReason) = True Then
                 pOutReason = " Initialization failed "
                 Exit Function
@@ -258,20 +258,20 @@ Whoa:
         Dim iNdx As Integer = 0
         Dim Line As Intuit.Ipp.Data.Line
         Dim pTxnAct As Integer
-        Dim WhereAt As String
+        Dim lRealmId As String
         Dim buf As String = ""
         Dim BLPDetail As Intuit.Ipp.Data.PaymentLineDetail
         Dim AcctFlyFullyQualifiedName As String = ""
         Dim pTxnTyp As String = ""
-        WhereAt = ""
+        lRealmId = ""
         Dim pReadOnly As Boolean = False
         Dim MyDataService As DataService
         Dim MyContext As ServiceContext
-        Dim wACNdx As String = ""
-        Dim wSUNdx As String = ""
-        Dim pOutACNdx As String = ""
+        Dim lAccessToken As String = ""
+        Dim lAccessTokenSecret As String = ""
+        Dim lConsumerKey As String = ""
         Dim pOutLoc As String = ""
-        Dim pOutSUNdx As String = ""
+        Dim lConsumerSecret As String = ""
         MyDataService = Nothing
         MyContext = Nothing
         Dim LinkedTxn As LinkedTxn
@@ -288,7 +288,7 @@ Whoa:
             GoTo NormalExit
         End If
         If theContext Is Nothing Then
-            If Not QBAPIHouseKeeper(WhereAt, wACNdx, wSUNdx, pOutACNdx, pOutSUNdx, MyContext, MyDataService,
+            If Not QBAPIHouseKeeper(lRealmId, lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret, MyContext, MyDataService,
                 False, Nothing, pOutReason) Then
                 pOutReason = "abapi House Keeper Failed " & pOutReason
                 Exit Function

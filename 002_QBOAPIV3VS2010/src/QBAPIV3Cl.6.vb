@@ -59,10 +59,10 @@ Partial Public Class QBAPIV3Cl
               Optional ByRef pOutReason As String = "") As Boolean
 
 
-        Dim HouseMsg1 As String
-        Dim HouseMsg2 As String
-        Dim qbo As String, App As String
-        Dim QueryStr As String
+        Dim lConsumerKey As String
+        Dim lConsumerSecret As String
+        Dim lAccessTokenSecret As String, lRealmId As String
+        Dim lAccessToken As String
 
         Dim Retb As Boolean = False
         Dim TheLocalDataService As DataService = Nothing
@@ -82,16 +82,16 @@ Partial Public Class QBAPIV3Cl
 
         ' INITS
 
-        App = ""
-        QueryStr = ""
-        qbo = ""
-        HouseMsg1 = ""
-        HouseMsg2 = ""
+        lRealmId = ""
+        lAccessToken = ""
+        lAccessTokenSecret = ""
+        lConsumerKey = ""
+        lConsumerSecret = ""
         pOutReason = ""
 
-        If theContext Is Nothing AndAlso Not QBAPIHouseKeeper(App, QueryStr, _
-                    qbo, HouseMsg1, _
-                    HouseMsg2, TheLocalContext, _
+        If theContext Is Nothing AndAlso Not QBAPIHouseKeeper(lRealmId, lAccessToken, _
+                    lAccessTokenSecret, lConsumerKey, _
+                    lConsumerSecret, TheLocalContext, _
                    TheLocalDataService, _
                    False, Nothing, pOutReason) Then
             Return False

@@ -18,7 +18,7 @@ Partial Public Class QBAPIV3Cl
 
 #Region "QB API Vendor Credit Add"
   Public Shared Function QBAPIVendorCreditAddSub(ByRef pVendorCredit As VendorCredit, Optional ByVal pVendorId As String = Nothing, Optional ByVal pVendor As String = Nothing, Optional ByVal pTxnDate As String = Nothing, Optional ByVal pDocNum As String = Nothing, Optional ByVal pShipDate As String = Nothing, Optional ByVal pDoLineTest As Boolean = False, Optional ByVal pPrivateNote As String = Nothing, Optional ByVal pVendorMemo As String = Nothing, Optional ByVal pVendorCreditAddrAR As String() = Nothing, Optional ByVal pShipAddrAR As String() = Nothing, Optional ByVal pClass As String = Nothing, Optional ByVal pClassID As String = Nothing, Optional ByVal pDueDate As String = Nothing, Optional ByVal pShipMethod As String = Nothing, Optional ByVal pShipMethodID As String = Nothing, Optional ByVal pPrintStatus As String = Nothing, Optional ByVal pEmailStatus As String = Nothing, Optional ByVal pAccntAccPay As String = Nothing, Optional ByVal pAccntAccPayId As String = Nothing, Optional ByVal pAutoDoc As Boolean = False, Optional ByVal pEmailAddr As String = Nothing, Optional ByVal pUseEmailByDefault As Boolean = True, Optional ByVal pDepartment As String = Nothing, Optional ByVal pDepartmentID As String = Nothing, Optional ByVal pTerms As String = Nothing, Optional ByVal pTermsID As String = Nothing, Optional ByVal pTaxCode As String = Nothing, Optional ByVal pTaxCodeID As String = Nothing, Optional ByVal pTaxAmt As Decimal = Nothing, Optional ByVal pDoTax As Boolean = True, Optional ByVal pDiscountCode As String = Nothing, Optional ByVal pDiscountCodeID As String = Nothing, Optional ByVal pDiscountAmt As String = Nothing, Optional ByVal pCust As String = Nothing, Optional ByVal pCustId As String = Nothing, Optional ByVal pApplyTaxAfterDiscount As Boolean = False, Optional ByRef pOutReason As String = "") As Boolean
-    Dim qboCred As String, coid As String, tokenKey As String, qbURL As String
+    Dim lAccessToken As String, lAccessTokenSecret As String, lConsumerKey As String, lConsumerSecret As String
     Dim retval As Boolean = False
     Dim DataService As DataService = Nothing
     Dim qbContext As ServiceContext = Nothing
@@ -26,10 +26,10 @@ Partial Public Class QBAPIV3Cl
     Dim realmId As String = ""
     Dim chkString As String = ""
     Dim _setTax As Integer = 0
-    qboCred = "" : coid = "" : tokenKey = "" : qbURL = ""
+    lAccessToken = "" : lAccessTokenSecret = "" : lConsumerKey = "" : lConsumerSecret = ""
     pOutReason = ""
     If theContext Is Nothing Then
-      If Not QBAPIHouseKeeper(realmId, qboCred, coid, tokenKey, qbURL, qbContext, DataService, False, Nothing, pOutReason) Then Return False
+      If Not QBAPIHouseKeeper(realmId, lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret, qbContext, DataService, False, Nothing, pOutReason) Then Return False
     End If
     qbContext = theContext
     DataService = TheDataService

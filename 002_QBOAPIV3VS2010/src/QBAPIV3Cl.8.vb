@@ -85,11 +85,11 @@ Partial Public Class QBAPIV3Cl
         Dim sCompanyID As String = ""
         Dim sAPIAccessT As String = ""
         Dim sAPIAccessTS As String = ""
-        Dim sConType As String = ""
-        Dim QB_OAuth_Msg As String = ""
+        Dim lConsumerKey As String = ""
+        Dim lConsumerSecret As String = ""
 
         If theContext Is Nothing Then
-            If QBAPIHouseKeeper(sCompanyID, sAPIAccessT, sAPIAccessTS, sConType, QB_OAuth_Msg, lContext, lDataService, False, Nothing,
+            If QBAPIHouseKeeper(sCompanyID, sAPIAccessT, sAPIAccessTS, lConsumerKey, lConsumerSecret, lContext, lDataService, False, Nothing,
                 pOutReason) = False Then
                 Return False
             End If
