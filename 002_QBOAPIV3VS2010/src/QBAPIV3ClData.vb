@@ -12,13 +12,13 @@ Imports Intuit.Ipp.Security
 Partial Public Class QBAPIV3Cl
 
     Public Shared Function QBAPIEmployeeAddSub(ByRef pOutEmployee As Intuit.Ipp.Data.Employee, pName As String, Optional pDisplayName As String = "", Optional pLName As String = Nothing, Optional pFName As String = Nothing, Optional pMName As String = Nothing, Optional pTitle As String = "", Optional pSuffix As String = "", Optional pDisplayNameOnCheck As String = "", Optional pCompany As String = Nothing, Optional pSSn As String = "", Optional pPhone As String = Nothing, Optional pPhoneAlt As String = Nothing, Optional pPhoneMobile As String = Nothing, Optional pBAddrAR() As String = Nothing, Optional pSAddrAR() As String = Nothing, Optional pEmail As String = Nothing, Optional pActive As String = Nothing, Optional pContact As String = Nothing, Optional pContactAlt As String = Nothing, Optional pTaxCode As String = Nothing, Optional pTaxCodeId As String = Nothing, Optional pNotes As String = Nothing, Optional ByRef pOutID As String = "", Optional ByRef pOutSyncToken As String = "", Optional ByRef pOutReason As String = "") As Boolean
-        Dim sHK2, sHK3, sHK4, sHK5 As String
+        Dim lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret As String
         Dim oContext As ServiceContext
         Dim oDataService As DataService
         Dim oEmployee As Intuit.Ipp.Data.Employee
         Dim bOK As Boolean
         Dim iPos As Integer = 0
-        Dim sHK1, sRealmId As String
+        Dim lRealmId, sRealmId As String
         Dim sTemp As String = ""
         Dim oIdsErr As IdsException
 
@@ -26,11 +26,11 @@ Partial Public Class QBAPIV3Cl
         oDataService = Nothing
         oContext = Nothing
         pOutReason = ""
-        sHK1 = ""
-        sHK2 = ""
-        sHK3 = ""
-        sHK4 = ""
-        sHK5 = ""
+        lRealmId = ""
+        lAccessToken = ""
+        lAccessTokenSecret = ""
+        lConsumerKey = ""
+        lConsumerSecret = ""
         pOutReason = ""
         pOutID = ""
         pOutSyncToken = ""
@@ -38,7 +38,7 @@ Partial Public Class QBAPIV3Cl
 
         If ThisIsAWebApp Then
             sRealmId = GetMyRestProfile().RealmId
-            If theContext Is Nothing AndAlso Not QBAPIHouseKeeper(sHK1, sHK2, sHK3, sHK4, sHK5, oContext, oDataService, False, Nothing, pOutReason) Then
+            If theContext Is Nothing AndAlso Not QBAPIHouseKeeper(lRealmId, lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret, oContext, oDataService, False, Nothing, pOutReason) Then
                 Return bOK
             End If
         End If
@@ -121,12 +121,12 @@ ErrHandler:
     End Function
 
     Public Shared Function QBAPICustomerModSub(ByRef pOutCustomer As Intuit.Ipp.Data.Customer, pCustomer As Intuit.Ipp.Data.Customer, Optional pName As String = "", Optional pLName As String = Nothing, Optional pFName As String = Nothing, Optional pMName As String = Nothing, Optional pTitle As String = "", Optional pSuffix As String = "", Optional pCompany As String = Nothing, Optional pParent As String = Nothing, Optional pParentId As String = Nothing, Optional pPhone As String = Nothing, Optional pPhoneAlt As String = Nothing, Optional pPhoneMobile As String = Nothing, Optional pFax As String = Nothing, Optional pBAddrAR() As String = Nothing, Optional pSAddrAR() As String = Nothing, Optional pEmail As String = Nothing, Optional pWeb As String = Nothing, Optional pActive As String = Nothing, Optional pContact As String = Nothing, Optional pContactAlt As String = Nothing, Optional pTaxCode As String = Nothing, Optional pTaxCodeId As String = Nothing, Optional pIsTaxableStr As String = "", Optional pNotes As String = Nothing, Optional pIsJob As Boolean = False, Optional pBillWithParent As Boolean = False, Optional pPaymentMethod As String = Nothing, Optional pPaymentMethodId As String = Nothing, Optional pTerms As String = Nothing, Optional pTermsId As String = Nothing, Optional pDeliveryMethod As String = Nothing, Optional pResaleNum As String = Nothing, Optional pAccntNo As String = Nothing, Optional pSparse As Boolean = True, Optional pRep As String = "", Optional pId As String = "", Optional pSyncToken As String = "", Optional pOutSyncToken As String = "", Optional ByRef pOutReason As String = "") As Boolean
-        Dim sHK2, sHK3, sHK4, sHK5 As String
+        Dim lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret As String
         Dim oContext As ServiceContext
         Dim oDataService As DataService
         Dim bOK As Boolean
         Dim iNdx As Integer = 0
-        Dim sHK1, sUnused As String
+        Dim lRealmId, sUnused As String
         Dim sTemp As String = ""
         Dim oIdsErr As IdsException
 
@@ -134,14 +134,14 @@ ErrHandler:
         sUnused = ""
         oDataService = Nothing
         oContext = Nothing
-        sHK1 = ""
-        sHK2 = ""
-        sHK3 = ""
-        sHK4 = ""
-        sHK5 = ""
+        lRealmId = ""
+        lAccessToken = ""
+        lAccessTokenSecret = ""
+        lConsumerKey = ""
+        lConsumerSecret = ""
         pOutCustomer = Nothing
 
-        If theContext Is Nothing AndAlso Not QBAPIHouseKeeper(sHK1, sHK2, sHK3, sHK4, sHK5, oContext, oDataService, False, Nothing, pOutReason) Then
+        If theContext Is Nothing AndAlso Not QBAPIHouseKeeper(lRealmId, lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret, oContext, oDataService, False, Nothing, pOutReason) Then
             Return bOK
         End If
 

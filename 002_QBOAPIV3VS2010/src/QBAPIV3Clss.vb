@@ -63,11 +63,11 @@ Optional ByRef pOutReason As String = ""
 
         Dim DBilAddr As System.Text.StringBuilder
         Dim myVendor As New Intuit.Ipp.Data.Vendor
-        Dim PayAcctNum As String = ""
-        Dim pid = ""
-        Dim cid = ""
-        Dim sadd = ""
-        Dim tod4 As String = ""
+        Dim lRealmId As String = ""
+        Dim lAccessToken = ""
+        Dim lAccessTokenSecret = ""
+        Dim lConsumerKey = ""
+        Dim lConsumerSecret As String = ""
 
         realm = GetMyRestProfile.RealmId
 
@@ -79,7 +79,7 @@ Optional ByRef pOutReason As String = ""
         If theContext Is Nothing Then
             Dim MyDebug = False
             Dim ResMsg = ""
-            If Not QBAPIHouseKeeper(PayAcctNum, pid, cid, sadd, tod4, theQBOContext, theQBODataService, MyDebug, Nothing, ResMsg) Then
+            If Not QBAPIHouseKeeper(lRealmId, lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret, theQBOContext, theQBODataService, MyDebug, Nothing, ResMsg) Then
                 QBAPIVendorAddSubXX = IsItOK
                 Exit Function
             End If
@@ -359,11 +359,11 @@ ErrHandler:
         Dim where_action As String
 
         Dim DBilAddr As System.Text.StringBuilder
-        Dim PayAcctNum As String = ""
-        Dim pid = ""
-        Dim cid = ""
-        Dim sadd = ""
-        Dim tod4 As String = ""
+        Dim lRealmId As String = ""
+        Dim lAccessToken = ""
+        Dim lAccessTokenSecret = ""
+        Dim lConsumerKey = ""
+        Dim lConsumerSecret As String = ""
         Dim tTelephoneNumber As TelephoneNumber
         Dim tPhysicalAddress As PhysicalAddress
         Dim thephonetext As String
@@ -374,7 +374,7 @@ ErrHandler:
         If theContext Is Nothing Then
             Dim MyDebug = False
             Dim ResMsg = ""
-            If Not QBAPIHouseKeeper(PayAcctNum, pid, cid, sadd, tod4, theQBOContext, theQBODataService, MyDebug, Nothing, ResMsg) Then
+            If Not QBAPIHouseKeeper(lRealmId, lAccessToken, lAccessTokenSecret, lConsumerKey, lConsumerSecret, theQBOContext, theQBODataService, MyDebug, Nothing, ResMsg) Then
                 QBAPIVendorAddModCommonSubOld = IsItOK
                 Exit Function
             End If
