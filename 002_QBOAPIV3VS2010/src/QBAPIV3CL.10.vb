@@ -321,7 +321,7 @@ SkipDept:
             If Not String.IsNullOrEmpty(pTerms) OrElse Not String.IsNullOrEmpty(pTermsID) Then
                 TermsRefID = pTermsID
                 If String.IsNullOrEmpty(TermsRefID) Then
-                    TermSQL = Convert.ToString("SELECT * FROM Term WHERE Name = '") & Replace(pTerms, "'", "\'") & "' MaxResults 1"
+                    TermSQL = "SELECT * FROM Term WHERE Name = '" & Replace(pTerms, "'", "\'") & "' MaxResults 1"
                     Dim TermQuery As New QueryService(Of Term)(theContext)
                     WhereAt = "Terms Not Found " & pTerms
                     Dim TermObj As Term = TermQuery.ExecuteIdsQuery(TermSQL).FirstOrDefault()

@@ -170,13 +170,13 @@ Partial Public Class QBAPIV3Cl
                 Return tmpList
 
             ElseIf String.IsNullOrEmpty(pId) = False Then
-                SQLStr = Convert.ToString("SELECT * FROM employee WHERE Id = '") & Replace(pId, "'", "\'") & "' MaxResults 1"
+                SQLStr = "SELECT * FROM employee WHERE Id = '" & Replace(pId, "'", "\'") & "' MaxResults 1"
             Else
 
                 If pName.Contains(":") Then
-                    SQLStr = Convert.ToString("SELECT * FROM employee WHERE FullyQualifiedName = '") & Replace(pName, "'", "\'") & "' MaxResults 1"
+                    SQLStr = "SELECT * FROM employee WHERE FullyQualifiedName = '" & Replace(pName, "'", "\'") & "' MaxResults 1"
                 Else
-                    SQLStr = Convert.ToString("SELECT * FROM employee WHERE DisplayName = '") & Replace(pName, "'", "\'") & "' MaxResults 1"
+                    SQLStr = "SELECT * FROM employee WHERE DisplayName = '" & Replace(pName, "'", "\'") & "' MaxResults 1"
                 End If
             End If
 

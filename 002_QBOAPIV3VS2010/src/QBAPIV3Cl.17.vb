@@ -185,7 +185,7 @@ errhandler:
                 LineObj.AmountSpecified = True
             Else
                 ErrCnt = 2
-                pOutReason = Convert.ToString("Invalid Amt ") & pAmt
+                pOutReason = "Invalid Amt " & pAmt
                 GoTo DoExit
             End If
         End If
@@ -199,7 +199,7 @@ errhandler:
             If String.IsNullOrEmpty(pOutInClassID) = True Then
                 ClassList = QBAPIClassQuerySub(pClass, Nothing, Nothing, "", Nothing, Nothing, Nothing, "")
                 If ClassList Is Nothing OrElse ClassList.Count < 1 Then
-                    pOutReason = Convert.ToString("Class not found ") & pClass
+                    pOutReason = "Class not found " & pClass
                     GoTo DoExit
                 End If
                 pOutInClassID = ClassList.Item(0).Id
@@ -332,7 +332,7 @@ errhandler:
         Dim iQty As Decimal = 0
         TotAmt = 0
         Dim iUnitPrice As Decimal = 0
-        pOutReason = Convert.ToString("Adding Account Based Exp for Account=") & pAccountName
+        pOutReason = "Adding Account Based Exp for Account=" & pAccountName
         ' Make a new line item
         Try
             LineObj = New Line
@@ -353,7 +353,7 @@ errhandler:
             ElseIf String.IsNullOrEmpty(pOutInAccountId) = False Then
                 AccountRefObjBased.AccountRef = New ReferenceType With {.name = pAccountName, .Value = pOutInAccountId}
             End If
-            pOutReason = Convert.ToString(" Account=") & pAccountName & " Have Account "
+            pOutReason = " Account=" & pAccountName & " Have Account "
             If String.IsNullOrEmpty(pDesc) = False Then
                 LineObj.Description = pDesc
             End If

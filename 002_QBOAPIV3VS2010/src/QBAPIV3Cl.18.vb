@@ -70,7 +70,7 @@ Partial Public Class QBAPIV3Cl
         Dim Amt As Decimal = 0
         Dim Qty As Decimal = 0
 
-        pOutReason = CStr("Adding purchaseorder Line for item=") & pItemName
+        pOutReason = "Adding purchaseorder Line for item=" & pItemName
 
         Try
             Dim pxLine As New Intuit.Ipp.Data.Line
@@ -85,9 +85,9 @@ Partial Public Class QBAPIV3Cl
 
                     myRJ = "LongName9012345678901234567890123456789012345678901234567890"
                     myQSQL = "Select * From Item StartPosition 1 MaxResults 1"
-                    myQSQL = CStr("Select * From Item WHERE Name = '") & Replace(pItemName, "'", "\'") & "' MaxResults 1"
+                    myQSQL = "Select * From Item WHERE Name = '" & Replace(pItemName, "'", "\'") & "' MaxResults 1"
 
-                    pOutReason = CStr("Adding Invoice Line for item=") & pItemName & " SQL=" & myQSQL
+                    pOutReason = "Adding Invoice Line for item=" & pItemName & " SQL=" & myQSQL
 
                     myItemObj = ItemService.ExecuteIdsQuery(myQSQL).FirstOrDefault
 
@@ -139,7 +139,7 @@ Partial Public Class QBAPIV3Cl
                     pxLine.AmountSpecified = True
                 Else
                     WhereAmI = 2
-                    pOutReason = CStr("Invalid Amt ") & pAmt
+                    pOutReason = "Invalid Amt " & pAmt
                     Return False
                 End If
 
@@ -156,14 +156,14 @@ Partial Public Class QBAPIV3Cl
                 'we may need to look it up
                 myClassId = pClassID
                 If (String.IsNullOrEmpty(myClassId)) Then
-                    myQSQL = CStr("SELECT * FROM Class WHERE Name = '") & Replace(pClass, "'", "\'") & "' MaxResults 1"
+                    myQSQL = "SELECT * FROM Class WHERE Name = '" & Replace(pClass, "'", "\'") & "' MaxResults 1"
                     Dim BPService As New Intuit.Ipp.QueryFilter.QueryService(Of Intuit.Ipp.Data.Class)(myTheContext)
                     Dim FoundClass As Intuit.Ipp.Data.Class
                     Try
                         FoundClass = BPService.ExecuteIdsQuery(myQSQL).FirstOrDefault()
                         myClassId = FoundClass.Id
                     Catch ex As Exception
-                        pOutReason = CStr(" class query failed ") & pClass & " " & ex.Message
+                        pOutReason = " class query failed " & pClass & " " & ex.Message
                     End Try
                 End If
 
@@ -182,7 +182,7 @@ Partial Public Class QBAPIV3Cl
 
         Catch ex As Exception
             myQSQL = ex.Message
-            pOutReason = CStr(" Failed to create Tranaction ") & myQSQL
+            pOutReason = " Failed to create Tranaction " & myQSQL
         End Try
 
         Return False

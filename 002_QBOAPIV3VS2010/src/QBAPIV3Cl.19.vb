@@ -230,7 +230,7 @@ ErrorHandler:
                 If tR.StartsWith("I") OrElse tR.StartsWith("N") OrElse tR.StartsWith("F") Then
                     pCustomer.Active = False
                 Else
-                    pOutReason = Convert.ToString("Invalid Active ") & pActive
+                    pOutReason = "Invalid Active " & pActive
                     GoTo LabelEndWith
                 End If
             End If
@@ -259,7 +259,7 @@ ErrorHandler:
             If String.IsNullOrEmpty(pTermId) Then
 
                 WhereAt = "QBCMCS SELEECT "
-                tR = Convert.ToString("SELECT * FROM Term WHERE Name = '") & pTerms.Replace("'", "\'") & "' MaxResults 1"
+                tR = "SELECT * FROM Term WHERE Name = '" & pTerms.Replace("'", "\'") & "' MaxResults 1"
 
                 pTRecSvc = New Intuit.Ipp.QueryFilter.QueryService(Of Intuit.Ipp.Data.Term)(theContext)
 

@@ -129,13 +129,13 @@ Partial Public Class QBAPIV3Cl
                 Return ListQ
             End If
         ElseIf Not String.IsNullOrEmpty(pId) Then
-            sqlStmt = Convert.ToString("SELECT * FROM Customer WHERE Id = '") & Replace(pId, "'", "\'") & "' "
+            sqlStmt = "SELECT * FROM Customer WHERE Id = '" & Replace(pId, "'", "\'") & "' "
             sqlLimit = "1"
         ElseIf pName.Contains(":") Then
-            sqlStmt = Convert.ToString("SELECT * FROM Customer WHERE FullyQualifiedName = '") & MakeProper(pName) & "' "
+            sqlStmt = "SELECT * FROM Customer WHERE FullyQualifiedName = '" & MakeProper(pName) & "' "
             sqlLimit = "1"
         Else
-            sqlStmt = Convert.ToString("SELECT * FROM Customer WHERE DisplayName = '") & MakeProper(pName) & "' "
+            sqlStmt = "SELECT * FROM Customer WHERE DisplayName = '" & MakeProper(pName) & "' "
             sqlLimit = "1"
         End If
 

@@ -94,7 +94,7 @@ Partial Public Class QBAPIV3Cl
             ElseIf vActive.StartsWith("I") OrElse vActive.StartsWith("N") OrElse vActive.StartsWith("F") Then
                 pItem.Active = False
             Else
-                pOutReason = Convert.ToString("Invalid Active ") & pActive
+                pOutReason = "Invalid Active " & pActive
                 GoTo Leave
             End If
             pItem.ActiveSpecified = True
@@ -221,7 +221,7 @@ Partial Public Class QBAPIV3Cl
         End If
         If Not aIsNil(pCost) Then
             If Not Decimal.TryParse(pCost, vQuantity) Then
-                pOutReason = Convert.ToString(" Cost is invalid ") & pCost
+                pOutReason = " Cost is invalid " & pCost
                 GoTo Leave
             End If
             pItem.PurchaseCost = vQuantity
@@ -230,7 +230,7 @@ Partial Public Class QBAPIV3Cl
 
         If Not aIsNil(pPrice) Then
             If Not Decimal.TryParse(pPrice, vQuantity) Then
-                pOutReason = Convert.ToString(" price is invalid ") & pPrice
+                pOutReason = " price is invalid " & pPrice
                 GoTo Leave
             End If
             pItem.UnitPrice = vQuantity

@@ -80,11 +80,11 @@ Partial Public Class QBAPIV3Cl
         Try
 
             If String.IsNullOrEmpty(pId) = False Then
-                theQBSQL = Convert.ToString("SELECT * FROM Invoice WHERE Id = '") & pId.Replace("'", "\'") & "' "
+                theQBSQL = "SELECT * FROM Invoice WHERE Id = '" & pId.Replace("'", "\'") & "' "
                 theIDLimit = "2"
                 theWhereStr = " AND "
             ElseIf String.IsNullOrEmpty(pDocNum) = False Then
-                theQBSQL = Convert.ToString("SELECT * FROM Invoice WHERE DocNumber = '") & pDocNum.Replace("'", "\'") & "'  "
+                theQBSQL = "SELECT * FROM Invoice WHERE DocNumber = '" & pDocNum.Replace("'", "\'") & "'  "
                 theWhereStr = " AND "
             ElseIf (String.IsNullOrEmpty(pTxnDateFrom) = False OrElse String.IsNullOrEmpty(pTxnDateTo) = False) Then
                 QBSQLLimit = QBOGetLimit
@@ -254,11 +254,11 @@ Quit:
         Try
 
             If String.IsNullOrEmpty(pId) = False Then
-                theQBSQL = Convert.ToString("SELECT * FROM Payment WHERE Id = '") & pId.Replace("'", "\'") & "' "
+                theQBSQL = "SELECT * FROM Payment WHERE Id = '" & pId.Replace("'", "\'") & "' "
                 theIDLimit = "2"
                 theWhereStr = " AND "
             ElseIf String.IsNullOrEmpty(pDocNum) = False Then
-                theQBSQL = Convert.ToString("SELECT * FROM Payment WHERE DocNumber = '") & pDocNum.Replace("'", "\'") & "'  "
+                theQBSQL = "SELECT * FROM Payment WHERE DocNumber = '" & pDocNum.Replace("'", "\'") & "'  "
                 theWhereStr = " AND "
             ElseIf (String.IsNullOrEmpty(pTxnDateFrom) = False OrElse String.IsNullOrEmpty(pTxnDateTo) = False) Then
                 QBSQLLimit = QBOGetLimit

@@ -322,7 +322,7 @@ exitingit:
 
         Try
             If pId <> "" Then
-                sql = Convert.ToString("SELECT * FROM Purchase WHERE Id = '") & QboEscape(pId) & "' MaxResults 2"
+                sql = "SELECT * FROM Purchase WHERE Id = '" & QboEscape(pId) & "' MaxResults 2"
 
             ElseIf pDocNum <> "" Then
                 sql = "SELECT * FROM Purchase WHERE DocNumber = '" & QboEscape(pDocNum) & "' "
@@ -380,7 +380,7 @@ p15:
 
             GoTo listhandler
         Catch ex As Exception
-            pOutReason = Convert.ToString("abapi Purchase query failed ") & ex.Message & " SQL=" & sql
+            pOutReason = "abapi Purchase query failed " & ex.Message & " SQL=" & sql
             hReturn = Nothing
         End Try
 

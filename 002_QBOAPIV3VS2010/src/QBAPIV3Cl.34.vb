@@ -216,9 +216,9 @@ ErrHandler:
             QueryResult = Nothing
             Try
                 If Not String.IsNullOrEmpty(pId) Then
-                    TheSQL = Convert.ToString("SELECT * FROM Company WHERE Id = '") & Replace(pId, "'", "\'") & "' MaxResults 2"
+                    TheSQL = "SELECT * FROM Company WHERE Id = '" & Replace(pId, "'", "\'") & "' MaxResults 2"
                 ElseIf Not String.IsNullOrEmpty(pName) Then
-                    TheSQL = Convert.ToString("SELECT * FROM Company WHERE Name = '") & Replace(pName, "'", "\'") & "' "
+                    TheSQL = "SELECT * FROM Company WHERE Name = '" & Replace(pName, "'", "\'") & "' "
                     TheSQL &= " MaxResults 2"
                 ElseIf String.IsNullOrEmpty(pName) AndAlso String.IsNullOrEmpty(pId) Then
                     TheSQL = "SELECT * FROM Company  MaxResults 1000 "
@@ -274,9 +274,9 @@ ExitFunc:
             QueryResult = Nothing
             Try
                 If Not String.IsNullOrEmpty(pId) Then
-                    TheSQL = Convert.ToString("SELECT * FROM CompanyInfo WHERE Id = '") & Replace(pId, "'", "\'") & "' MaxResults 2"
+                    TheSQL = "SELECT * FROM CompanyInfo WHERE Id = '" & Replace(pId, "'", "\'") & "' MaxResults 2"
                 ElseIf Not String.IsNullOrEmpty(pName) Then
-                    TheSQL = Convert.ToString("SELECT * FROM CompanyInfo WHERE Name = '") & Replace(pName, "'", "\'") & "' "
+                    TheSQL = "SELECT * FROM CompanyInfo WHERE Name = '" & Replace(pName, "'", "\'") & "' "
                     TheSQL &= " MaxResults 2"
                 ElseIf String.IsNullOrEmpty(pName) AndAlso String.IsNullOrEmpty(pId) Then
                     TheSQL = "SELECT * FROM CompanyInfo  MaxResults 1000 "
