@@ -101,7 +101,7 @@ Partial Public Class QBAPIV3Cl
                 ElseIf TheActiveTxt.StartsWith("I") OrElse TheActiveTxt.StartsWith("N") OrElse TheActiveTxt.StartsWith("F") Then
                     .Active = False
                 Else
-                    pOutReason = Convert.ToString("Invalid Active ") & pActive
+                    pOutReason = "Invalid Active " & pActive
                     Return False
                 End If
             End If

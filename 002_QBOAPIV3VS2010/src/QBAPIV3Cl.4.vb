@@ -317,7 +317,7 @@ Err_Renamed:
                 If (TmpNdx > -1) Then
                     pOutInCurrencyId = CurrencyIDAR(TmpNdx)
                 Else
-                    pOutReason = System.Convert.ToString("Currency/Currency not found ") & pCurrency
+                    pOutReason = "Currency/Currency not found " & pCurrency
                     Exit Function
                 End If
             End If

@@ -345,7 +345,7 @@ ErrHandler:
             lDepartmentID = pDepartmentID
 
             If String.IsNullOrEmpty(lDepartmentID) Then
-                lFilter = Convert.ToString("SELECT * FROM Department WHERE Name = '") & pDepartment.Replace("'", "\'") & "' MaxResults 1"
+                lFilter = "SELECT * FROM Department WHERE Name = '" & pDepartment.Replace("'", "\'") & "' MaxResults 1"
 
                 Dim lQS As QueryService(Of Department) = New QueryService(Of Department)(lServiceContext)
 
@@ -375,7 +375,7 @@ ErrHandler:
         Else
             lTermsID = pTermsID
             If String.IsNullOrEmpty(lTermsID) Then
-                lFilter = Convert.ToString("SELECT * FROM Term WHERE Name = '") & pTerms.Replace("'", "\'") & "' MaxResults 1"
+                lFilter = "SELECT * FROM Term WHERE Name = '" & pTerms.Replace("'", "\'") & "' MaxResults 1"
                 Dim lQS As QueryService(Of Term) = New QueryService(Of Term)(lServiceContext)
                 Dim q As Term
 

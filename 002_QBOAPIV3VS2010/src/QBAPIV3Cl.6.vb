@@ -148,7 +148,7 @@ Partial Public Class QBAPIV3Cl
             If String.IsNullOrEmpty(VendorId) Then ' do name query
                 Dim QBOVendorList As List(Of Vendor) = QBAPIVendorQuerySub(pVendor, Nothing, "", "", "", "", "")
                 If QBOVendorList Is Nothing OrElse QBOVendorList.Count < 1 Then
-                    pOutReason = System.Convert.ToString(" Vendor not found in QuickBooks ") & pVendor
+                    pOutReason = " Vendor not found in QuickBooks " & pVendor
                     Return Retb
                 End If
                 QBOVendor = QBOVendorList.Item(0)
@@ -237,13 +237,13 @@ Partial Public Class QBAPIV3Cl
             If String.IsNullOrEmpty(DeptId) Then
                 Dim QBODeptList As List(Of Department) = QBAPIDepartmentQuerySub(pDepartment, Nothing, "", "", Nothing, "")
                 If QBODeptList Is Nothing OrElse QBODeptList.Count < 1 Then
-                    pOutReason = System.Convert.ToString("Department/Department not found ") & pDepartment
+                    pOutReason = "Department/Department not found " & pDepartment
                     Return Retb
                 End If
 
                 Dim QBOLocationQBO As Department
 
-                TheQuery = System.Convert.ToString("SELECT * FROM Department WHERE Name = '") & pDepartment.Replace("'", "\'") & "' MaxResults 1"
+                TheQuery = "SELECT * FROM Department WHERE Name = '" & pDepartment.Replace("'", "\'") & "' MaxResults 1"
                 Dim svcQBOLocation As New QueryService(Of Department)(TheLocalContext)
 
                 Try
@@ -268,7 +268,7 @@ Partial Public Class QBAPIV3Cl
         If Not String.IsNullOrEmpty(pTerms) OrElse Not String.IsNullOrEmpty(pTermsID) Then
             TermsId = pTermsID
             If String.IsNullOrEmpty(TermsId) Then
-                TheQuery = System.Convert.ToString("SELECT * FROM Term WHERE Name = '") & pTerms.Replace("'", "\'") & "' MaxResults 1"
+                TheQuery = "SELECT * FROM Term WHERE Name = '" & pTerms.Replace("'", "\'") & "' MaxResults 1"
                 Dim qboTermService As New QueryService(Of Term)(TheLocalContext)
                 Dim qboTerm As Term
                 Try

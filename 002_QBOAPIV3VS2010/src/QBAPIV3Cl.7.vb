@@ -75,7 +75,7 @@ Partial Public Class QBAPIV3Cl
 
 
         If venList Is Nothing OrElse venList.Count < 1 Then
-          pOutReason = Convert.ToString(" Vendor not found in QuickBooks ") & pVendor : Return retval
+          pOutReason = " Vendor not found in QuickBooks " & pVendor : Return retval
         End If
 
         qbven = venList.Item(0)
@@ -135,11 +135,11 @@ Partial Public Class QBAPIV3Cl
 
           ' didn't find it...
           If depts2 Is Nothing OrElse depts2.Count < 1 Then
-            pOutReason = Convert.ToString("Department/Department not found ") & pDepartment
+            pOutReason = "Department/Department not found " & pDepartment
             Return False
           End If
 
-          chkString = Convert.ToString("SELECT * FROM Department WHERE Name = '") & pDepartment.Replace("\", "\\").Replace("'", "\'") & "' MaxResults 1"
+          chkString = "SELECT * FROM Department WHERE Name = '" & pDepartment.Replace("\", "\\").Replace("'", "\'") & "' MaxResults 1"
           Dim deptQSvc As New QueryService(Of Department)(qbContext)
           Dim deptQbDir As Department
           Try

@@ -114,7 +114,7 @@ Partial Public Class QBAPIV3Cl
                 Dim sAccountNum As String = ""
                 lVendor_List = QBAPIVendorQuerySub(pVendor, Nothing, "", "", "", "", sAccountNum)
                 If lVendor_List Is Nothing OrElse lVendor_List.Count < 1 Then
-                    pOutReason = Convert.ToString(" Vendor not found in QuickBooks ") & pVendor
+                    pOutReason = " Vendor not found in QuickBooks " & pVendor
                     Return QBAPIPurchaseOrderAddSub
                 End If
                 lVendor = lVendor_List(0)
@@ -142,7 +142,7 @@ Partial Public Class QBAPIV3Cl
                 pOutPurchaseOrder.TxnDate = lDate
                 pOutPurchaseOrder.TxnDateSpecified = True
             Else
-                pOutReason = Convert.ToString("Invalid TxnDate ") & pTxnDate
+                pOutReason = "Invalid TxnDate " & pTxnDate
                 Return QBAPIPurchaseOrderAddSub
             End If
         End If
@@ -196,7 +196,7 @@ Partial Public Class QBAPIV3Cl
             sDepartmentID = pDepartmentID
             If String.IsNullOrEmpty(sDepartmentID) Then
                 ''''''''''''''''''''''''''''''''QUERY FOR ID
-                sQuery = Convert.ToString("SELECT * FROM Department WHERE Name = '") & pDepartment.Replace("'", "\'") & "' MaxResults 1"
+                sQuery = "SELECT * FROM Department WHERE Name = '" & pDepartment.Replace("'", "\'") & "' MaxResults 1"
                 lDepartmentQueryService = New Intuit.Ipp.QueryFilter.QueryService(Of Intuit.Ipp.Data.Department)(lContext)
                 Try
                     lDept = lDepartmentQueryService.ExecuteIdsQuery(sQuery).FirstOrDefault
@@ -218,7 +218,7 @@ Partial Public Class QBAPIV3Cl
             sTermsID = pTermsID
             If String.IsNullOrEmpty(sTermsID) Then
                 ''''''''''''''''''''''''''''''''QUERY FOR ID
-                sQuery = Convert.ToString("SELECT * FROM Term WHERE Name = '") & pTerms.Replace("'", "\'") & "' MaxResults 1"
+                sQuery = "SELECT * FROM Term WHERE Name = '" & pTerms.Replace("'", "\'") & "' MaxResults 1"
                 lTermQueryService = New Intuit.Ipp.QueryFilter.QueryService(Of Intuit.Ipp.Data.Term)(lContext)
                 Try
                     lTerm = lTermQueryService.ExecuteIdsQuery(sQuery).FirstOrDefault

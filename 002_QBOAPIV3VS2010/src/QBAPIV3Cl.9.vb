@@ -220,7 +220,7 @@ Public Partial Class QBAPIV3Cl
 			lDeptId = pDepartmentID
 
 			If String.IsNullOrEmpty(lDeptId) Then
-				mQuery = Convert.ToString("SELECT * FROM Department WHERE Name = '") & Replace(pDepartment, "'", "\'") & "' MaxResults 1"
+				mQuery = "SELECT * FROM Department WHERE Name = '" & Replace(pDepartment, "'", "\'") & "' MaxResults 1"
 
 				DepartmentQueryService = New QueryService(Of Department)(context)
 				Try
@@ -241,7 +241,7 @@ Public Partial Class QBAPIV3Cl
 		If Not String.IsNullOrEmpty(pTerms) OrElse Not String.IsNullOrEmpty(pTermsID) Then
 			lTermsID = pTermsID
 			If String.IsNullOrEmpty(lTermsID) Then
-				mQuery = Convert.ToString("SELECT * FROM Term WHERE Name = '") & Replace(pTerms, "'", "\'") & "' MaxResults 1"
+				mQuery = "SELECT * FROM Term WHERE Name = '" & Replace(pTerms, "'", "\'") & "' MaxResults 1"
 
 				TermQueryService = New QueryService(Of Term)(context)
 				Try

@@ -74,10 +74,10 @@ Partial Public Class QBAPIV3Cl
         Try
 
             If Not String.IsNullOrEmpty(pId) Then
-                sSQL = Convert.ToString("SELECT * FROM VendorCredit WHERE Id = '") & pId.Replace("'", "\'") & "' MaxResults 2"
+                sSQL = "SELECT * FROM VendorCredit WHERE Id = '" & pId.Replace("'", "\'") & "' MaxResults 2"
 
             ElseIf Not String.IsNullOrEmpty(pDocNum) Then
-                sSQL = Convert.ToString("SELECT * FROM VendorCredit WHERE DocNumber = '") & pDocNum.Replace("'", "\'") & "' "
+                sSQL = "SELECT * FROM VendorCredit WHERE DocNumber = '" & pDocNum.Replace("'", "\'") & "' "
                 sSQL = sSQL & " MaxResults 2"
 
             ElseIf Not String.IsNullOrEmpty(pTxnDateFrom) OrElse Not String.IsNullOrEmpty(pTxnDateTo) Then

@@ -249,7 +249,7 @@ Optional ByRef pOutReason As String = ""
             ElseIf it.StartsWith("I") OrElse it.StartsWith("N") OrElse it.StartsWith("F") Then
                 pVendor.Active = False
             Else
-                pOutReason = Convert.ToString("Invalid Active ") + pActive
+                pOutReason = "Invalid Active " + pActive
                 Exit Function
             End If
         End If
@@ -269,7 +269,7 @@ Optional ByRef pOutReason As String = ""
             Pmid = pTermsId
             If String.IsNullOrEmpty(Pmid) Then
                 WhereAt = "QBCMCS SELEECT "
-                myQuery = Convert.ToString("SELECT * FROM Term WHERE Name = '") + pTerms.Replace("'", "\'") + "' MaxResults 1"
+                myQuery = "SELECT * FROM Term WHERE Name = '" + pTerms.Replace("'", "\'") + "' MaxResults 1"
                 termsService = New QueryService(Of Term)(theContext)
 
                 WhereAt = "QBCMCS TRY TERMS RESUME"
@@ -419,7 +419,7 @@ ErrHandler:
             ElseIf it.StartsWith("I") OrElse it.StartsWith("N") OrElse it.StartsWith("F") Then
                 pVendor.Active = False
             Else
-                pOutReason = Convert.ToString("Invalid Active ") + pActive
+                pOutReason = "Invalid Active " + pActive
                 Exit Function
             End If
         End If
@@ -438,7 +438,7 @@ ErrHandler:
             Dim Pmid As String
             Pmid = pTermsId
             If String.IsNullOrEmpty(Pmid) Then
-                myQuery = Convert.ToString("SELECT * FROM Term WHERE Name = '") + pTerms.Replace("'", "\'") + "' MaxResults 1"
+                myQuery = "SELECT * FROM Term WHERE Name = '" + pTerms.Replace("'", "\'") + "' MaxResults 1"
 
                 termsService = New QueryService(Of Term)(theQBOContext)
 
