@@ -359,7 +359,7 @@ L2:
                               "Hit YES to continue, NO to terminate, Cancel to STOP process",
                               3, 7, False, False, True, 1, True, Nothing)
 
-        If CommonStubNew.RetB = 2 Then 'abort
+        If CommonStubNew.RetB = MsgBoxResult.Cancel Then 'abort
             formMainlblMsgText = "Operation aborted (ILA38)"
         End If
         Resume Fini

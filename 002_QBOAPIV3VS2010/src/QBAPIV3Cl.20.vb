@@ -183,7 +183,7 @@ QueryErr:
         fnDebug(Msg)
         pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True)
-        If RetB = 2 Then
+        If RetB = MsgBoxResult.Cancel Then
             formMainlblMsgText = "Operation aborted (CUQ38)"
         End If
         Resume QueryExit
@@ -361,7 +361,7 @@ QueryErr:
                             Dim pOpenBalDate2 As System.DateTime = #12:00:00 AM#
                             OutRet = ""
                             If Not QBAPICustomerAddSub(sParentCustomerName, "", pOutCustomer, pLName, pFName, pMName, pTitle, pSuffix, pCompany, "", PrevParent, Nothing, Nothing, Nothing, Nothing, pBAddrAR, pSAddrAR, Nothing, pWeb, pActive, pContact, pContactAlt, pTaxCode, pTaxCodeId, pIsTaxableStr, pNotes, False, False, pPaymentMethod, Nothing, pTerms, pTermsId, pDeliveryMethod, pResaleNum, Nothing, "", OutRet, "", "", pOpenBalDate2, PrevParent, "", True, False, False, pOutReason) Then
-                                If RetB <> 6 And RetB <> 2 Then
+                                If RetB <> MsgBoxResult.Yes And RetB <> MsgBoxResult.Cancel Then
                                     'Problem adding Parent
                                     GoTo AddSubExit
                                 End If

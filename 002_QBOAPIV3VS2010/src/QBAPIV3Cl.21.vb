@@ -378,7 +378,7 @@ ErrorHandler:
                 For Each searchTerm In Ids
                     If Not (searchTerm Is Nothing) Then tList.Add(searchTerm)
                     If AddToTermArrayFromObj(searchTerm, True, True, pOutReason) = False Then
-                        If CommonStubNew.RetB = 2 Then Exit Try
+                        If CommonStubNew.RetB = MsgBoxResult.Cancel Then Exit Try
                     End If
 
                 Next

@@ -164,7 +164,7 @@ Partial Public Class QBAPIV3Cl
                 pOutOrObj = qboItem
                 If pAddToARAndCollection Then
                     If AddItemToARandCollection(qboItem.Name, qboItem, qboItem.Type, Nothing, ItemXndx, True, ItemCollection, pOutReason) = False Then
-                        If RetB = 2 Then GoTo DoneButError
+                        If RetB = MsgBoxResult.Cancel Then GoTo DoneButError
                     End If
                 End If
             Else
@@ -196,7 +196,7 @@ Partial Public Class QBAPIV3Cl
                     pOutOrType = qboItem.Type
                     If pAddToARAndCollection Then
                         If AddItemToARandCollection(qboItem.Name, qboItem, qboItem.Type, Nothing, ItemXndx, True, ItemCollection, pOutReason) = False Then
-                            If RetB = 2 Then GoTo DoneButError
+                            If RetB = MsgBoxResult.Cancel Then GoTo DoneButError
                         End If
                     End If
 NextEntity:
@@ -367,7 +367,7 @@ ErrorHandler:
                 pOutOrObj = qboItem
                 If pAddToARAndCollection Then
                     If AddItemToARandCollection(qboItem.Name, qboItem, qboItem.Type, Nothing, ItemXndx, True, ItemCollection, pOutReason) = False Then
-                        If RetB = 2 Then GoTo DoneButError
+                        If RetB = MsgBoxResult.Cancel Then GoTo DoneButError
                     End If
                 End If
             End If
@@ -390,7 +390,7 @@ ErrorHandler:
                     pOutOrType = qboItem.Type
                     If pAddToARAndCollection Then
                         If AddItemToARandCollection(qboItem.Name, qboItem, qboItem.Type, Nothing, ItemXndx, True, ItemCollection, pOutReason) = False Then
-                            If RetB = 2 Then GoTo DoneButError
+                            If RetB = MsgBoxResult.Cancel Then GoTo DoneButError
                         End If
                     End If
 NextEntity:

@@ -513,7 +513,7 @@ DoQuery:
                         End If
                         If Not AddToTermArrayFromObj(Lst1(0), True, True, pOutReason) Then
                             i1 = -3
-                            If RetB = 2 Then
+                            If RetB = MsgBoxResult.Cancel Then
                                 Exit For
                             End If
                         Else
@@ -527,7 +527,7 @@ DoQuery:
             If Lst1 IsNot Nothing Then
                 If Not AddToTermArrayFromObj(Lst1(0), True, True, pOutReason) Then
                     i1 = -3
-                    If RetB <> 2 Then
+                    If RetB <> MsgBoxResult.Cancel Then
 
                     End If
                 End If

@@ -86,7 +86,7 @@ PROC_ERRC:
         fnDebug(msg, 5, False, True, True, False, False)
         pOutReason = msg
         DoErrorsNoReturn(msg, "ERROR" & vbTab & CStr(InCntWorkingOn) & vbTab & msg, "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then
+        If RetB = MsgBoxResult.Cancel Then
             bStop = True
             formMainlblMsgText = "Operation Stopped (QSV2057)"
         End If
@@ -101,7 +101,7 @@ PROC_ERR:
         msg = msg & " Data=" & pDat
         pOutReason = msg
         DoErrorsNoReturn(msg, "ERROR" & vbTab & CStr(InCntWorkingOn) & vbTab & msg, "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then
+        If RetB = MsgBoxResult.Cancel Then
             bStop = True
             formMainlblMsgText = "Operation Stopped (QSV2057)"
         End If
@@ -188,7 +188,7 @@ PROCCER:
         fnDebug(msg, 5, False, True, True, False, False)
         pOutReason = msg
         DoErrorsNoReturn(msg, "ERROR" & vbTab & CStr(InCntWorkingOn) & vbTab & msg, "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then
+        If RetB = MsgBoxResult.Cancel Then
             bStop = True
         End If
         If MyTesting Then Stop : GoTo PROCERR_EXIT : Resume
@@ -200,7 +200,7 @@ PROCER:
         If MyTesting Then Stop : GoTo PROCERR_EXIT : Resume
         pOutReason = msg
         DoErrorsNoReturn(msg, "ERROR" & vbTab & CStr(InCntWorkingOn) & vbTab & msg, "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then
+        If RetB = MsgBoxResult.Cancel Then
             bStop = True
         End If
         Resume PROCERR_EXIT

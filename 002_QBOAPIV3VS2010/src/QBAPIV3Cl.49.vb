@@ -277,7 +277,7 @@ DoQuery:
             pOutItemTypeEnum = pOutItem.Type
             If ITVal < 0 Then
                 B = AddItemToARandCollection(pOutItemName, pOutItem, myItemTypeEnum, myItemRet, ITVal, pAddToCol, pCol, pOutReason)
-                If B = False AndAlso RetB = 2 Then
+                If B = False AndAlso RetB = MsgBoxResult.Cancel Then
                     GoTo GotItem
                 End If
                 If ITVal > -1 Then

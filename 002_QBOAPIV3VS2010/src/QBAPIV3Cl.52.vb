@@ -376,7 +376,7 @@ LocalError:
         pOutReason = Msg
         pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then formMainlblMsgText = "Operation aborted (ILA38)"
+        If RetB = MsgBoxResult.Cancel Then formMainlblMsgText = "Operation aborted (ILA38)"
         Resume EndRoutine
     End Function
 End Class
