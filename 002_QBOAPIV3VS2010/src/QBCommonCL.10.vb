@@ -72,7 +72,6 @@ ErrHandler:
     End Function
 
     '-----------------------------------------------------------------------------
-    'SOW-596
     Public Function ReceivePaymentModSub(ByRef pTxnID As String, _
                                          ByRef pEditSeq As String, _
                                          Optional ByRef pDate As String = "", _
