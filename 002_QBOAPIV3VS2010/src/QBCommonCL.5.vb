@@ -54,10 +54,10 @@ Partial Public Class QBCommonCL
     Dim icnt As Integer
     Dim xType As String = ""
     Dim myCntr As Integer = 0
-    Dim WongDate As Boolean
+    Dim DateFilterGiven As Boolean
     Dim NotEmpty As Boolean
-    Dim DImageM As String
-    Dim AtBeFound As Integer
+    Dim ItemDescStr As String
+    Dim ColonPos As Integer
     Dim ActNm As String
     Dim DoingTxInfo As Boolean
     Dim DotTax As Boolean
@@ -127,9 +127,9 @@ Partial Public Class QBCommonCL
 
     If pToModDate <> "" Or pFromModDate <> "" Or pToCreatedDate <> "" _
     Or pFromCreatedDate <> "" Then
-      WongDate = True
+      DateFilterGiven = True
     Else
-      WongDate = False
+      DateFilterGiven = False
     End If
 
     If pClearBaseCols = True Or pName = "" And pListID = "" Then
@@ -335,7 +335,7 @@ SkipCmp:
               Datin = ItemInventoryRet.QtyOnHand.ToString
             End If
 
-            DImageM = ItemInventoryRet.Description
+            ItemDescStr = ItemInventoryRet.Description
 
             Msg = Msg & vbCrLf _
               & "ItemInventoryRet: FullyQualifiedName = " & ItemInventoryRet.FullyQualifiedName
@@ -344,9 +344,9 @@ SkipCmp:
             End If
 
             ActNm = ""
-            AtBeFound = InStr(RetStr, ":")
-            If AtBeFound > 0 Then
-              ActNm = Left(RetStr, AtBeFound - 1)
+            ColonPos = InStr(RetStr, ":")
+            If ColonPos > 0 Then
+              ActNm = Left(RetStr, ColonPos - 1)
             End If
 
             Call QBGetVal(ItemInventoryRet.MetaData.CreateTime, ItemCreateTime, False, False, False)
@@ -390,7 +390,7 @@ SkipCmp:
               Datin = ItemInventoryAssemblyRet.QtyOnHand.ToString
             End If
 
-            DImageM = ItemInventoryAssemblyRet.Description
+            ItemDescStr = ItemInventoryAssemblyRet.Description
 
             Msg = Msg & vbCrLf _
             & "ItemInventoryAssemblyRet: FullyQualifiedName = " & ItemInventoryAssemblyRet.FullyQualifiedName
@@ -399,9 +399,9 @@ SkipCmp:
             End If
 
             ActNm = ""
-            AtBeFound = InStr(RetStr, ":")
-            If AtBeFound > 0 Then
-              ActNm = Left(RetStr, AtBeFound - 1)
+            ColonPos = InStr(RetStr, ":")
+            If ColonPos > 0 Then
+              ActNm = Left(RetStr, ColonPos - 1)
             End If
 
 
