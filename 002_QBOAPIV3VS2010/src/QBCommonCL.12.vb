@@ -136,9 +136,9 @@ Partial Public Class QBCommonCL
 
             If pTxnID = "" Then
                 If Len(pName) > 0 Then
-                    Dim Rt5a As New Intuit.Ipp.Data.ReferenceType
-                    Rt5a.name = pName
-                    SalesReceiptQuery.CustomerRef = Rt5a
+                    Dim lCustomerRef As New Intuit.Ipp.Data.ReferenceType
+                    lCustomerRef.name = pName
+                    SalesReceiptQuery.CustomerRef = lCustomerRef
                 End If
 
             End If

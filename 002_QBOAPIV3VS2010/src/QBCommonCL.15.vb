@@ -198,12 +198,12 @@ L1:
 
     End If
 
-    Dim bbb As Boolean
+    Dim SetToEmailBool As Boolean
 
 
     If pSetToEmail <> "" Then
       Mystr = Left(pSetToEmail, 1).ToUpper
-      bbb = (Mystr = "Y" OrElse Mystr = "1" OrElse Mystr = "T")
+      SetToEmailBool = (Mystr = "Y" OrElse Mystr = "1" OrElse Mystr = "T")
 
     End If
 
@@ -234,7 +234,7 @@ L1:
       pRefNo, _
       pAllowBlankRefNO, _
       bb, _
-      bbb, _
+      SetToEmailBool, _
       "", _
       "", _
       Nothing, _

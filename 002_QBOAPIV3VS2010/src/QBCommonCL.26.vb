@@ -221,7 +221,7 @@ ErrorHandler:
     Function ItemInventoryModSub(ByVal pListID As String, ByVal pEditSequence As String, Optional ByVal pName As String = "", Optional ByVal pParent As String = "", Optional ByVal pDesc As String = "", Optional ByVal pPrice As String = "", Optional ByVal pAccnt As String = "", Optional ByVal pAccntCOGS As String = vbNullString, Optional ByVal pAccntAsset As String = "", Optional ByVal pTax As String = "", Optional ByRef pOutReason As String = "") As Boolean
 
         Dim rtnval As Boolean
-        Dim Ptff As Boolean
+        Dim ErrRtnVal As Boolean
 
         ModName = "Item Inventory Mod Sub "
         On Error GoTo ErrorHandler
@@ -243,7 +243,7 @@ ErrorHandler:
         End If
         If MyTesting Then
             Stop
-            Return Ptff
+            Return ErrRtnVal
         End If
         If MyTesting Then
             Stop
@@ -255,7 +255,7 @@ ErrorHandler:
             "ERROR" & vbTab & vbTab & vbTab & vbTab & Msg, _
             "Hit YES to continue, NO to terminate", _
             4, 7, False, False, True, 1, True, Nothing)
-        Return Ptff
+        Return ErrRtnVal
     End Function
 
 #End Region

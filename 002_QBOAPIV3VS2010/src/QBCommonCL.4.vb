@@ -386,10 +386,10 @@ ErrHandler:
       Else
         CompanyLegalPostalCode = pCompanyRet.LegalAddr.PostalCode
       End If
-      Dim tmpJemm As String
+      Dim tmpCountry As String
       If pCompanyRet.LegalAddr.Country Is Nothing Then
       Else
-        tmpJemm = pCompanyRet.LegalAddr.Country
+        tmpCountry = pCompanyRet.LegalAddr.Country
       End If
 
     End If
