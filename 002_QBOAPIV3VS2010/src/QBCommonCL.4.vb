@@ -89,12 +89,12 @@ ErrHandler:
     Try
 
       If Not String.IsNullOrEmpty(pId) Then
-        aSQL = Convert.ToString("SELECT * FROM Preferences WHERE Id = '") & pId.Replace("'", "\'") & "' MaxResults 2"
+        aSQL = "SELECT * FROM Preferences WHERE Id = '" & pId.Replace("'", "\'") & "' MaxResults 2"
         GoTo GetIt
       End If
 
       If Not String.IsNullOrEmpty(pName) Then
-        aSQL = Convert.ToString("SELECT * FROM Preferences WHERE Name = '") & pName.Replace("'", "\'") & "' "
+        aSQL = "SELECT * FROM Preferences WHERE Name = '" & pName.Replace("'", "\'") & "' "
 
         aSQL = aSQL & " MaxResults 2"
         GoTo GetIt
