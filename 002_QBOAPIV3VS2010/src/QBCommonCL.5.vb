@@ -662,7 +662,7 @@ SkipCmp:
             WhereAt = "IQS, Add to Failed " & RetStr
             ThisItemNdx = -12388
             If AddItemToAR(RetStr, ItemObj, Nothing, ItemObj.Type, False, -99999, Nothing, pOutReason) = False Then
-              If RetB = 2 Then
+              If RetB = MsgBoxResult.Cancel Then
                 GoTo DoneX
               End If
             End If

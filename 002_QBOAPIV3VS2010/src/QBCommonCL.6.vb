@@ -340,7 +340,7 @@ zErrHandler2:
         Call fnDebug(Msg, 5, False, True, True, False, False)
         pOutReason = Msg
         Call DoErrorsNoReturn(Msg, "ERROR" & vbTab & InCntWorkingOn & vbTab & Msg, "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then
+        If RetB = MsgBoxResult.Cancel Then
             bStop = True
             formMainlblMsgText = "Operation Stopped (QSV2057)"
         End If
@@ -365,7 +365,7 @@ zErrHandler:
 
         pOutReason = Msg
         Call DoErrorsNoReturn(Msg, "ERROR" & vbTab & InCntWorkingOn & vbTab & Msg, "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then
+        If RetB = MsgBoxResult.Cancel Then
             bStop = True
             formMainlblMsgText = "Operation Stopped (QSV2057)"
         End If

@@ -83,7 +83,7 @@ L1:
         fnDebug(Msg, 5, False, True, True, False, False)
         pOutReason = Msg
         DoErrorsNoReturn(Msg, "ERROR" & vbTab & InCntWorkingOn & vbTab & Msg, "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then bStop = True
+        If RetB = MsgBoxResult.Cancel Then bStop = True
         If MyTesting Then
             Stop
             QBSetVal = False
@@ -101,7 +101,7 @@ L3:
         End If
         pOutReason = Msg
         DoErrorsNoReturn(Msg, "ERROR" & vbTab & InCntWorkingOn & vbTab & Msg, "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then bStop = True
+        If RetB = MsgBoxResult.Cancel Then bStop = True
         Resume L0
 
     End Function

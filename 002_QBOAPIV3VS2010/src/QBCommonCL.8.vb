@@ -185,9 +185,9 @@ Partial Public Class QBCommonCL
                                         Msg = "Looks like the transactions is held by another user or process. Retry?" & vbCrLf & vbCrLf & Msg
                                         pOutReason = Msg
                                         DoErrorsNoReturn(Msg, "WARNING" & vbTab & Msg & vbTab & InCntWorkingOn & vbTab & vbTab & Msg, "Hit Yes to Retry, No to Skip or Cancel to terminate", 3, 99, False, False, True, 1, True, Nothing)
-                                        If RetB = 6 Then Continue Do
+                                        If RetB = MsgBoxResult.Yes Then Continue Do
 
-                                        If RetB = 2 Then formMainlblMsgText = "Cancelled " & Msg : GoTo ExitPoint  ' you want to stop it all
+                                        If RetB = MsgBoxResult.Cancel Then formMainlblMsgText = "Cancelled " & Msg : GoTo ExitPoint  ' you want to stop it all
                                     End If
                                 End If
 
@@ -259,7 +259,7 @@ ErrHandler:
             Msg = "Clipboard not functioning - being disabled"
             pOutReason = Msg
             DoErrorsNoReturn(Msg, "WARNING" & vbTab & vbTab & Msg, "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-            If RetB = 2 Then formMainlblMsgText = "Operation Canceled (QDR0521)" : GoTo ExitPoint ' you want to stop it all
+            If RetB = MsgBoxResult.Cancel Then formMainlblMsgText = "Operation Canceled (QDR0521)" : GoTo ExitPoint ' you want to stop it all
             Resume Next
         End If
         If MyTesting Then
@@ -273,7 +273,7 @@ ErrHandler:
                 Msg = "Clipboard not functioning - being disabled"
                 pOutReason = Msg
                 DoErrorsNoReturn(Msg, "WARNING" & vbTab & vbTab & Msg, "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-                If RetB = 2 Then formMainlblMsgText = "Operation Canceled (QDR0521)" : GoTo ExitPoint
+                If RetB = MsgBoxResult.Cancel Then formMainlblMsgText = "Operation Canceled (QDR0521)" : GoTo ExitPoint
                 Resume
                 If Ern = -2147220729 Then GoTo ExitPoint ' Invalid ref 'Customer Ref'.
                 Return True
