@@ -129,7 +129,7 @@ ErrHandler:
         pOutReason = Msg
         Call DoErrorsNoReturnStdCancel(Msg, ErrorToString(), "Hit YES to continue, NO to terminate, Cancel to STOP process")
 
-        If RetB = 2 Then formMainlblMsgText = "Operation Canceled (IMS2829)"
+        If RetB = MsgBoxResult.Cancel Then formMainlblMsgText = "Operation Canceled (IMS2829)"
         Resume Exit_Renamed
 
     End Function

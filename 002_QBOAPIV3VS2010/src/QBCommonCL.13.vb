@@ -131,7 +131,7 @@ Err1:
         Msg = "Unable to complete Invoice add " & vbNewLine & Msg
         pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then
+        If RetB = MsgBoxResult.Cancel Then
             formMainlblMsgText = "Operation aborted (AAQ38)"
         End If
 
@@ -240,7 +240,7 @@ Err1:
         Msg = "Unable to complete SalesCommon add " & vbNewLine & Msg
         pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then
+        If RetB = MsgBoxResult.Cancel Then
             formMainlblMsgText = "Operation aborted (AAQ38)"
         End If
 

@@ -88,7 +88,7 @@ ErrHandler:
         Msg = "Unable to complete CreditMemo Line Add " & vbCrLf & Msg
         pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then
+        If RetB = MsgBoxResult.Cancel Then
             formMainlblMsgText = "Operation aborted (ILA38)"
         End If
         Resume FINISHED

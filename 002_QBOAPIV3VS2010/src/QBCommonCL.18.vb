@@ -247,7 +247,7 @@ LoadAll:
 
                 If pAddToARandCollection Then
                     If Not QBAPIV3Cl.AddCustomerToARFromRet(QBAPIV3Cl.CustomerRet, QBAPIV3Cl.CustomerNdx, True, Nothing, True, "", pOutReason) Then
-                        If RetB = 2 Then 'debug,exit
+                        If RetB = MsgBoxResult.Cancel Then 'debug,exit
                             GoTo ExitFunction
                         Else
                         End If
@@ -302,7 +302,7 @@ SkipOnce:
         Msg = "Unable to complete Customer Query " & vbCrLf & Msg
         pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3)
-        If RetB = 2 Then formMainlblMsgText = "Operation aborted (CUQ38)"
+        If RetB = MsgBoxResult.Cancel Then formMainlblMsgText = "Operation aborted (CUQ38)"
         Resume ExitFunction
     End Function
 

@@ -50,7 +50,7 @@ Err1:
 
         Msg = "Unable to complete TrnsSales Line Add " & vbCrLf & Msg : pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then formMainlblMsgText = "Operation aborted (TST38)" : Exit Function
+        If RetB = MsgBoxResult.Cancel Then formMainlblMsgText = "Operation aborted (TST38)" : Exit Function
         Return Nothing
 
     End Function
@@ -175,7 +175,7 @@ Err1:
         Msg = "Unable to complete Item Mod " & vbCrLf & Msg : pOutReason = Msg
         pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then formMainlblMsgText = "Operation aborted (CMD38)"
+        If RetB = MsgBoxResult.Cancel Then formMainlblMsgText = "Operation aborted (CMD38)"
         Resume Exit1
     End Function
 

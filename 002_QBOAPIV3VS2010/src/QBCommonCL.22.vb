@@ -89,7 +89,7 @@ LocalError:
         CommonStubNew.Msg = "Unable to complete Item Service Add " & vbCrLf & CommonStubNew.Msg
         pOutReason = CommonStubNew.Msg
         CommonStubNew.DoErrorsNoReturnStd(CommonStubNew.Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If CommonStubNew.RetB = 2 Then
+        If CommonStubNew.RetB = MsgBoxResult.Cancel Then
             CommonStubNew.formMainlblMsgText = "Operation aborted (ISAS38)"
         End If
 
@@ -147,7 +147,7 @@ LocalError:
         pOutReason = CommonStubNew.Msg
         CommonStubNew.DoErrorsNoReturnStd(CommonStubNew.Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, _
                                           False, False, True, 1, True, Nothing)
-        If CommonStubNew.RetB = 2 Then
+        If CommonStubNew.RetB = MsgBoxResult.Cancel Then
             CommonStubNew.formMainlblMsgText = "Operation aborted (ISAS38)"
         End If
     End Function

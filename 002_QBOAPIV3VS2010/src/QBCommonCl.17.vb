@@ -187,7 +187,7 @@ L4:
         CommonStubNew.Msg = "Unable to complete SalesCommon Line Add " & vbCrLf & CommonStubNew.Msg
         pOutReason = CommonStubNew.Msg
         CommonStubNew.DoErrorsNoReturnStd(CommonStubNew.Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If CommonStubNew.RetB = 2 Then
+        If CommonStubNew.RetB = MsgBoxResult.Cancel Then
             CommonStubNew.formMainlblMsgText = "Operation aborted (ILA38)"
         End If
 
