@@ -83,7 +83,7 @@ ERH:
         pOutReason = Msg
         pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then formMainlblMsgText = "Operation aborted (ILA38)"
+        If RetB = MsgBoxResult.Cancel Then formMainlblMsgText = "Operation aborted (ILA38)"
         Resume xit
     End Function
     Public Function ReceivePaymentAddSub(ByRef pOutReceivePaymentAdd As Intuit.Ipp.Data.Payment, Optional ByVal pName As String = "", Optional ByVal pListID As String = "", Optional ByVal pDate As String = "", Optional ByVal pRefNo As String = "", Optional ByVal pTotalAmt As String = "", Optional ByVal pTotalAmtStr As String = "", Optional ByVal pPaymentMethod As String = "", Optional ByVal pMemo As String = "", Optional ByVal pDepositTo As String = "", Optional ByRef pDepositToId As String = "", Optional ByVal pAutoApply As String = AutoApplyByTxnId, Optional ByVal pTxnID As String = "", Optional ByVal pPayingRefNo As String = "", Optional ByVal pAccntRec As String = "", Optional ByVal pARAccntListID As String = "", Optional ByRef pOutRetObj As Intuit.Ipp.Data.Payment = Nothing, Optional ByRef pOutTxnID As String = "", Optional ByRef pOutEditSequence As String = "", Optional ByVal pDoApplied As Boolean = False, Optional ByVal pTxnAmtStr As String = "", Optional ByVal pDoQBReq As Boolean = False, Optional ByVal pAddLine As Boolean = True, Optional ByVal pAllowDups As Boolean = True, Optional ByVal pAllowBlankRefNo As Boolean = True, Optional ByVal pContinue As Boolean = False, Optional ByVal pContinueSameReq As Boolean = False, Optional ByRef pOutReason As String = "") As Boolean
@@ -107,7 +107,7 @@ ERH:
             rtn = QBAPIV3Cl.QBAPIPaymentAddSub(pOutRetObj, pOutReceivePaymentAdd, pListID, pName, pDate, pRefNo, False, pMemo, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, pAccntRec, pARAccntListID, False, Nothing, True, Nothing, Nothing, pTotalAmt, pPaymentMethod, Nothing, pDepositTo, pDepositToId, pTxnID, Nothing, False, pDoQBReq, pOutTxnID, pOutEditSequence, pAddLine, pOutReason)
             Doing = "L"
             If Not rtn Then
-                If RetB = 2 Then GoTo xit   ' if cancel terminate everything
+                If RetB = MsgBoxResult.Cancel Then GoTo xit   ' if cancel terminate everything
             End If
         End If
 xit:
@@ -193,7 +193,7 @@ ERH:
         pOutReason = Msg
         pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then formMainlblMsgText = "Operation aborted (ILA38)"
+        If RetB = MsgBoxResult.Cancel Then formMainlblMsgText = "Operation aborted (ILA38)"
         Resume xit
     End Function
 End Class

@@ -345,7 +345,7 @@ derrExit:
                         pOutRetObj = VendorRet
                         If pAddToArAndCollection Then
                             If Not AddVendorToArray(VendorRet, True, True, -3, pOutReason) Then
-                                If RetB = 2 Then
+                                If RetB = MsgBoxResult.Cancel Then
                                     Exit While
                                 End If
                             End If

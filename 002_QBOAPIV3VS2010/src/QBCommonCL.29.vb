@@ -108,7 +108,7 @@ LclErr:
         pOutReason = Msg
         pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then formMainlblMsgText = "Operation Canceled (CAS1231)"
+        If RetB = MsgBoxResult.Cancel Then formMainlblMsgText = "Operation Canceled (CAS1231)"
         sCount = -991
         Resume TheExit
 TheExit:

@@ -238,7 +238,7 @@ ErrHandler:
         pOutReason = Msg
         pOutReason = Msg
         DoErrorsNoReturnCancelStop(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then
+        If RetB = MsgBoxResult.Cancel Then
             formMainlblMsgText = "Canceled (CAS008421) " & Msg
         End If
         Resume Exit1
@@ -359,7 +359,7 @@ ErrHandler:
         pOutReason = Msg
         pOutReason = Msg
         DoErrorsNoReturnCancelStop(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then
+        If RetB = MsgBoxResult.Cancel Then
             formMainlblMsgText = "Canceled (CAS008421) " & Msg
         End If
         Resume Exit1

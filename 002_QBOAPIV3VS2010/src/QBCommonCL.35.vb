@@ -116,7 +116,7 @@ QBAddErrorHandler:
 
         DoErrorsNoReturnCancelStop(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
 
-        If RetB = 2 Then formMainlblMsgText = "Canceled (CAS008421) " & Msg
+        If RetB = MsgBoxResult.Cancel Then formMainlblMsgText = "Canceled (CAS008421) " & Msg
 
         Resume ExitFunction
 
@@ -208,7 +208,7 @@ QBAddErrorHandler:
 
         pOutReason = Msg
         DoErrorsNoReturnCancelStop(pCustomMsg, "WARNING" & vbTab & vbTab & pCustomMsg, "Hit Yes to retry the Transaction without the Set To Email flag, " & vbCrLf & vbCrLf & "No to not turn it the email flag off but you will fix in QuickBooks " & vbCrLf & "OR to skip transaction - will ask later, " & vbCrLf & vbCrLf & "Cancel to cancel import", 3, -3, False, False, True, 1, True, Nothing)
-        If RetB = 6 Then
+        If RetB = MsgBoxResult.Yes Then
 
             pOutXML = Replace(pXML, "<EmailStatus>1", "<EmailStatus>0")
 
@@ -227,7 +227,7 @@ QBAddErrorHandler:
             End If
 
 
-        ElseIf RetB = 2 Then ' Cancel
+        ElseIf RetB = MsgBoxResult.Cancel Then ' Cancel
             pOutReason = "User Cancelled (DEFR19449)"
             Exit Function
         Else
@@ -238,7 +238,7 @@ QBAddErrorHandler:
 
             pOutReason = Msg
             DoErrorsNoReturnCancelStop(pOutMsg, "ERROR" & vbTab & "" & pOutMsg, pCustomMsg, 3, -4, False, False, True, 1, True, Nothing)
-            If RetB = 7 Then SKIPSPLs = True
+            If RetB = MsgBoxResult.No Then SKIPSPLs = True
 
         End If
 

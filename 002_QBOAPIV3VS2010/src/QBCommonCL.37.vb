@@ -190,7 +190,7 @@ vbDoErrorHandler:
                 pOutReason = Msg
                 pOutReason = Msg
                 DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-                If RetB = 2 Then
+                If RetB = MsgBoxResult.Cancel Then
                     frmMain_lblMsg_Text = "Operation canceled (AITC 120)"
                     GoTo exit_function
                 End If

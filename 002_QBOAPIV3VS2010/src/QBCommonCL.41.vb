@@ -215,7 +215,7 @@ Er:
         If Err.Number = qbErrNotInVer Then Resume Next
         pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then
+        If RetB = MsgBoxResult.Cancel Then
             formMainlblMsgText = ("Operation Canceled (STAS1231)")
         End If
         If MyTesting Then Stop : Resume
@@ -310,7 +310,7 @@ Er:
         If Err.Number = qbErrNotInVer Then Resume Next
         pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then
+        If RetB = MsgBoxResult.Cancel Then
             formMainlblMsgText = ("Operation Canceled (STAS1231)")
         End If
         If MyTesting Then Stop : Resume
