@@ -4,7 +4,7 @@ using Microsoft.VisualBasic.CompilerServices;
 using QBOAPIV3VS2010;
 
 namespace IIFImporterQBO {
-    // Credit memos (J8): a credit memo's credit applied to invoices.
+    // Credit memos: a credit memo's credit applied to invoices.
     sealed internal partial class aIIFImporterM {
         /// <summary>
         /// Applies pCreditAmt of credit memo pCreditTxnID to invoice pTxnID or, when pTxnID is

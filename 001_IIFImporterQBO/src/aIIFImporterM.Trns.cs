@@ -5,7 +5,7 @@ using Microsoft.VisualBasic.CompilerServices;
 using QBOAPIV3VS2010;
 
 namespace IIFImporterQBO {
-    // Transactions (J1 part 2): the TRNS/SPL fields of the block being posted, and the bill payments.
+    // Transactions: the TRNS/SPL fields of the block being posted, and the bill payments.
     sealed internal partial class aIIFImporterM {
         /// <summary>The SPL rows of the block being posted, split into fields (columns by CommonHeaderM.sNdxAR).</summary>
         public static List<string[]> TrnsSplsAR = new List<string[]>();

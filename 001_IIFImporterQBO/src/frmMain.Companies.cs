@@ -7,7 +7,7 @@ using Microsoft.VisualBasic;
 
 namespace IIFImporterQBO
 {
-    // ---- Companies (J11 add, J12 switch; the callers check the edition). Each company's authorization is kept in
+    // ---- Companies (add, switch; the callers check the edition). Each company's authorization is kept in
     // ProdPath\<company>_<OAuthProfileFn>, which PopulateCBOCompanyCurr lists and cmdDeleteCompany removes, and its name
     // in ProdPath\CompanyNames.Dat (qbCommon.QBCompanySelectedFromFormAR).
     internal partial class frmMain

@@ -11,7 +11,7 @@ using Ipp = Intuit.Ipp.Data;
 
 namespace IIFImporterQBO
 {
-    // Credit memos (J8): the scan of open credit memos, applied to their customers' open invoices; the item list for credit memos (J28).
+    // Credit memos: the scan of open credit memos, applied to their customers' open invoices; the item list for credit memos.
     internal partial class frmMain
     {
         /// <summary>

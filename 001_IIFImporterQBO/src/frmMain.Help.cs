@@ -5,7 +5,7 @@ namespace IIFImporterQBO
 {
     internal partial class frmMain
     {
-        // ---- Help, web links, support files and folders (J25, J26, J27).
+        // ---- Help, web links, support files and folders.
         private void GoToSupportWebSiteToolStripMenuItem_Click(object sender, EventArgs e)
         {
             string FileName;

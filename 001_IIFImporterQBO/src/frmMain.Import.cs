@@ -9,7 +9,7 @@ using QBOAPIV3VS2010;
 
 namespace IIFImporterQBO
 {
-    // The import engine (J1): reads the selected IIF files, maps each header row's columns, adds
+    // The import engine: reads the selected IIF files, maps each header row's columns, adds
     // the list rows to the company and hands each TRNS..ENDTRNS block to DoTrnsBlock.
     internal partial class frmMain
     {

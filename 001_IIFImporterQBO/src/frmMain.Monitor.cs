@@ -6,7 +6,7 @@ using Microsoft.VisualBasic.CompilerServices;
 
 namespace IIFImporterQBO
 {
-    // The batch companies/folders file (J6): each IIF folder of the file is imported into its company.
+    // The batch companies/folders file: each IIF folder of the file is imported into its company.
     internal partial class frmMain
     {
         /// <summary>The companies/folders file, in the working folder.</summary>

@@ -4,7 +4,7 @@ namespace IIFImporterQBO
 {
     internal partial class frmMain
     {
-        // ---- FTP download and import (J2): the button does what the menu item does.
+        // ---- FTP download and import: the button does what the menu item does.
         private void cmdFTPDownloadAndImport_Click(object sender, EventArgs e)
         {
             string xfr = "";

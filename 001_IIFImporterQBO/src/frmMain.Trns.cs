@@ -11,7 +11,7 @@ using Ipp = Intuit.Ipp.Data;
 
 namespace IIFImporterQBO
 {
-    // Transactions (J1 part 2): the dispatch of a TRNS..SPL..ENDTRNS block by its TRNSTYPE.
+    // Transactions: the dispatch of a TRNS..SPL..ENDTRNS block by its TRNSTYPE.
     internal partial class frmMain
     {
         /// <summary>The names of the transaction types, by aIIFImporterM.chkDOInvoicesEn..chkDoJournalsEn.</summary>

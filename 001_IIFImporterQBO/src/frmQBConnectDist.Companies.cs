@@ -3,7 +3,7 @@ namespace IIFImporterQBO
 	internal partial class frmQBConnectDist
 	{
 		/// <summary>
-		/// Add Company (J11): connects (authorizes) another company while one may be open. When the sign-in page has to
+		/// Add Company: connects (authorizes) another company while one may be open. When the sign-in page has to
 		/// be shown, the screen is shown for the user to sign in there. True when a company is open afterwards.
 		/// </summary>
 		public bool ConnectAnotherCompany(ref string pOutReason)

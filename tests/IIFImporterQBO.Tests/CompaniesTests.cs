@@ -6,7 +6,7 @@ using Xunit;
 
 namespace IIFImporterQBO.Tests
 {
-    // Several companies (J11 add, J12 switch, J14 company files) with the sign-in stand-in offering two realms, in a fresh
+    // Several companies (add, switch, company files) with the sign-in stand-in offering two realms, in a fresh
     // folder each test. The code behind the edition check is called where the menus call it; the check itself is tried
     // with the edition the start sets.
     public class CompaniesTests : IDisposable

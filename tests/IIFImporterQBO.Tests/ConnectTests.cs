@@ -7,7 +7,7 @@ using Xunit;
 
 namespace IIFImporterQBO.Tests
 {
-    // Connect, open, disconnect (J9, J10) through the connect screen's own methods, with the sign-in and company stand-ins
+    // Connect, open, disconnect through the connect screen's own methods, with the sign-in and company stand-ins
     // in a fresh folder and realm each test.
     public class ConnectTests : IDisposable
     {

@@ -7,7 +7,7 @@ using Xunit;
 
 namespace IIFImporterQBO.Tests
 {
-    // Exit, register and update check (J21-J23): the update server and the registration server are stood in (VendorServer).
+    // Exit, register and update check: the update server and the registration server are stood in (VendorServer).
     public class ExitHelpTests
     {
         private static string NewTempFolder()

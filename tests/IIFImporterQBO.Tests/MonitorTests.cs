@@ -8,7 +8,7 @@ using Xunit;
 
 namespace IIFImporterQBO.Tests
 {
-    // Folder monitoring (J5) and the companies/folders file (J6), against the company stand-in connected through the
+    // Folder monitoring and the companies/folders file, against the company stand-in connected through the
     // connect screen in a fresh store, realm and working folder. The timer and the watcher run on this thread's
     // message loop, pumped here for a bounded time.
     public class MonitorTests : IDisposable

@@ -11,7 +11,7 @@ using Xunit;
 
 namespace IIFImporterQBO.Tests
 {
-    // FTP and HTTP sources (J2, J3) against servers started here on 127.0.0.1 (Debian's python3-pyftpdlib, HttpListener).
+    // FTP and HTTP sources against servers started here on 127.0.0.1 (Debian's python3-pyftpdlib, HttpListener).
     public class RemoteSourceTests : IDisposable
     {
         private readonly string storeFolder = Path.Combine(Path.GetTempPath(), "iif-store-" + Guid.NewGuid().ToString("N"));
