@@ -5,7 +5,7 @@ namespace IIFImporterQBO
 {
 	public partial class frmFTP
 	{
-		private void frmMain_Load(System.Object sender, System.EventArgs e)
+		private void frmFTP_Load(System.Object sender, System.EventArgs e)
 		{
 			lblMsg.Text = "";
 		}

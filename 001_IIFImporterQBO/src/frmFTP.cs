@@ -20,7 +20,7 @@ namespace IIFImporterQBO
 		public frmFTP()
 		{
 			// Load is attached in the constructor, so it fires when the form is first shown.
-			Load += new System.EventHandler(frmMain_Load);
+			Load += new System.EventHandler(frmFTP_Load);
 			MyTesting = true;
 			Ern = 0L;
 			Erd = null;

@@ -59,7 +59,7 @@ public partial class frmHTTPSettings
 		return ok;
 	}
 
-	private void frmSettings_FormClosed(System.Object sender, FormClosedEventArgs e)
+	private void frmHTTPSettings_FormClosed(System.Object sender, FormClosedEventArgs e)
 	{
 		// A dialog (ShowDialog) closed by Return, Close or its box is only hidden: its values stay for the next show.
 		// Shown modeless, FormClosing hides the form instead, so this runs only when the program ends.

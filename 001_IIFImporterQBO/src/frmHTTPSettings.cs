@@ -59,8 +59,8 @@ public partial class frmHTTPSettings : Form
 	/// </summary>
 	public frmHTTPSettings()
 	{
-		FormClosed += frmSettings_FormClosed;
-		FormClosing += frmSettings_FormClosing;
+		FormClosed += frmHTTPSettings_FormClosed;
+		FormClosing += frmHTTPSettings_FormClosing;
 		Load += frmHTTPSettings_Load;
 		InitializeComponent();
 	}
@@ -1152,7 +1152,7 @@ const string KWToDate = "%todate%";
 	/// field values for the next Show; a dialog (ShowDialog) closes, which only hides it. Closing
 	/// this way does not save settings; only Close and Save Settings call SaveSettings.
 	/// </summary>
-	private void frmSettings_FormClosing(System.Object eventSender, FormClosingEventArgs eventArgs)
+	private void frmHTTPSettings_FormClosing(System.Object eventSender, FormClosingEventArgs eventArgs)
 	{
 		if (Modal)
 			return;
