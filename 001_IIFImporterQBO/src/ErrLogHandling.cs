@@ -144,8 +144,7 @@ namespace IIFImporterQBO
         /// </summary>
         public static bool WriteLogFormated(ref string pName, ref string pRefNo, ref int pRow, ref string pMsg, ref string pType, [Optional, DefaultParameterValue("INFO")] ref string pErrCode, [Optional, DefaultParameterValue("")] ref string pListID, [Optional, DefaultParameterValue("")] ref string pTxnID, [Optional, DefaultParameterValue("")] ref string pEditSequence, [Optional, DefaultParameterValue(false)] ref bool pDisplay)
         {
-            string[] textArray1 = new string[] { pErrCode, "\t", Conversions.ToString(pRow), "\t", pName, "\t", pRefNo, "\t", pType, " ", pMsg };
-            string pTrout2 = string.Concat(textArray1);
+            string pTrout2 = string.Concat(pErrCode, "\t", Conversions.ToString(pRow), "\t", pName, "\t", pRefNo, "\t", pType, " ", pMsg);
             bool logFlag = false;
             string logName = "";
             string logAmtStr = "";

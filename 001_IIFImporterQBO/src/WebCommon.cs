@@ -56,8 +56,7 @@ namespace IIFImporterQBO
                     catch (Exception exception2)
                     {
                         ProjectData.SetProjectError(exception2);
-                        Exception exception1 = exception2;
-                        pOutReason = exception1.Message;
+                        pOutReason = exception2.Message;
                         Interaction.MsgBox(pOutReason, MsgBoxStyle.OkOnly, null);
                         ProjectData.ClearProjectError();
                         downloadFailed = true;
@@ -72,8 +71,7 @@ namespace IIFImporterQBO
                     catch (WebException exception4)
                     {
                         ProjectData.SetProjectError(exception4);
-                        WebException exception3 = exception4;
-                        pOutReason = exception3.Message;
+                        pOutReason = exception4.Message;
                         Interaction.MsgBox(pOutReason, MsgBoxStyle.OkOnly, null);
                         ProjectData.ClearProjectError();
                         downloadFailed = true;
