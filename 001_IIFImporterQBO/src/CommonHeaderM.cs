@@ -251,10 +251,10 @@ namespace IIFImporterQBO
             {
                 // Throws when IIFNamesAR is null or n is outside its bounds; the handler below
                 // then reports the error.
-                CommonHeaderM.IIFNamesAR[(int)n] = Strings.UCase(Nm);
+                CommonHeaderM.IIFNamesAR[n] = Strings.UCase(Nm);
                 // Uses >= and not >, so a repeated call with the current highest index leaves
                 // NameNdx unchanged.
-                if ((int)n >= (int)aIIFImporterM.NameNdx)
+                if (n >= aIIFImporterM.NameNdx)
                     aIIFImporterM.NameNdx = n;
             }
             catch (Exception ex)

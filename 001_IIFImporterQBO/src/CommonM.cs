@@ -639,8 +639,8 @@ namespace IIFImporterQBO
 			ThisCountryNdx = -93;
 			CountryNdx = 0;
 
-			CountriesAR = (string[]) Utils.CopyArray((System.Array) CountriesAR, (System.Array) new string[21]);
-			CountryAbrAR = (string[]) Utils.CopyArray((System.Array) CountryAbrAR, (System.Array) new string[21]);
+			CountriesAR = (string[]) Utils.CopyArray(CountriesAR, new string[21]);
+			CountryAbrAR = (string[]) Utils.CopyArray(CountryAbrAR, new string[21]);
 
 
 			i = 0;
@@ -670,8 +670,8 @@ namespace IIFImporterQBO
 
 			CountryNdx = i;
 
-			CountriesAR = (string[]) Utils.CopyArray((System.Array) CountriesAR, (System.Array) new string[i + 1]);
-			CountryAbrAR = (string[]) Utils.CopyArray((System.Array) CountryAbrAR, (System.Array) new string[i + 1]);
+			CountriesAR = (string[]) Utils.CopyArray(CountriesAR, new string[i + 1]);
+			CountryAbrAR = (string[]) Utils.CopyArray(CountryAbrAR, new string[i + 1]);
 
 			long hkeyCurrentUser = -2147483647L;
 			object regOut = null;
@@ -689,7 +689,7 @@ namespace IIFImporterQBO
 
 			{
 				short loopTo = (short) (CountryNdx - 1);
-				for (i = (short) 0; i <= loopTo; i = (short) unchecked(i + 1))
+				for (i = 0; i <= loopTo; i = (short) unchecked(i + 1))
 				{
 
 					if (Operators.CompareString(countryStr, CountriesAR[i], false) == 0)
@@ -958,12 +958,11 @@ namespace IIFImporterQBO
                 result = pS;
 				AR = Strings.Split(pS, "/", -1, CompareMethod.Binary);
 
-				UB = Information.UBound((System.Array) AR, 1);
+				UB = Information.UBound(AR, 1);
 
 				if (UB == 2)
 				{
-                    string newString = AR[1] + "/" + AR[0] + "/" + AR[2];
-                    result = newString;
+                    result = AR[1] + "/" + AR[0] + "/" + AR[2];
                 }
 			}
 
@@ -1201,7 +1200,7 @@ namespace IIFImporterQBO
 			{
                 string[] Array1 = Strings.Split(result, ((char) 92).ToString(), -1, CompareMethod.Binary);
 
-				if (Information.UBound((System.Array) Array1, 1) == 0 && Strings.InStr(result, "/") == 0)
+				if (Information.UBound(Array1, 1) == 0 && Strings.InStr(result, "/") == 0)
 				{
 					result = OSCommon.ProdPath + result;
 				}
@@ -1380,7 +1379,7 @@ namespace IIFImporterQBO
 
 					//Me!Name is Name of this control
 					sAR = Strings.Split(s4, "_", -1, CompareMethod.Binary);
-					sarCnt = (short) Information.UBound((System.Array) sAR, 1);
+					sarCnt = (short) Information.UBound(sAR, 1);
 
 					if (Versioned.IsNumeric(sAR[sarCnt]))
 					{
@@ -1390,19 +1389,19 @@ namespace IIFImporterQBO
 					else
 					{
 						pOutReason = "No _ number";
-						return (short) -3; //crItemNoNum
+						return -3; //crItemNoNum
 					}
 
 				}
 				else
 				{
 					pOutReason = "No _";
-					return (short) -1; //crNo_
+					return -1; //crNo_
 				}
 			}
 
 			pOutReason = "No _";
-			return (short) -1; //crNo_
+			return -1; //crNo_
 
 		}
 
@@ -1452,8 +1451,8 @@ namespace IIFImporterQBO
 			int tempRefParam = HWND_TOPMOST;
 			int tempRefParam2 = (int) X.Left;
 			int tempRefParam3 = (int) X.Top;
-			int tempRefParam4 = (int) 0;
-			int tempRefParam5 = (int) 0;
+			int tempRefParam4 = 0;
+			int tempRefParam5 = 0;
 			int tempRefParam6 = (int) (conSwpNoMove | conSwpNoSize);
             SetWindowPos(X.Handle.ToInt32(), tempRefParam, tempRefParam2, tempRefParam3, tempRefParam4, tempRefParam5, tempRefParam6);
 
@@ -1483,9 +1482,9 @@ namespace IIFImporterQBO
 			int tempRefParam = HWND_NORMAL;
 			int tempRefParam2 = (int) X.Top;
 			int tempRefParam3 = (int) X.Left;
-			int tempRefParam4 = (int) 0;
-			int tempRefParam5 = (int) 0;
-			int tempRefParam6 = (int) 0;
+			int tempRefParam4 = 0;
+			int tempRefParam5 = 0;
+			int tempRefParam6 = 0;
             SetWindowPos(X.Handle.ToInt32(), tempRefParam, tempRefParam2, tempRefParam3, tempRefParam4, tempRefParam5, tempRefParam6);
 
 			X.Height = H;

@@ -64,7 +64,7 @@ namespace IIFImporterQBO
 				SpecCharHouseKeeping();
 				if (SpecCharNdx < 0)
 				{
-					SpecCharNdx = (short)-3;
+					SpecCharNdx = -3;
 				}
 			}
 			if (Operators.CompareString(pConverTo, "A", false) == 0)

@@ -8,7 +8,7 @@ namespace IIFImporterQBO {
         public static void Resetflds() {
             CommonHeaderM.sNdxAR = new short[231];
             int Ndx = 0;
-            short ndxFor = checked((short)Microsoft.VisualBasic.Information.UBound((System.Array)CommonHeaderM.sNdxAR, 1));
+            short ndxFor = checked((short)Microsoft.VisualBasic.Information.UBound(CommonHeaderM.sNdxAR, 1));
             short ndx = (short)Ndx;
             for (; ndx <= ndxFor; ndx = checked((short)unchecked(ndx + 1))) {
                 CommonHeaderM.sNdxAR[ndx] = -7;

@@ -204,7 +204,7 @@ namespace IIFImporterQBO
             {
                 {
 
-                    if (MyProject.Forms.frmHTTPSettings.Logical_Form_Load((short)0, ref xfr))
+                    if (MyProject.Forms.frmHTTPSettings.Logical_Form_Load(0, ref xfr))
                     {
                         MyProject.Forms.frmHTTPSettings.ShowDialog();
                     }

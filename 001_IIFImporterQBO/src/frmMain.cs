@@ -551,7 +551,7 @@ namespace IIFImporterQBO
             {
                 var withBlock = CommonM.Flds;
                 var loopTo = checked((short)Information.UBound(withBlock, 1));
-                for (T = checked((short)1); T <= loopTo; T++)
+                for (T = 1; T <= loopTo; T++)
                 {
                     if (Operators.CompareString(CommonM.Flds[T], "", false) != 0)
                     {
