@@ -99,7 +99,7 @@ namespace IIFImporterQBO
 								}
 							}
 							string operation = null, parameters = null;
-							CommonM.retB = CommonM.ShellExecute(0, ref operation, ref cpDest, ref parameters, ref OSCommon.AaaTeXEXEPath, 1);
+							CommonM.retB = CommonM.ShellExecute(0, ref operation, ref cpDest, ref parameters, ref OSCommon.AaaTeXEXEPath, CommonM.SW_SHOWNORMAL);
 						}
 					}
 				}
@@ -112,7 +112,7 @@ namespace IIFImporterQBO
 			whereHM = "?prod=IIFImporterQBO&ver=" + (CommonM.thisPV >= 0 ? CommonM.pvLevelsAR[CommonM.thisPV] : "Trial") + "&extra=39A" + Conversions.ToString((int)CommonM.thisPV) + "203BE";
 			string operation = null, parameters = null;
 			string supportUrl = "http://www.LorveTor.example/Support.php/" + whereHM;
-			CommonM.retB = CommonM.ShellExecute(0, ref operation, ref supportUrl, ref parameters, ref OSCommon.AaaTeXEXEPath, 1);
+			CommonM.retB = CommonM.ShellExecute(0, ref operation, ref supportUrl, ref parameters, ref OSCommon.AaaTeXEXEPath, CommonM.SW_SHOWNORMAL);
 		}
 		
 		private void cmdShowDate_CheckStateChanged(Object eventSender, EventArgs eventArgs)

@@ -91,7 +91,7 @@ namespace IIFImporterQBO
 			string url = QBOAppUrl + page;
 			string parameters = "";
 			lblMsg.Text = "Opening " + url;
-			CommonM.retB = CommonM.ShellExecute(0, ref operation, ref url, ref parameters, ref OSCommon.AaaTeXEXEPath, 1);
+			CommonM.retB = CommonM.ShellExecute(0, ref operation, ref url, ref parameters, ref OSCommon.AaaTeXEXEPath, CommonM.SW_SHOWNORMAL);
 		}
 	}
 }

@@ -482,7 +482,7 @@ namespace IIFImporterQBO
             // on the web site.
             if ( MyProject.Computer.FileSystem.FileExists (FullFileName))
             {
-                CommonM.retB = CommonM.ShellExecute(0, ref operation, ref FullFileName, ref parameters, ref OSCommon.AaaTeXEXEPath, 1);
+                CommonM.retB = CommonM.ShellExecute(0, ref operation, ref FullFileName, ref parameters, ref OSCommon.AaaTeXEXEPath, CommonM.SW_SHOWNORMAL);
             }
             else
             {
@@ -492,7 +492,7 @@ namespace IIFImporterQBO
                     if (CommonM.retB != (int) MsgBoxResult.Yes) return;
 
                     FileName = "http://www.softwarevendor.example/Doc/IIFImporterQBO/" + FileName;
-                    CommonM.retB = CommonM.ShellExecute(0, ref operation, ref FileName, ref parameters, ref OSCommon.AaaTeXEXEPath, 1);
+                    CommonM.retB = CommonM.ShellExecute(0, ref operation, ref FileName, ref parameters, ref OSCommon.AaaTeXEXEPath, CommonM.SW_SHOWNORMAL);
 
 
 
@@ -510,7 +510,7 @@ namespace IIFImporterQBO
 
             FileName = "ReleaseNotes.txt";
             FileName = "http://www.softwarevendor.example/Doc/IIFImporterQBO/" + FileName;
-            CommonM.retB = CommonM.ShellExecute(0, ref operation, ref FileName, ref parameters, ref OSCommon.AaaTeXEXEPath, 1);
+            CommonM.retB = CommonM.ShellExecute(0, ref operation, ref FileName, ref parameters, ref OSCommon.AaaTeXEXEPath, CommonM.SW_SHOWNORMAL);
         }
 
         //pay for renewal?
@@ -697,7 +697,7 @@ namespace IIFImporterQBO
             string parameters = null;
 
             FileName = "http://support.quickbooks.intuit.com/support/pages/inproducthelp/core/qb2k12/contentpackage/core/iif/info_iif_reference.html?family=pro";
-            CommonM.retB = CommonM.ShellExecute(0, ref operation, ref FileName, ref parameters, ref OSCommon.AaaTeXEXEPath, 1);
+            CommonM.retB = CommonM.ShellExecute(0, ref operation, ref FileName, ref parameters, ref OSCommon.AaaTeXEXEPath, CommonM.SW_SHOWNORMAL);
 
 
         }

@@ -271,12 +271,12 @@ namespace IIFImporterQBO
 			string shellArgs = null;
 
 			if (IIFImporterQBO.My.MyProject.Computer.FileSystem.FileExists(TheParms)) {
-				CommonM.retB = CommonM.ShellExecute(0, ref shellVerb, ref TheParms, ref shellArgs, ref OSCommon.AaaTeXEXEPath, 1);
+				CommonM.retB = CommonM.ShellExecute(0, ref shellVerb, ref TheParms, ref shellArgs, ref OSCommon.AaaTeXEXEPath, CommonM.SW_SHOWNORMAL);
 			} else {
 				CommonM.retB = (int)Interaction.MsgBox(TheFFN + " not available. Try downloading from our web site?", MsgBoxStyle.YesNo);
 				if (CommonM.retB == 6) {
 					TheParms = "http://www.docs-vendor.example" + "/doc/IIFImporterQBO/" + TheFFN;
-					CommonM.retB = CommonM.ShellExecute(0, ref shellVerb, ref TheParms, ref shellArgs, ref OSCommon.AaaTeXEXEPath, 1);
+					CommonM.retB = CommonM.ShellExecute(0, ref shellVerb, ref TheParms, ref shellArgs, ref OSCommon.AaaTeXEXEPath, CommonM.SW_SHOWNORMAL);
 				}
 			}
 		}
@@ -292,12 +292,12 @@ namespace IIFImporterQBO
 			string shellArgs = null;
 
 			if (IIFImporterQBO.My.MyProject.Computer.FileSystem.FileExists(TheParms)) {
-				CommonM.retB = CommonM.ShellExecute(0, ref shellVerb, ref TheParms, ref shellArgs, ref OSCommon.AaaTeXEXEPath, 1);
+				CommonM.retB = CommonM.ShellExecute(0, ref shellVerb, ref TheParms, ref shellArgs, ref OSCommon.AaaTeXEXEPath, CommonM.SW_SHOWNORMAL);
 			} else {
 				CommonM.retB = (int)Interaction.MsgBox(TheFFN + " not available. Try downloading from our web site?", MsgBoxStyle.YesNo);
 				if (CommonM.retB == 6) {
 					TheFFN = "http://www.docs-vendor.example" + "/doc/IIFImporterQBO/" + TheFFN;
-					CommonM.retB = CommonM.ShellExecute(0, ref shellVerb, ref TheFFN, ref shellArgs, ref OSCommon.AaaTeXEXEPath, 1);
+					CommonM.retB = CommonM.ShellExecute(0, ref shellVerb, ref TheFFN, ref shellArgs, ref OSCommon.AaaTeXEXEPath, CommonM.SW_SHOWNORMAL);
 				}
 			}
 		}

@@ -13,7 +13,7 @@ namespace IIFImporterQBO
             string parameters = null;
 
             FileName = "http://www.LorveTor.example/Support.php/?prod=IIFImporterQBO&ver=" + (CommonM.thisPV >= 0 ? CommonM.pvLevelsAR[CommonM.thisPV] : "Trial");
-            CommonM.retB = CommonM.ShellExecute(0, ref operation, ref FileName, ref parameters, ref OSCommon.AaaTeXEXEPath, 1);
+            CommonM.retB = CommonM.ShellExecute(0, ref operation, ref FileName, ref parameters, ref OSCommon.AaaTeXEXEPath, CommonM.SW_SHOWNORMAL);
         }
 
         private void GtoToContactUsToolStripMenuItem_Click(object sender, EventArgs e)
@@ -23,7 +23,7 @@ namespace IIFImporterQBO
             string parameters = null;
 
             FileName = "http://www.LorveTor.example/ContactUs.php";
-            CommonM.retB = CommonM.ShellExecute(0, ref operation, ref FileName, ref parameters, ref OSCommon.AaaTeXEXEPath, 1);
+            CommonM.retB = CommonM.ShellExecute(0, ref operation, ref FileName, ref parameters, ref OSCommon.AaaTeXEXEPath, CommonM.SW_SHOWNORMAL);
         }
 
         // The About box on its Support Files tab, which lists the logs.

@@ -241,7 +241,7 @@ namespace IIFImporterQBO
 			int Hwnd = 0;
 			string lpOperation = null;
 			string lpParameters = null;
-			CommonM.retB = CommonM.ShellExecute(Hwnd, ref lpOperation, ref Dir, ref lpParameters, ref OSCommon.AaaTeXEXEPath, 1);
+			CommonM.retB = CommonM.ShellExecute(Hwnd, ref lpOperation, ref Dir, ref lpParameters, ref OSCommon.AaaTeXEXEPath, CommonM.SW_SHOWNORMAL);
 			return CommonM.retB > 32;
 		}
 	}
