@@ -129,7 +129,7 @@ namespace IIFImporterQBO
                 // If the user answers No here, retB becomes 7 again and the loop shows the
                 // original prompt once more.
                 CommonM.retB = (int) Interaction.MsgBox("Are you sure you want to terminate?", MsgBoxStyle.YesNo, null);
-                if (CommonM.retB == 6)
+                if (CommonM.retB == (int) MsgBoxResult.Yes)
                 {
                     CommonM.CloseEnd();
                 }

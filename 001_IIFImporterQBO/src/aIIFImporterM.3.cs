@@ -850,7 +850,7 @@ namespace IIFImporterQBO {
                 // Continues when the address build succeeds, or when the prompt result is anything
                 // other than 2 (Cancel).
                 if (GetCommonAddrArray(ref sendToWhich, ref CommonM.BAddrAR, ref iAd, ref printS, ref CommonHeaderM.pgmfADDR1, ref CommonHeaderM.pgmfFName, CommonHeaderM.TrnsFlds, CommonHeaderM.tNdxAR, ref addrS,
-                    ref pOutReason) || CommonM.retB != 2) {
+                    ref pOutReason) || CommonM.retB != (int)Microsoft.VisualBasic.MsgBoxResult.Cancel) {
                     s = "";
                     CommonM.GetFldTrnsNdxIfThere(ref printS, CommonHeaderM.pgmfTOPRINT, true, ref CommonM.B3);
                     // The to-print value is taken from TOPRINT when it starts with Y, T or 1, and

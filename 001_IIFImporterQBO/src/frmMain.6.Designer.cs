@@ -121,7 +121,7 @@ namespace IIFImporterQBO
 							addAccount = null;
 							addAccountPath = null;
 							if (!qbCommon.AccountAddSubIIF(ref CommonHeaderM.sNdxAR, StrVal, Conversions.ToString(10), UnspecifiedAccountType, "", "", "", ref addParm1, ref addParm2, ref addAccount, ref addAccountPath, "", ref pOutReason))
-								if (CommonM.retB == 2)
+								if (CommonM.retB == (int)MsgBoxResult.Cancel)
 									return VerifyAllListsExit(functionReturnValue, pOutReason);
 						} else {
 							CommonM.Msg = CommonM.Msg + "Account (" + StrVal + ") ";
@@ -147,7 +147,7 @@ namespace IIFImporterQBO
 							addAccount = null;
 							addAccountPath = null;
 							if (!qbCommon.AccountAddSubIIF(ref CommonHeaderM.sNdxAR, StrVal, Conversions.ToString(4), UnspecifiedAccountType, "", "", "", ref addParm1, ref addParm2, ref addAccount, ref addAccountPath, "", ref pOutReason))
-								if (CommonM.retB == 2)
+								if (CommonM.retB == (int)MsgBoxResult.Cancel)
 									return VerifyAllListsExit(functionReturnValue, pOutReason);
 						} else {
 							CommonM.Msg = CommonM.Msg + "Account (" + StrVal + ") ";
@@ -175,7 +175,7 @@ namespace IIFImporterQBO
 							addAccount = null;
 							addAccountPath = null;
 							if (!qbCommon.AccountAddSubIIF(ref CommonHeaderM.sNdxAR, StrVal, Conversions.ToString(11), UnspecifiedAccountType, "", "", "", ref addParm1, ref addParm2, ref addAccount, ref addAccountPath, "", ref pOutReason))
-								if (CommonM.retB == 2)
+								if (CommonM.retB == (int)MsgBoxResult.Cancel)
 									return VerifyAllListsExit(functionReturnValue, pOutReason);
 						} else {
 							CommonM.Msg = CommonM.Msg + "Account (" + StrVal + ") ";
@@ -223,7 +223,7 @@ namespace IIFImporterQBO
                 if (cboCompanyCurr.Items.Count == 0 || cboCompanyCurr.SelectedIndex < 0)
                     return;
                 CommonM.retB = (int)Interaction.MsgBox("Are your sure you want to close and remove " + cboCompanyCurr.Text + " from the company list? It doesn't delete your QuickBooks data.", MsgBoxStyle.YesNo);
-                if (CommonM.retB == 6) {
+                if (CommonM.retB == (int)MsgBoxResult.Yes) {
                     TheCompany = cboCompanyCurr.Text;
                     CommonM.TheFFN = OSCommon.ProdPath + CommonM.MakeCleanFileName(cboCompanyCurr.Text, "\\/:*?\"<>|", "_") + "_" + qbCommon.OAuthProfileFn;
                     if (IIFImporterQBO.My.MyProject.Computer.FileSystem.FileExists(CommonM.TheFFN))
@@ -274,7 +274,7 @@ namespace IIFImporterQBO
 				CommonM.retB = CommonM.ShellExecute(0, ref shellVerb, ref TheParms, ref shellArgs, ref OSCommon.AaaTeXEXEPath, CommonM.SW_SHOWNORMAL);
 			} else {
 				CommonM.retB = (int)Interaction.MsgBox(TheFFN + " not available. Try downloading from our web site?", MsgBoxStyle.YesNo);
-				if (CommonM.retB == 6) {
+				if (CommonM.retB == (int)MsgBoxResult.Yes) {
 					TheParms = "http://www.docs-vendor.example" + "/doc/IIFImporterQBO/" + TheFFN;
 					CommonM.retB = CommonM.ShellExecute(0, ref shellVerb, ref TheParms, ref shellArgs, ref OSCommon.AaaTeXEXEPath, CommonM.SW_SHOWNORMAL);
 				}
@@ -295,7 +295,7 @@ namespace IIFImporterQBO
 				CommonM.retB = CommonM.ShellExecute(0, ref shellVerb, ref TheParms, ref shellArgs, ref OSCommon.AaaTeXEXEPath, CommonM.SW_SHOWNORMAL);
 			} else {
 				CommonM.retB = (int)Interaction.MsgBox(TheFFN + " not available. Try downloading from our web site?", MsgBoxStyle.YesNo);
-				if (CommonM.retB == 6) {
+				if (CommonM.retB == (int)MsgBoxResult.Yes) {
 					TheFFN = "http://www.docs-vendor.example" + "/doc/IIFImporterQBO/" + TheFFN;
 					CommonM.retB = CommonM.ShellExecute(0, ref shellVerb, ref TheFFN, ref shellArgs, ref OSCommon.AaaTeXEXEPath, CommonM.SW_SHOWNORMAL);
 				}
@@ -345,7 +345,7 @@ namespace IIFImporterQBO
 							if (!IIFImporterQBO.My.MyProject.Computer.FileSystem.DirectoryExists(TheDsn)) {
 								CommonM.Msg = TheDsn + " does not exists Create it?";
 								CommonM.retB = (int)Interaction.MsgBox(CommonM.Msg, MsgBoxStyle.YesNo);
-								if (CommonM.retB == 6) {
+								if (CommonM.retB == (int)MsgBoxResult.Yes) {
 									IIFImporterQBO.My.MyProject.Computer.FileSystem.CreateDirectory(TheDsn);
 								}
 							}

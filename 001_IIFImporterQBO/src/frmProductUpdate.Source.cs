@@ -60,7 +60,7 @@ namespace IIFImporterQBO
 					object objectValue3 = null;
 					object objectValue4 = null;
 					CommonM.retB = (int)CommonM.MyMsgBox(ref text12, ref Style2, ref Cver, ref objectValue3, ref objectValue4);
-					if (CommonM.retB != 6)
+					if (CommonM.retB != (int)MsgBoxResult.Yes)
 					{
 						return;
 					}
@@ -70,8 +70,8 @@ namespace IIFImporterQBO
 					object objectValue5 = null;
 					object objectValue6 = null;
 					CommonM.retB = (int)CommonM.MyMsgBox(ref text12, ref Style3, ref Cver, ref objectValue5, ref objectValue6);
-					bool flag2 = CommonM.retB == 6;
-					if (CommonM.retB == 2)
+					bool flag2 = CommonM.retB == (int)MsgBoxResult.Yes;
+					if (CommonM.retB == (int)MsgBoxResult.Cancel)
 					{
 						return;
 					}
@@ -138,7 +138,7 @@ namespace IIFImporterQBO
 						object objectValue3 = null;
 						object objectValue4 = null;
 						CommonM.retB = (int)CommonM.MyMsgBox(ref text7, ref Style2, ref Cver2, ref objectValue3, ref objectValue4);
-						if (CommonM.retB == 6)
+						if (CommonM.retB == (int)MsgBoxResult.Yes)
 						{
 							text7 = "You must close down this program before running the update. Close now?\r\n\r\nRestart program after update is completely installed";
 							MsgBoxStyle Style3 = MsgBoxStyle.YesNoCancel;
@@ -146,8 +146,8 @@ namespace IIFImporterQBO
 							object objectValue5 = null;
 							object objectValue6 = null;
 							CommonM.retB = (int)CommonM.MyMsgBox(ref text7, ref Style3, ref Cver2, ref objectValue5, ref objectValue6);
-							bool flag2 = CommonM.retB == 6;
-							if (CommonM.retB == 2)
+							bool flag2 = CommonM.retB == (int)MsgBoxResult.Yes;
+							if (CommonM.retB == (int)MsgBoxResult.Cancel)
 							{
 								return false;
 							}
