@@ -97,7 +97,7 @@ namespace IIFImporterQBO
                         var withBlock = qbCommon.aQBCom;
                         var argpQBListRefLS = this.cboItemsForCreditMemo;
                         string argpInName = argpQBListRefLS.Text;
-                        var argpActive = (QBOAPIV3VS2010.QBCommonCL.ENActiveStatus)1;
+                        var argpActive = QBOAPIV3VS2010.QBCommonCL.ENActiveStatus.asAll;
                         string argpFromModDate = "";
                         string argpToModDate = "";
                         string argpFromCreatedDate = "";
