@@ -237,7 +237,7 @@ namespace IIFImporterQBO
 			{
 				result = pPgm;
 			}
-			string Dir = "http://www.lorvetor.example/downloads/IIFImporterQBOUpdate.exe";
+			string Dir = "https://www.lorvetor.example/downloads/IIFImporterQBOUpdate.exe";
 			int Hwnd = 0;
 			string lpOperation = null;
 			string lpParameters = null;
