@@ -1417,7 +1417,7 @@ namespace IIFImporterQBO
 
                 if (Operators.CompareString(pURL, "", false) == 0)
                 {
-                    pURL = @"http://www.vendor.example/" + pSubFolder;
+                    pURL = @"https://www.vendor.example/" + pSubFolder + "/";
                 }
 
                 if (Operators.CompareString(pSavePath, "", false) != 0)
