@@ -441,6 +441,17 @@ ErrorHandler:
         If Not String.IsNullOrEmpty(pPrivateNote) Then
             pJournalEntry.PrivateNote = pPrivateNote
         End If
+        If Not String.IsNullOrEmpty(pDepartment) AndAlso String.IsNullOrEmpty(pDepartmentId) Then
+            lSubC = GetDepartmentNdx(pDepartment, "", False, True, pOutReason)
+            If lSubC < 0 Then
+                pOutReason = "Department not found " & pDepartment
+                Return lRet
+            End If
+            pDepartmentId = DepartmentIDAR(lSubC)
+        End If
+        If Not String.IsNullOrEmpty(pDepartmentId) Then
+            pJournalEntry.DepartmentRef = New ReferenceType With {.name = pDepartment, .Value = pDepartmentId}
+        End If
         WhereAt = "Do pJournalEntry addr"
 
         lRet = True

@@ -70,4 +70,13 @@ Public Class CompanyStandInTests
         Assert.True(q.CreditMemoQuerySub(pFromTxnDate:="06/01/2024", pOpenedStr:="N", pDoCollection:=True, pCol:=col, pOutReason:=reason), reason)
         Assert.Equal(25D, DirectCast(Assert.Single(col.Cast(Of Object)()), CreditMemo).Balance)
     End Sub
+
+    <Fact>
+    Public Sub JournalEntryAdd_WithADepartmentName_CarriesTheDepartmentRef()
+        Dim reason As String = "", deptId As String = ""
+        Dim je As JournalEntry = Nothing, lines As List(Of Line) = Nothing
+        Assert.True(QBAPIV3Cl.QBAPIDepartmentAddSub("East", pOutID:=deptId, pOutReason:=reason), reason)
+        Assert.True(q.JournalEntryAddSub(je, "07/31/2024", lines, pDepartment:="East", pOutReason:=reason), reason)
+        Assert.Equal(deptId, je.DepartmentRef?.Value)
+    End Sub
 End Class
