@@ -13,6 +13,7 @@ Partial Public Class QBAPIV3Cl
         Dim I2 As Integer
         Dim WDATE As DateTime
         Dim bIdEntered As Boolean
+        Dim bByName As Boolean
 
         pOutReason = ""
         pOutID = ""
@@ -123,7 +124,7 @@ Partial Public Class QBAPIV3Cl
                     WSQLAPP = " AND "
                 End If
 
-            ElseIf String.IsNullOrEmpty(pName) AndAlso String.IsNullOrEmpty(pId) AndAlso String.IsNullOrEmpty(pDocNum) Then '<===Return ALL
+            ElseIf String.IsNullOrEmpty(pName) AndAlso String.IsNullOrEmpty(pId) AndAlso String.IsNullOrEmpty(pDocNum) AndAlso pIDAR Is Nothing Then '<===Return ALL
                 WSQL = "SELECT * FROM JournalEntry   "
                 If pType >= 0 Then
                     WSQL &= " WHERE PaymentType = '" & pType.ToString & "' "
@@ -135,6 +136,8 @@ Partial Public Class QBAPIV3Cl
                 Next
                 Return pRetList
             Else
+                WSQL = "SELECT * FROM JournalEntry "
+                bByName = Not String.IsNullOrEmpty(pName)
                 If Not pIDAR Is Nothing Then
                     'Build up list of ID's.  
                     WSQLBLD = Join(pIDAR, ",")
@@ -169,6 +172,7 @@ Partial Public Class QBAPIV3Cl
                 End If
                 If userResponse.count > 0 Then
                     For Each JournalEntry As Intuit.Ipp.Data.JournalEntry In userResponse
+                        If bByName AndAlso Not If(JournalEntry.Line, New Line() {}).Any(Function(l) TryCast(l.AnyIntuitObject, JournalEntryLineDetail)?.Entity?.EntityRef?.name = pName) Then Continue For
                         pRetList.Add(CType(JournalEntry, Intuit.Ipp.Data.JournalEntry))
                         pOutRetObj = JournalEntry
                         pOutID = JournalEntry.Id

@@ -197,7 +197,7 @@ TheError:
                                                                  Optional pTxnIDAR() As String = Nothing, Optional ByRef pOutTxnID As String = "", Optional ByRef pOutEditSequence As String = "", _
                                                                  Optional ByRef pOutJournalEntryRetList As List(Of Intuit.Ipp.Data.JournalEntry) = Nothing, _
                                                                  Optional ByRef pOutReason As String = "") As Boolean
-        pOutJournalEntryRetList = QBAPIV3Cl.QBAPIJournalEntryQuerySub(pName, pTxnID, pRefNo, CType(-3, PaymentTypeEnum), pFromTxnDate, pToTxnDate, pFromModDate, pFromModTime, pToModDate, pToModTime, Nothing, Nothing, Nothing, Nothing, Nothing, pOutTxnID, pOutEditSequence, pOutRetObj, pOutReason)
+        pOutJournalEntryRetList = QBAPIV3Cl.QBAPIJournalEntryQuerySub(pName, pTxnID, pRefNo, CType(-3, PaymentTypeEnum), pFromTxnDate, pToTxnDate, pFromModDate, pFromModTime, pToModDate, pToModTime, Nothing, Nothing, Nothing, Nothing, pTxnIDAR, pOutTxnID, pOutEditSequence, pOutRetObj, pOutReason)
 
         If pCol Is Nothing Then pCol = New Collection
         If pColClear Then pCol.Clear()

@@ -79,4 +79,25 @@ Public Class CompanyStandInTests
         Assert.True(q.JournalEntryAddSub(je, "07/31/2024", lines, pDepartment:="East", pOutReason:=reason), reason)
         Assert.Equal(deptId, je.DepartmentRef?.Value)
     End Sub
+
+    <Fact>
+    Public Sub JournalEntryQuery_ByNameOrByIdList_ReturnsOnlyThoseEntries()
+        Dim reason As String = "", found As List(Of JournalEntry) = Nothing, ids As New List(Of String)
+        Assert.True(q.CustomerAddSub("Smith Co", pOutReason:=reason), reason)
+        Assert.True(q.AccountAddSub("Rent", AccountTypeEnum.Expense, pOutReason:=reason), reason)
+        Assert.True(q.AccountAddSub("Checking", AccountTypeEnum.Bank, pOutReason:=reason), reason)
+        For Each name As String In {"", "Smith Co"}
+            Dim je As JournalEntry = Nothing, lines As List(Of Line) = Nothing
+            Assert.True(q.JournalEntryAddSub(je, "07/31/2024", lines, pOutReason:=reason), reason)
+            Assert.True(q.JournalEntryLineAddSub("300", lines, "Rent", "", pName:=name, pJournalEntryAdd:=je, pOutReason:=reason), reason)
+            Assert.True(q.JournalEntryLineAddSub("-300", lines, "Checking", "", pJournalEntryAdd:=je, pOutReason:=reason), reason)
+            je.Line = lines.ToArray()
+            ids.Add(q.TheDataService.Add(je).Id)
+        Next
+
+        Assert.True(q.JournalEntryQuerySub("Smith Co", pOutJournalEntryRetList:=found, pOutReason:=reason), reason)
+        Assert.Equal(ids(1), Assert.Single(found).Id)
+        Assert.True(q.JournalEntryQuerySub(pTxnIDAR:={ids(0)}, pOutJournalEntryRetList:=found, pOutReason:=reason), reason)
+        Assert.Equal(ids(0), Assert.Single(found).Id)
+    End Sub
 End Class
