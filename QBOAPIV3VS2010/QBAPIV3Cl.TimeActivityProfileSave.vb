@@ -193,11 +193,11 @@ Partial Public Class QBAPIV3Cl
                     pTimeActivityAdd.BreakHoursSpecified = pBreakHrs > 0
                     pTimeActivityAdd.BreakMinutesSpecified = pBreakMins > 0
 
-                    If Not pClassId_IN Is Nothing Then
+                    If Not String.IsNullOrEmpty(pClassId_IN) Then
                         pTimeActivityAdd.ClassRef = New Intuit.Ipp.Data.ReferenceType
                         pTimeActivityAdd.ClassRef.Value = pClassId_IN
                     End If
-                    If pDepartmentId_IN Is Nothing = False Then
+                    If String.IsNullOrEmpty(pDepartmentId_IN) = False Then
                         pTimeActivityAdd.DepartmentRef = New Intuit.Ipp.Data.ReferenceType
                         pTimeActivityAdd.DepartmentRef.Value = pDepartmentId_IN
                     End If

@@ -100,4 +100,16 @@ Public Class CompanyStandInTests
         Assert.True(q.JournalEntryQuerySub(pTxnIDAR:={ids(0)}, pOutJournalEntryRetList:=found, pOutReason:=reason), reason)
         Assert.Equal(ids(0), Assert.Single(found).Id)
     End Sub
+
+    <Fact>
+    Public Sub TimeActivityAdd_WithoutClassOrDepartment_SendsNoEmptyReferences()
+        Dim reason As String = "", added As TimeActivity = Nothing
+        q.TheDataService.Add(New Employee With {.DisplayName = "Ann Lee"})
+        Assert.True(q.AccountAddSub("Service Income", AccountTypeEnum.Income, pOutReason:=reason), reason)
+        Assert.True(q.ItemServiceAddSub("Consulting", "Consulting work", "100", "Service Income", pOutReason:=reason), reason)
+
+        Assert.True(QBAPIV3Cl.QBAPIdTimeActivityAddSub(#7/1/2024#, Nothing, Nothing, 2, 0, pRatePerHr:="50", pEmployee:="Ann Lee", pItem:="Consulting", pOutRetObj:=added, pOutReason:=reason), reason)
+        Assert.Null(added.ClassRef)
+        Assert.Null(added.DepartmentRef)
+    End Sub
 End Class
