@@ -240,7 +240,7 @@ Partial Public Class QBAPIV3Cl
                                 pBool = Not pOutRetObj Is Nothing
                             Catch ex As Exception
                                 pOutReason = "AB API Time Activity Add Sub Err="
-                                Dim pFMSException As Intuit.Ipp.Exception.IdsException = ex.InnerException
+                                Dim pFMSException As Intuit.Ipp.Exception.IdsException = TryCast(ex.InnerException, Intuit.Ipp.Exception.IdsException)
                                 If MyTesting Then
                                     Stop
                                 End If
