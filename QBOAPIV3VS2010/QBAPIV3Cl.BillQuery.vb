@@ -150,6 +150,14 @@ Partial Public Class QBAPIV3Cl
                     lSQL = lSQL & lCriteria & " MetaData.LastUpdatedTime <='" & Replace(Format(lDt, If(pModTimeTo = "", "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss")), " ", "T") & "' "
                     lCriteria = " AND "
                 End If
+            ElseIf Not String.IsNullOrEmpty(pName) Then
+                If lMaxResults = "" Then lMaxResults = QBOGetLimit
+                Dim lVendors As List(Of Vendor) = QBAPIVendorQuerySub(pName, pOutReason:=pOutReason)
+                If aIsNothingOrEmpty(lVendors, "") Then
+                    pOutReason = "Vendor not found " & pName & " " & pOutReason
+                    GoTo ExitQuery
+                End If
+                lSQL = "SELECT * FROM Bill WHERE VendorRef = '" & fnQryEscape(lVendors(0).Id) & "' "
             Else
                 If aIsNil(pName) AndAlso aIsNil(pId) AndAlso aIsNil(pDocNum) Then
                     lSQL = "SELECT * FROM Bill "
@@ -267,6 +275,14 @@ ExitQuery:
             ElseIf Not String.IsNullOrEmpty(pTxnDateFrom) OrElse Not String.IsNullOrEmpty(pTxnDateTo) Then
             ElseIf Not String.IsNullOrEmpty(pModDateFrom) OrElse Not String.IsNullOrEmpty(pModDateTo) Then
             ElseIf Not String.IsNullOrEmpty(pModTimeFrom) OrElse Not String.IsNullOrEmpty(pModTimeTo) Then
+            ElseIf Not String.IsNullOrEmpty(pName) Then
+                Dim lVendors As List(Of Vendor) = QBAPIVendorQuerySub(pName, pOutReason:=pOutReason)
+                If aIsNothingOrEmpty(lVendors, "") Then
+                    pOutReason = "Vendor not found " & pName & " " & pOutReason
+                    GoTo ExitQuery
+                End If
+                lSQL = lSQL & lWhere & " VendorRef = '" & fnQryEscape(lVendors(0).Id) & "' "
+                lWhere = " AND "
             Else
                 If aIsNil(pName) AndAlso aIsNil(pId) AndAlso aIsNil(pDocNum) Then
                     lSQL = "SELECT * FROM Bill "

@@ -112,4 +112,16 @@ Public Class CompanyStandInTests
         Assert.Null(added.ClassRef)
         Assert.Null(added.DepartmentRef)
     End Sub
+
+    <Fact>
+    Public Sub BillQuery_ByVendorNameOnly_ReturnsThatVendorsBills()
+        Dim reason As String = "", vendorIds As New List(Of String)
+        For Each name As String In {"Acme Supply", "Brown Tools"}
+            vendorIds.Add(q.TheDataService.Add(New Vendor With {.DisplayName = name}).Id)
+            q.TheDataService.Add(New Bill With {.VendorRef = New ReferenceType With {.Value = vendorIds.Last()}})
+        Next
+
+        Assert.Equal(vendorIds(1), Assert.Single(QBAPIV3Cl.QBAPIBillQuerySub(pName:="Brown Tools", pOutReason:=reason)).VendorRef.Value)
+        Assert.Equal(vendorIds(1), Assert.Single(QBAPIV3Cl.QBAPIBillQuerySubOld(pName:="Brown Tools", pOutReason:=reason)).VendorRef.Value)
+    End Sub
 End Class
