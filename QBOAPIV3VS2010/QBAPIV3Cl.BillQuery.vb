@@ -273,7 +273,23 @@ ExitQuery:
                 lSQL = lSQL & lWhere & " DocNumber IN (" & DocNumAdit & " ) "
                 lWhere = " AND "
             ElseIf Not String.IsNullOrEmpty(pTxnDateFrom) OrElse Not String.IsNullOrEmpty(pTxnDateTo) Then
+                If pTxnDateFrom <> "" Then
+                    lSQL = lSQL & lWhere & " TxnDate >='" & Format(CDate(pTxnDateFrom), "yyyy-MM-dd") & "' "
+                    lWhere = " AND "
+                End If
+                If pTxnDateTo <> "" Then
+                    lSQL = lSQL & lWhere & " TxnDate <='" & Format(CDate(pTxnDateTo), "yyyy-MM-dd") & "' "
+                    lWhere = " AND "
+                End If
             ElseIf Not String.IsNullOrEmpty(pModDateFrom) OrElse Not String.IsNullOrEmpty(pModDateTo) Then
+                If pModDateFrom <> "" Then
+                    lSQL = lSQL & lWhere & " MetaData.LastUpdatedTime >='" & Replace(Format(CDate(Trim(pModDateFrom & " " & pModTimeFrom)), If(pModTimeFrom = "", "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss")), " ", "T") & "' "
+                    lWhere = " AND "
+                End If
+                If pModDateTo <> "" Then
+                    lSQL = lSQL & lWhere & " MetaData.LastUpdatedTime <='" & Replace(Format(CDate(Trim(pModDateTo & " " & pModTimeTo)), If(pModTimeTo = "", "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss")), " ", "T") & "' "
+                    lWhere = " AND "
+                End If
             ElseIf Not String.IsNullOrEmpty(pModTimeFrom) OrElse Not String.IsNullOrEmpty(pModTimeTo) Then
             ElseIf Not String.IsNullOrEmpty(pName) Then
                 Dim lVendors As List(Of Vendor) = QBAPIVendorQuerySub(pName, pOutReason:=pOutReason)
