@@ -520,7 +520,7 @@ GetOut:
 
         If TaxRateNmAR Is Nothing Then
 
-            V = QBAPITaxCodeQuerySub("", Nothing, pOutReason)
+            V = QBAPITaxRateQuerySub("", Nothing, pOutReason)
 
             If aIsNothingOrEmpty(V, "") Then
 
@@ -533,7 +533,7 @@ GetOut:
             End If
         End If
 
-        pOutNdx = Array.IndexOf(TaxRateNmAR, pId)
+        pOutNdx = Array.IndexOf(TaxRateIdAR, pId)
 
         If pOutNdx > -1 Then
 

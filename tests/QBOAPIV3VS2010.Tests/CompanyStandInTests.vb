@@ -125,4 +125,11 @@ Public Class CompanyStandInTests
         Assert.Equal(vendorIds(1), Assert.Single(QBAPIV3Cl.QBAPIBillQuerySubOld(pName:="Brown Tools", pOutReason:=reason)).VendorRef.Value)
         Assert.Equal(vendorIds(1), Assert.Single(QBAPIV3Cl.QBAPIBillQuerySubOld(pTxnDateFrom:="08/01/2024", pOutReason:=reason)).VendorRef.Value)
     End Sub
+
+    <Fact>
+    Public Sub GetTaxRateNameFromId_LoadsTheRatesAndFindsTheRateById()
+        Dim rateId As String = q.TheDataService.Add(New TaxRate With {.Name = "County Tax", .Active = True, .RateValue = 2.5D}).Id
+        QBAPIV3Cl.TaxRateNmAR = Nothing
+        Assert.Equal("COUNTY TAX", New QBAPIV3Cl().GetTaxRateNameFromId(rateId))
+    End Sub
 End Class
