@@ -32,6 +32,7 @@ Partial Public Class QBAPIV3Cl
         Dim lGotName As String = pName
         Dim lGotId As String = pId
         Dim lSQL As String = Nothing
+        Dim lWhere As String = " WHERE "
         Dim lCollection As Object
         Dim lOutList As Object
         Dim lQS As QueryService(Of RefundReceipt)
@@ -49,7 +50,32 @@ Partial Public Class QBAPIV3Cl
         lOutList = Nothing
 
         If pId = "" AndAlso pDocNum = "" Then
-            lSQL = "SELECT * FROM RefundReceipt  MaxResults 1000 "
+            lSQL = "SELECT * FROM RefundReceipt "
+            If pName <> "" Then
+                QBAPICustomerQuerySub(pName, pOutId:=lGotId)
+                If lGotId = "" Then
+                    pOutReason = "Customer not found " & pName
+                    Return lOutObjs
+                End If
+                lSQL = lSQL & lWhere & " CustomerRef = '" & lGotId & "' "
+                lWhere = " AND "
+            End If
+            If pTxnDateFrom <> "" Then
+                lSQL = lSQL & lWhere & " TxnDate >='" & Format(CDate(pTxnDateFrom), "yyyy-MM-dd") & "' "
+                lWhere = " AND "
+            End If
+            If pTxnDateTo <> "" Then
+                lSQL = lSQL & lWhere & " TxnDate <='" & Format(CDate(pTxnDateTo), "yyyy-MM-dd") & "' "
+                lWhere = " AND "
+            End If
+            If pModDateFrom <> "" Then
+                lSQL = lSQL & lWhere & " MetaData.LastUpdatedTime >='" & Replace(Format(CDate(Trim(pModDateFrom & " " & pModTimeFrom)), If(pModTimeFrom = "", "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss")), " ", "T") & "' "
+                lWhere = " AND "
+            End If
+            If pModDateTo <> "" Then
+                lSQL = lSQL & lWhere & " MetaData.LastUpdatedTime <='" & Replace(Format(CDate(Trim(pModDateTo & " " & pModTimeTo)), If(pModTimeTo = "", "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss")), " ", "T") & "' "
+            End If
+            lSQL = lSQL & " MaxResults 1000 "
             pOutCollection = lQS.ExecuteIdsQuery(lSQL)
 
             If pOutCollection Is Nothing Then

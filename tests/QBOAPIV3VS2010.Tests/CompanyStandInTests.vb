@@ -132,4 +132,16 @@ Public Class CompanyStandInTests
         QBAPIV3Cl.TaxRateNmAR = Nothing
         Assert.Equal("COUNTY TAX", New QBAPIV3Cl().GetTaxRateNameFromId(rateId))
     End Sub
+
+    <Fact>
+    Public Sub RefundReceiptQuery_ByCustomerNameOrDateOnly_ReturnsOnlyThoseReceipts()
+        Dim reason As String = "", customerIds As New List(Of String)
+        For Each name As String In {"Smith Co", "Jones Co"}
+            customerIds.Add(q.TheDataService.Add(New Customer With {.DisplayName = name}).Id)
+            q.TheDataService.Add(New RefundReceipt With {.CustomerRef = New ReferenceType With {.Value = customerIds.Last()}, .TxnDate = #6/1/2024#.AddMonths(customerIds.Count), .TxnDateSpecified = True})
+        Next
+
+        Assert.Equal(customerIds(1), Assert.Single(QBAPIV3Cl.QBAPIRefundReceiptQuerySub(pName:="Jones Co", pOutReason:=reason)).CustomerRef.Value)
+        Assert.Equal(customerIds(0), Assert.Single(QBAPIV3Cl.QBAPIRefundReceiptQuerySub(pTxnDateTo:="07/15/2024", pOutReason:=reason)).CustomerRef.Value)
+    End Sub
 End Class
