@@ -124,6 +124,16 @@ Partial Public Class QBAPIV3Cl
                     theQBSQL = "SELECT * FROM Invoice WHERE ID IN (" & theIDList & ")"
 
                 End If
+            Else
+                theQBSQL = "SELECT * FROM Invoice "
+                If String.IsNullOrEmpty(pModDateFrom) = False Then
+                    theQBSQL = theQBSQL & theWhere & " MetaData.LastUpdatedTime >='" & Replace(Format(CDate(Trim(pModDateFrom & " " & pModTimeFrom)), If(pModTimeFrom = "", "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss")), " ", "T") & "' "
+                    theWhere = " AND "
+                End If
+                If String.IsNullOrEmpty(pModDateTo) = False Then
+                    theQBSQL = theQBSQL & theWhere & " MetaData.LastUpdatedTime <='" & Replace(Format(CDate(Trim(pModDateTo & " " & pModTimeTo)), If(pModTimeTo = "", "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss")), " ", "T") & "' "
+                    theWhere = " AND "
+                End If
             End If
 
             If QBSQLLimit <> "" Then
@@ -299,6 +309,16 @@ Quit:
                     theQBSQL = "SELECT * FROM Payment WHERE ID IN (" & theIDList & ")"
                     theWhereStr = " AND "
 
+                End If
+            Else
+                theQBSQL = "SELECT * FROM Payment "
+                If String.IsNullOrEmpty(pModDateFrom) = False Then
+                    theQBSQL = theQBSQL & theWhereStr & " MetaData.LastUpdatedTime >='" & Replace(Format(CDate(Trim(pModDateFrom & " " & pModTimeFrom)), If(pModTimeFrom = "", "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss")), " ", "T") & "' "
+                    theWhereStr = " AND "
+                End If
+                If String.IsNullOrEmpty(pModDateTo) = False Then
+                    theQBSQL = theQBSQL & theWhereStr & " MetaData.LastUpdatedTime <='" & Replace(Format(CDate(Trim(pModDateTo & " " & pModTimeTo)), If(pModTimeTo = "", "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss")), " ", "T") & "' "
+                    theWhereStr = " AND "
                 End If
             End If
             If pPaidStatus = enPaidStatus.psNotPaidOnly Then

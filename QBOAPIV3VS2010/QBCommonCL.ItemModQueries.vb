@@ -229,8 +229,10 @@ doItemInventoryCommonErr:
                       pFromTxnDate, _
                       pToTxnDate, _
                       pFromModDate, _
+                      pFromModTime, _
+                      pToModDate, _
                       pToModTime, _
-                      Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, _
+                      Nothing, Nothing, Nothing, Nothing, Nothing, _
                       QBAPIV3Cl.enPaidStatus.All, _
                       "", _
                       "", _

@@ -144,4 +144,17 @@ Public Class CompanyStandInTests
         Assert.Equal(customerIds(1), Assert.Single(QBAPIV3Cl.QBAPIRefundReceiptQuerySub(pName:="Jones Co", pOutReason:=reason)).CustomerRef.Value)
         Assert.Equal(customerIds(0), Assert.Single(QBAPIV3Cl.QBAPIRefundReceiptQuerySub(pTxnDateTo:="07/15/2024", pOutReason:=reason)).CustomerRef.Value)
     End Sub
+
+    <Fact>
+    Public Sub InvoiceAndPaymentQuery_ByModifiedDateOnly_FilterOnTheLastUpdate()
+        Dim reason As String = "", today As String = Date.Today.ToString("MM/dd/yyyy"), yesterday As String = Date.Today.AddDays(-1).ToString("MM/dd/yyyy")
+        Dim custId As String = q.TheDataService.Add(New Customer With {.DisplayName = "Smith Co"}).Id
+        q.TheDataService.Add(New Invoice With {.CustomerRef = New ReferenceType With {.Value = custId}})
+        q.TheDataService.Add(New Payment With {.CustomerRef = New ReferenceType With {.Value = custId}, .TotalAmt = 5D, .TotalAmtSpecified = True})
+
+        Assert.Single(QBAPIV3Cl.QBAPIInvoiceQuerySub(pModDateFrom:=today, pModDateTo:=today, pOutReason:=reason))
+        Assert.Empty(QBAPIV3Cl.QBAPIInvoiceQuerySub(pModDateTo:=yesterday, pOutReason:=reason))
+        Assert.True(q.ReceivePaymentQuerySub(pFromModDate:=today, pToModDate:=today, pOutReason:=reason), reason)
+        Assert.False(q.ReceivePaymentQuerySub(pFromModDate:=yesterday, pToModDate:=yesterday, pOutReason:=reason))
+    End Sub
 End Class
