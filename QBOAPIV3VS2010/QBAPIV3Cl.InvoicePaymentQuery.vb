@@ -110,7 +110,7 @@ Partial Public Class QBAPIV3Cl
                     theWhere = " AND "
                 End If
             ElseIf String.IsNullOrEmpty(pModDateFrom) AndAlso String.IsNullOrEmpty(pModDateTo) AndAlso String.IsNullOrEmpty(pModTimeFrom) AndAlso String.IsNullOrEmpty(pModTimeTo) Then
-                If String.IsNullOrEmpty(pName) AndAlso String.IsNullOrEmpty(pId) AndAlso String.IsNullOrEmpty(pDocNum) Then
+                If String.IsNullOrEmpty(pName) AndAlso String.IsNullOrEmpty(pId) AndAlso String.IsNullOrEmpty(pDocNum) AndAlso pIDAR Is Nothing Then
                     theQBSQL = "SELECT * FROM Invoice  "
                     If pPaidStatus = enPaidStatus.psNotPaidOnly Then
                         theQBSQL = theQBSQL & theWhereStr & "Balance > '0' "
@@ -123,6 +123,13 @@ Partial Public Class QBAPIV3Cl
                     theIDList = Join(pIDAR, ",")
                     theQBSQL = "SELECT * FROM Invoice WHERE ID IN (" & theIDList & ")"
 
+                Else
+                    If pNameId = "" Then QBAPICustomerQuerySub(pName, pOutId:=pNameId)
+                    If pNameId = "" Then
+                        pOutReason = "Customer not found " & pName
+                        GoTo Quit
+                    End If
+                    theQBSQL = "SELECT * FROM Invoice WHERE CustomerRef = '" & pNameId.Replace("'", "\'") & "' "
                 End If
             Else
                 theQBSQL = "SELECT * FROM Invoice "
@@ -295,7 +302,7 @@ Quit:
                     theWhere = " AND "
                 End If
             ElseIf String.IsNullOrEmpty(pModDateFrom) AndAlso String.IsNullOrEmpty(pModDateTo) AndAlso String.IsNullOrEmpty(pModTimeFrom) AndAlso String.IsNullOrEmpty(pModTimeTo) Then
-                If String.IsNullOrEmpty(pName) AndAlso String.IsNullOrEmpty(pId) AndAlso String.IsNullOrEmpty(pDocNum) Then
+                If String.IsNullOrEmpty(pName) AndAlso String.IsNullOrEmpty(pId) AndAlso String.IsNullOrEmpty(pDocNum) AndAlso pIDAR Is Nothing Then
                     theQBSQL = "SELECT * FROM Payment  "
                     If pPaidStatus = enPaidStatus.psNotPaidOnly Then
                         theQBSQL = theQBSQL & theWhereStr & "Balance > '0' "
@@ -309,6 +316,14 @@ Quit:
                     theQBSQL = "SELECT * FROM Payment WHERE ID IN (" & theIDList & ")"
                     theWhereStr = " AND "
 
+                Else
+                    If pNameId = "" Then QBAPICustomerQuerySub(pName, pOutId:=pNameId)
+                    If pNameId = "" Then
+                        pOutReason = "Customer not found " & pName
+                        GoTo Quit
+                    End If
+                    theQBSQL = "SELECT * FROM Payment WHERE CustomerRef = '" & pNameId.Replace("'", "\'") & "' "
+                    theWhereStr = " AND "
                 End If
             Else
                 theQBSQL = "SELECT * FROM Payment "

@@ -157,4 +157,19 @@ Public Class CompanyStandInTests
         Assert.True(q.ReceivePaymentQuerySub(pFromModDate:=today, pToModDate:=today, pOutReason:=reason), reason)
         Assert.False(q.ReceivePaymentQuerySub(pFromModDate:=yesterday, pToModDate:=yesterday, pOutReason:=reason))
     End Sub
+
+    <Fact>
+    Public Sub InvoiceAndPaymentQuery_ByCustomerNameOrIdListOnly_ReturnOnlyThose()
+        Dim reason As String = "", customerIds As New List(Of String), invoiceIds As New List(Of String)
+        For Each name As String In {"Smith Co", "Jones Co"}
+            customerIds.Add(q.TheDataService.Add(New Customer With {.DisplayName = name}).Id)
+            invoiceIds.Add(q.TheDataService.Add(New Invoice With {.CustomerRef = New ReferenceType With {.Value = customerIds.Last()}}).Id)
+        Next
+        q.TheDataService.Add(New Payment With {.CustomerRef = New ReferenceType With {.Value = customerIds(0)}, .TotalAmt = 5D, .TotalAmtSpecified = True})
+
+        Assert.Equal(customerIds(1), Assert.Single(QBAPIV3Cl.QBAPIInvoiceQuerySub(pName:="Jones Co", pOutReason:=reason)).CustomerRef.Value)
+        Assert.Equal(invoiceIds(0), Assert.Single(QBAPIV3Cl.QBAPIInvoiceQuerySub(pIDAR:={invoiceIds(0)}, pOutReason:=reason)).Id)
+        Assert.Single(QBAPIV3Cl.QBAPIPaymentQuerySub(pName:="Smith Co", pOutReason:=reason))
+        Assert.Empty(QBAPIV3Cl.QBAPIPaymentQuerySub(pName:="Jones Co", pOutReason:=reason))
+    End Sub
 End Class
