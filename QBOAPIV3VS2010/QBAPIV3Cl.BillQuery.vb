@@ -74,15 +74,15 @@ Partial Public Class QBAPIV3Cl
             ElseIf (pIDAR IsNot Nothing) Then
                 If lMaxResults = "" Then lMaxResults = QBOGetLimit
                 For Each lID In pIDAR
-                    If lSQL = "" Then lSQL = "SELECT * FROM Bill "
+                    If lSQL = "" Then lSQL = "SELECT * FROM Bill WHERE Id IN ("
                     If lID <> "" Then
-                        lSQL = lSQL & lCriteria & " Id= '" & fnQryEscape(lID) & "',"
-                        lCriteria = " OR "
+                        lSQL = lSQL & If(lSQL.EndsWith("("), "", ",") & "'" & fnQryEscape(lID) & "',"
                     End If
                     If lSQL.EndsWith(",") Then
                         lSQL = Left(lSQL, lSQL.Length - 1)
                     End If
                 Next
+                lSQL = lSQL & ") "
             ElseIf Not String.IsNullOrEmpty(pDocNum) Then
                 lSQL = "SELECT * FROM Bill WHERE DocNumber = '" & fnQryEscape(pDocNum) & "' "
                 If lMaxResults = "" Then lMaxResults = QBOGetLimit

@@ -114,16 +114,17 @@ Public Class CompanyStandInTests
     End Sub
 
     <Fact>
-    Public Sub BillQuery_ByVendorNameOrDateOnly_ReturnsThatVendorsBills()
-        Dim reason As String = "", vendorIds As New List(Of String)
+    Public Sub BillQuery_ByVendorNameDateOrIdListOnly_ReturnsThoseBills()
+        Dim reason As String = "", vendorIds As New List(Of String), billIds As New List(Of String)
         For Each name As String In {"Acme Supply", "Brown Tools"}
             vendorIds.Add(q.TheDataService.Add(New Vendor With {.DisplayName = name}).Id)
-            q.TheDataService.Add(New Bill With {.VendorRef = New ReferenceType With {.Value = vendorIds.Last()}, .TxnDate = #6/1/2024#.AddMonths(vendorIds.Count), .TxnDateSpecified = True})
+            billIds.Add(q.TheDataService.Add(New Bill With {.VendorRef = New ReferenceType With {.Value = vendorIds.Last()}, .TxnDate = #6/1/2024#.AddMonths(vendorIds.Count), .TxnDateSpecified = True}).Id)
         Next
 
         Assert.Equal(vendorIds(1), Assert.Single(QBAPIV3Cl.QBAPIBillQuerySub(pName:="Brown Tools", pOutReason:=reason)).VendorRef.Value)
         Assert.Equal(vendorIds(1), Assert.Single(QBAPIV3Cl.QBAPIBillQuerySubOld(pName:="Brown Tools", pOutReason:=reason)).VendorRef.Value)
         Assert.Equal(vendorIds(1), Assert.Single(QBAPIV3Cl.QBAPIBillQuerySubOld(pTxnDateFrom:="08/01/2024", pOutReason:=reason)).VendorRef.Value)
+        Assert.Equal(billIds, QBAPIV3Cl.QBAPIBillQuerySub(pIDAR:=billIds.ToArray(), pOutReason:=reason).Select(Function(b) b.Id))
     End Sub
 
     <Fact>
