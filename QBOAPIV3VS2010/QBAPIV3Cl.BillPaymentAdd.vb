@@ -177,6 +177,7 @@ Partial Public Class QBAPIV3Cl
             Dim CheckPayment As New CheckPayment
             CheckPayment.BankName = pAccntBank
             QBSetVal(CheckPayment.CheckNum, pDocNum, False, False, False, True, False, "")
+            BillPaymentCheck.CheckDetail = CheckPayment
             If pPrintStatus > -1 Then
                 BillPaymentCheck.PrintStatus = pPrintStatus
                 BillPaymentCheck.PrintStatusSpecified = True

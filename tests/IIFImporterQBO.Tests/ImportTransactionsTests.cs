@@ -168,6 +168,24 @@ namespace IIFImporterQBO.Tests
         }
 
         [Fact]
+        public void PreDoIt_BillPaymentByCheck_KeepsItsCheckNumber()
+        {
+            string iif = Lists +
+                "TRNS|BILL|07/03/2024|Accounts Payable|Acme Supply|-80.00|B-78|Paper\r\n" +
+                "SPL|BILL|07/03/2024|Rent||80.00||Paper|||\r\n" +
+                "ENDTRNS\r\n" +
+                "TRNS|BILLPMT|07/12/2024|Checking|Acme Supply|-80.00|5001|\r\n" +
+                "SPL|BILLPMT|07/12/2024|Accounts Payable|Acme Supply|80.00|B-78|||\r\n" +
+                "ENDTRNS\r\n";
+
+            Assert.True(ImportFile("billpmt.iif", iif));
+
+            BillPaymentCheck check = (BillPaymentCheck)Assert.Single(Stored<BillPayment>()).AnyIntuitObject;
+            Assert.Equal("Checking", check.BankAccountRef.name);
+            Assert.Equal("5001", check.CheckDetail?.CheckNum);
+        }
+
+        [Fact]
         public void PreDoIt_InvoiceWithUnknownItem_IsLoggedAndWrittenAsRejected_TheOthersGoIn()
         {
             int errorsBefore = File.Exists(CommonM.TheErrFFN ?? "") ? File.ReadAllLines(CommonM.TheErrFFN).Length : 0;

@@ -163,6 +163,7 @@ namespace Intuit.Ipp.Data
     public class BillPaymentCheck
     {
         public ReferenceType BankAccountRef { get; set; }
+        public CheckPayment CheckDetail { get; set; }
         public PhysicalAddress PayeeAddr { get; set; }
         public PrintStatusEnum PrintStatus { get; set; }
         [XmlIgnore]
