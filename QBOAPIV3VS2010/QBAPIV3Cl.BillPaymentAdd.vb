@@ -187,6 +187,7 @@ Partial Public Class QBAPIV3Cl
 
             If pAddrAR IsNot Nothing Then
                 iAD = 0
+                BillPaymentCheck.PayeeAddr = New Intuit.Ipp.Data.PhysicalAddress
                 BillPaymentCheck.PayeeAddr.Line1 = pAddrAR(iAD)
                 iAD += 1
                 BillPaymentCheck.PayeeAddr.Line2 = pAddrAR(iAD)

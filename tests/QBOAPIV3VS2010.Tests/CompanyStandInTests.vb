@@ -173,4 +173,13 @@ Public Class CompanyStandInTests
         Assert.Single(QBAPIV3Cl.QBAPIPaymentQuerySub(pName:="Smith Co", pOutReason:=reason))
         Assert.Empty(QBAPIV3Cl.QBAPIPaymentQuerySub(pName:="Jones Co", pOutReason:=reason))
     End Sub
+
+    <Fact>
+    Public Sub BillPaymentByCheck_WithAPayeeAddress_IsBuiltWithIt()
+        Dim reason As String = "", bp As BillPayment = Nothing, addr(16) As String
+        addr(0) = "12 Main St" : addr(13) = "Springfield"
+        Assert.True(QBAPIV3Cl.QBAPIBillPaymentAddSub(bp, BillPaymentTypeEnum.Check, "80", "Acme Supply", "1", "Checking", "2", "Accounts Payable", "3", pAddrAR:=addr, pOutReason:=reason), reason)
+        Dim check As BillPaymentCheck = DirectCast(bp.AnyIntuitObject, BillPaymentCheck)
+        Assert.Equal({"12 Main St", "Springfield"}, {check.PayeeAddr.Line1, check.PayeeAddr.City})
+    End Sub
 End Class
