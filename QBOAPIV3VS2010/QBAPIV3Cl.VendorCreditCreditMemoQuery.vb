@@ -52,7 +52,7 @@ Partial Public Class QBAPIV3Cl
         'default values, used when parameter is not filled in 
 
         vRangeReques = (pId = "" AndAlso pDocNum = "")
-        vLimit = " "
+        vLimit = ""
 
         fnDebug("AB API Credit Memo Query Sub Entered" _
                 & " name=" & pName _
@@ -290,7 +290,7 @@ GetOut:
         pOutRetObj = Nothing
         Dim vList As Generic.List(Of Intuit.Ipp.Data.CreditMemo) = New Generic.List(Of Intuit.Ipp.Data.CreditMemo)
         'default values, used when parameter is not filled in 
-        vLimit = " "
+        vLimit = ""
 
         'Do the following queries:
         'Individual CreditMemo query
@@ -324,12 +324,12 @@ GetOut:
         If Not String.IsNullOrEmpty(pId) Then
 
             sSQL = "SELECT * FROM CreditMemo WHERE Id = '" & pId.Replace("'", "\'") & "' "
-            vLimit = " MaxResults 2 "
+            vLimit = "2"
 
         ElseIf Not String.IsNullOrEmpty(pDocNum) Then
 
             sSQL = "SELECT * FROM CreditMemo WHERE DocNumber = '" & pDocNum.Replace("'", "\'") & "' "
-            vLimit = " MaxResults 1000"
+            vLimit = "1000"
 
 
         ElseIf Not String.IsNullOrEmpty(pTxnDateFrom) OrElse Not String.IsNullOrEmpty(pTxnDateTo) Then
@@ -373,7 +373,7 @@ GetOut:
             End If
 
             sSQL = "SELECT * FROM CreditMemo "
-            vLimit = " MaxResults = 1000"
+            vLimit = "1000"
 
         Else
 

@@ -58,17 +58,32 @@ Public Class CompanyStandInTests
     End Sub
 
     <Fact>
-    Public Sub CreditMemoQuery_ByDateAndOpenState_ReturnsOnlyTheOpenMemos()
+    Public Sub CreditMemoQuery_ByDateDocNumberOrOpenState_ReturnsOnlyTheOpenMemo()
         Dim reason As String = "", custId As String = "", col As Collection = Nothing
         Assert.True(q.CustomerAddSub("Smith Co", pOutReason:=reason), reason)
         Assert.True(q.CustomerQuerySub("Smith Co", pOutListID:=custId, pOutReason:=reason), reason)
         For Each amount As Decimal In {25D, 0D}
-            q.TheDataService.Add(New CreditMemo With {.CustomerRef = New ReferenceType With {.Value = custId}, .TxnDate = #7/1/2024#, .TxnDateSpecified = True,
+            q.TheDataService.Add(New CreditMemo With {.DocNumber = "CM-" & amount, .CustomerRef = New ReferenceType With {.Value = custId}, .TxnDate = #7/1/2024#, .TxnDateSpecified = True,
                 .Line = {New Line With {.Amount = amount, .AmountSpecified = True, .DetailType = LineDetailTypeEnum.DescriptionOnly, .DetailTypeSpecified = True}}})
         Next
 
         Assert.True(q.CreditMemoQuerySub(pFromTxnDate:="06/01/2024", pOpenedStr:="N", pDoCollection:=True, pCol:=col, pOutReason:=reason), reason)
         Assert.Equal(25D, DirectCast(Assert.Single(col.Cast(Of Object)()), CreditMemo).Balance)
+        Assert.True(q.CreditMemoQuerySub(pRefNo:="CM-25", pDoCollection:=True, pCol:=col, pOutReason:=reason), reason)
+        Assert.Equal(25D, DirectCast(Assert.Single(col.Cast(Of Object)()), CreditMemo).Balance)
+        Assert.True(q.CreditMemoQuerySub(pOpenedStr:="N", pDoCollection:=True, pCol:=col, pOutReason:=reason), reason)
+        Assert.Equal("CM-25", DirectCast(Assert.Single(col.Cast(Of Object)()), CreditMemo).DocNumber)
+    End Sub
+
+    <Fact>
+    Public Sub VendorCreditQuery_ByDocNumber_FindsTheCredit()
+        Dim reason As String = "", col As Collection = Nothing
+        For Each amount As Decimal In {25D, 0D}
+            q.TheDataService.Add(New VendorCredit With {.DocNumber = "VC-" & amount, .Line = {New Line With {.Amount = amount, .AmountSpecified = True, .DetailType = LineDetailTypeEnum.DescriptionOnly, .DetailTypeSpecified = True}}})
+        Next
+
+        Assert.True(q.VendorCreditQuerySub(pRefNo:="VC-25", pDoCollection:=True, pCol:=col, pOutReason:=reason), reason)
+        Assert.Equal(25D, DirectCast(Assert.Single(col.Cast(Of Object)()), VendorCredit).Balance)
     End Sub
 
     <Fact>
