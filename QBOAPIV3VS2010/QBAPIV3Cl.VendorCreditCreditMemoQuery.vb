@@ -176,15 +176,16 @@ Partial Public Class QBAPIV3Cl
                 End If
 
             ElseIf aIsNil(pName) AndAlso aIsNil(pId) AndAlso aIsNil(pDocNum) Then
-                sSQL = "SELECT * FROM VendorCredit  MaxResults 1000 "
+                sSQL = "SELECT * FROM VendorCredit "
 
                 If pPaidStatus <> enPaidStatus.psAll Then
                     If pPaidStatus = enPaidStatus.psPaidOnly Then
-                        sSQL = sSQL & " AND Balance = 0 "
+                        sSQL = sSQL & pDate & " Balance = 0 "
                     ElseIf pPaidStatus = enPaidStatus.psNotPaidOnly Then
-                        sSQL = sSQL & " AND Balance <> 0 "
+                        sSQL = sSQL & pDate & " Balance <> 0 "
                     End If
                 End If
+                sSQL = sSQL & " MaxResults 1000 "
 
             End If
 

@@ -118,7 +118,7 @@ Err_Renamed:
 
         VendorCreditRetList = QBAPIV3Cl.QBAPIVendorCreditQuerySub(pName, pTxnID,
     pRefNo, pFromTxnDate, pToTxnDate, pFromModDate, pFromModTime,
-    pToModDate, pToModTime, Nothing, Nothing, Nothing, Nothing, QBAPIV3Cl.enPaidStatus.psAll,
+    pToModDate, pToModTime, Nothing, Nothing, Nothing, Nothing, CType(pPaidStatus, QBAPIV3Cl.enPaidStatus),
                                  "", "", Nothing, pOutReason)
 
 

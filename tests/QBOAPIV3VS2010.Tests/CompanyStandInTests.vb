@@ -76,7 +76,7 @@ Public Class CompanyStandInTests
     End Sub
 
     <Fact>
-    Public Sub VendorCreditQuery_ByDocNumber_FindsTheCredit()
+    Public Sub VendorCreditQuery_ByDocNumberOrUnpaid_FindsTheCredit()
         Dim reason As String = "", col As Collection = Nothing
         For Each amount As Decimal In {25D, 0D}
             q.TheDataService.Add(New VendorCredit With {.DocNumber = "VC-" & amount, .Line = {New Line With {.Amount = amount, .AmountSpecified = True, .DetailType = LineDetailTypeEnum.DescriptionOnly, .DetailTypeSpecified = True}}})
@@ -84,6 +84,8 @@ Public Class CompanyStandInTests
 
         Assert.True(q.VendorCreditQuerySub(pRefNo:="VC-25", pDoCollection:=True, pCol:=col, pOutReason:=reason), reason)
         Assert.Equal(25D, DirectCast(Assert.Single(col.Cast(Of Object)()), VendorCredit).Balance)
+        Assert.True(q.VendorCreditQuerySub(pPaidStatus:=QBCommonCL.enPaidStatus.psNotPaidOnly, pDoCollection:=True, pCol:=col, pOutReason:=reason), reason)
+        Assert.Equal("VC-25", DirectCast(Assert.Single(col.Cast(Of Object)()), VendorCredit).DocNumber)
     End Sub
 
     <Fact>
