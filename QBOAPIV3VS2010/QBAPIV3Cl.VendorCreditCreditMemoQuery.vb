@@ -325,11 +325,13 @@ GetOut:
         If Not String.IsNullOrEmpty(pId) Then
 
             sSQL = "SELECT * FROM CreditMemo WHERE Id = '" & pId.Replace("'", "\'") & "' "
+            pDate = " AND "
             vLimit = "2"
 
         ElseIf Not String.IsNullOrEmpty(pDocNum) Then
 
             sSQL = "SELECT * FROM CreditMemo WHERE DocNumber = '" & pDocNum.Replace("'", "\'") & "' "
+            pDate = " AND "
             vLimit = "1000"
 
 

@@ -69,7 +69,7 @@ Public Class CompanyStandInTests
 
         Assert.True(q.CreditMemoQuerySub(pFromTxnDate:="06/01/2024", pOpenedStr:="N", pDoCollection:=True, pCol:=col, pOutReason:=reason), reason)
         Assert.Equal(25D, DirectCast(Assert.Single(col.Cast(Of Object)()), CreditMemo).Balance)
-        Assert.True(q.CreditMemoQuerySub(pRefNo:="CM-25", pDoCollection:=True, pCol:=col, pOutReason:=reason), reason)
+        Assert.True(q.CreditMemoQuerySub(pRefNo:="CM-25", pOpenedStr:="N", pDoCollection:=True, pCol:=col, pOutReason:=reason), reason)
         Assert.Equal(25D, DirectCast(Assert.Single(col.Cast(Of Object)()), CreditMemo).Balance)
         Assert.True(q.CreditMemoQuerySub(pOpenedStr:="N", pDoCollection:=True, pCol:=col, pOutReason:=reason), reason)
         Assert.Equal("CM-25", DirectCast(Assert.Single(col.Cast(Of Object)()), CreditMemo).DocNumber)
