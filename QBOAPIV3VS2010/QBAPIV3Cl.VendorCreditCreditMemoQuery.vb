@@ -366,6 +366,32 @@ GetOut:
         ElseIf Not String.IsNullOrEmpty(pModDateFrom) OrElse Not String.IsNullOrEmpty(pModDateTo) _
            OrElse Not String.IsNullOrEmpty(pModTimeFrom) OrElse Not String.IsNullOrEmpty(pModTimeTo) Then
 
+            vLimit = QBOGetLimit
+
+            If sSQL = "" Then
+                sSQL = "SELECT * FROM CreditMemo "
+            End If
+            If pModDateFrom <> "" Then
+                If Not IsDate(pModDateFrom) Then
+                    pOutReason = "Date From is not a proper date " & pModDateFrom
+                    GoTo GetOut
+                Else
+                    vSQLFromDate = Trim(pModDateFrom & " " & pModTimeFrom)
+                End If
+                sSQL = sSQL & pDate & " MetaData.LastUpdatedTime >='" & Replace(Format(vSQLFromDate, If(pModTimeFrom = "", "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss")), " ", "T") & "' "
+                pDate = " AND "
+            End If
+            If pModDateTo <> "" Then
+                If Not IsDate(pModDateTo) Then
+                    pOutReason = "Date To is not a proper date " & pModDateTo
+                    GoTo GetOut
+                Else
+                    vSQLToDate = Trim(pModDateTo & " " & pModTimeTo)
+                End If
+                sSQL = sSQL & pDate & " MetaData.LastUpdatedTime <='" & Replace(Format(vSQLToDate, If(pModTimeTo = "", "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss")), " ", "T") & "' "
+                pDate = " AND "
+            End If
+
         ElseIf String.IsNullOrEmpty(pName) AndAlso String.IsNullOrEmpty(pId) AndAlso String.IsNullOrEmpty(pDocNum) Then
 
             If ThisIsAWebApp Then

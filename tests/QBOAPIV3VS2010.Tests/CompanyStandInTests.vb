@@ -58,7 +58,7 @@ Public Class CompanyStandInTests
     End Sub
 
     <Fact>
-    Public Sub CreditMemoQuery_ByDateDocNumberOrOpenState_ReturnsOnlyTheOpenMemo()
+    Public Sub CreditMemoQuery_ByDatesDocNumberOrOpenState_ReturnsOnlyTheOpenMemo()
         Dim reason As String = "", custId As String = "", col As Collection = Nothing
         Assert.True(q.CustomerAddSub("Smith Co", pOutReason:=reason), reason)
         Assert.True(q.CustomerQuerySub("Smith Co", pOutListID:=custId, pOutReason:=reason), reason)
@@ -72,6 +72,8 @@ Public Class CompanyStandInTests
         Assert.True(q.CreditMemoQuerySub(pRefNo:="CM-25", pOpenedStr:="N", pDoCollection:=True, pCol:=col, pOutReason:=reason), reason)
         Assert.Equal(25D, DirectCast(Assert.Single(col.Cast(Of Object)()), CreditMemo).Balance)
         Assert.True(q.CreditMemoQuerySub(pOpenedStr:="N", pDoCollection:=True, pCol:=col, pOutReason:=reason), reason)
+        Assert.Equal("CM-25", DirectCast(Assert.Single(col.Cast(Of Object)()), CreditMemo).DocNumber)
+        Assert.True(q.CreditMemoQuerySub(pFromModDate:=Date.Today.AddDays(-1).ToString("yyyy-MM-dd"), pOpenedStr:="N", pDoCollection:=True, pCol:=col, pOutReason:=reason), reason)
         Assert.Equal("CM-25", DirectCast(Assert.Single(col.Cast(Of Object)()), CreditMemo).DocNumber)
     End Sub
 
