@@ -208,7 +208,7 @@ LocalError:
                             Optional ByVal pIncludedElements As String = "FullyQualifiedName,Name,Desc,AccountType,IsActive,ParentRef,ListID",
                             Optional ByVal pUseIncludedElements As Boolean = True,
                             Optional ByVal pDoCol As Boolean = True, Optional ByVal pListID As String = "", Optional ByVal pAddToCol As Boolean = False,
-                                   Optional ByVal pOutListID As String = "", Optional ByVal pOutEditSequence As String = "", Optional ByVal pActiveStr As String = "true",
+                                   Optional ByRef pOutListID As String = "", Optional ByRef pOutEditSequence As String = "", Optional ByVal pActiveStr As String = "true",
                                     Optional ByRef pOutReason As String = "") As Boolean
 
         Dim vRet As Boolean

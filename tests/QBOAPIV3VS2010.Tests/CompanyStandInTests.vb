@@ -201,4 +201,13 @@ Public Class CompanyStandInTests
         Dim check As BillPaymentCheck = DirectCast(bp.AnyIntuitObject, BillPaymentCheck)
         Assert.Equal({"12 Main St", "Springfield"}, {check.PayeeAddr.Line1, check.PayeeAddr.City})
     End Sub
+
+    <Fact>
+    Public Sub AccountQuery_ByName_ReturnsTheIdAndSyncToken()
+        Dim reason As String = "", listId As String = "", editSeq As String = ""
+        Assert.True(q.AccountAddSub("Service Income", AccountTypeEnum.Income, pOutReason:=reason), reason)
+        Assert.True(q.AccountQuerySub(pName:="Service Income", pOutListID:=listId, pOutEditSequence:=editSeq, pOutReason:=reason), reason)
+        Assert.NotEqual("", listId)
+        Assert.Equal("0", editSeq)
+    End Sub
 End Class
