@@ -230,8 +230,7 @@ ErrorHandler:
         ItemInventoryMod = New Intuit.Ipp.Data.Item
         ItemInventoryMod.Id = pListID
         ItemInventoryMod.SyncToken = pEditSequence
-        doItemInventoryCommon(ItemInventoryMod, "", "", "", "", 1, "")
-        rtnval = qbDoRequest("Item Inventory Mod Sub ", False, RequestMsgSetI, ResponseMsgSetI, False, True, Nothing, False, False, False, "", "", "", False, False, False, pOutReason)
+        rtnval = aQB.QBAPIItemModSub(ItemInventoryMod, Nothing, CType(-3, ItemTypeEnum), pName, pAccnt, Nothing, pAccntCOGS, Nothing, pDesc, Nothing, pPrice, Nothing, pTax, Nothing, Nothing, Nothing, "", Nothing, Nothing, Nothing, Nothing, Nothing, pParent, Nothing, Nothing, Nothing, True, pListID, pEditSequence, pAccntAsset, Nothing, "", pOutReason)
         fnDebug("Item Inventory Mod Sub Exit " & rtnval & " " & pOutReason, 5, False, True, True, False, False)
         Return rtnval
 ErrorHandler:

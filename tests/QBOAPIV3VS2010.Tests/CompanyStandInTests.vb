@@ -1,6 +1,7 @@
 Imports Intuit.Ipp.Core
 Imports Intuit.Ipp.Data
 Imports Intuit.Ipp.DataService
+Imports Intuit.Ipp.QueryFilter
 
 ' The library's list and transaction jobs against the local company stand-in, each test in a new store and realm.
 Public Class CompanyStandInTests
@@ -209,5 +210,20 @@ Public Class CompanyStandInTests
         Assert.True(q.AccountQuerySub(pName:="Service Income", pOutListID:=listId, pOutEditSequence:=editSeq, pOutReason:=reason), reason)
         Assert.NotEqual("", listId)
         Assert.Equal("0", editSeq)
+    End Sub
+
+    <Fact>
+    Public Sub ItemInventoryMod_StoresThePassedDescriptionAndPrice()
+        Dim reason As String = "", id As String = "", sync As String = ""
+        Assert.True(q.AccountAddSub("Sales", AccountTypeEnum.Income, pOutReason:=reason), reason)
+        Assert.True(q.AccountAddSub("Cost of Goods Sold", AccountTypeEnum.CostofGoodsSold, pOutReason:=reason), reason)
+        Assert.True(q.AccountAddSub("Inventory Asset", AccountTypeEnum.OtherCurrentAsset, pOutReason:=reason), reason)
+        Assert.True(q.ItemInventoryAddSub("Widget", "", "Old", "", "5", "Sales", "", "Cost of Goods Sold", "", "Inventory Asset", pQty:="3", pOutId:=id, pOutSyncToken:=sync, pOutReason:=reason), reason)
+
+        Assert.True(q.ItemInventoryModSub(id, sync, "Widget", "", "New", "7.5", "Sales", "Cost of Goods Sold", "Inventory Asset", pOutReason:=reason), reason)
+        Dim found As Item = New QueryService(Of Item)(q.theContext).ExecuteIdsQuery("Select * From Item Where Id = '" & id & "'").Single()
+        Assert.Equal("New", found.Description)
+        Assert.Equal(7.5D, found.UnitPrice)
+        Assert.Equal(3D, found.QtyOnHand)
     End Sub
 End Class
