@@ -143,7 +143,7 @@ TheExit:
         Else
             QBAddVal(TermsQuery.Id, pListID, False, "")
         End If
-        pOutListOf = QBAPIV3Cl.QBAPITermQuerySub(pName, Nothing, Nothing, pOutReason)
+        pOutListOf = QBAPIV3Cl.QBAPITermQuerySub(pName, pListID, Nothing, pOutReason)
         If pOutListOf IsNot Nothing AndAlso pOutListOf.Count > 0 Then
             For Each Term In pOutListOf
                 pCol.Add(Term)

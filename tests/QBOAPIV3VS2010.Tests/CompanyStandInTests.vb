@@ -226,4 +226,15 @@ Public Class CompanyStandInTests
         Assert.Equal(7.5D, found.UnitPrice)
         Assert.Equal(3D, found.QtyOnHand)
     End Sub
+
+    <Fact>
+    Public Sub TermsQuery_ByListId_ReturnsOnlyThatTerm()
+        Dim reason As String = "", firstId As String = "", secondId As String = "", outId As String = "", col As New Collection
+        Assert.True(q.TermsAddSub("Net 15", pOutListID:=firstId, pOutReason:=reason), reason)
+        Assert.True(q.TermsAddSub("Net 30", pOutListID:=secondId, pOutReason:=reason), reason)
+
+        Assert.True(q.TermsQuerySub(col, pListID:=secondId, pOutListId:=outId, pOutReason:=reason), reason)
+        Assert.Equal("Net 30", DirectCast(Assert.Single(col.Cast(Of Object)()), Term).Name)
+        Assert.Equal(secondId, outId)
+    End Sub
 End Class
