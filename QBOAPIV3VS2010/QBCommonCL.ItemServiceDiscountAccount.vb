@@ -249,7 +249,7 @@ SkipDone:
 
         End If
 
-        vList = QBAPIV3Cl.QBAPIAccountQuerySub(pFullName, pName, theContext, pListID, Nothing, Nothing, Nothing, "", "", False, pDoCol, pCol, pActiveStr, _
+        vList = QBAPIV3Cl.QBAPIAccountQuerySub(pFullName, pName, theContext, pListID, Nothing, pType, Nothing, "", "", False, pDoCol, pCol, pActiveStr, _
                                                pOutReason)
 
         If vList Is Nothing Then

@@ -204,12 +204,17 @@ Public Class CompanyStandInTests
     End Sub
 
     <Fact>
-    Public Sub AccountQuery_ByName_ReturnsTheIdAndSyncToken()
+    Public Sub AccountQuery_ByNameOrType_ReturnsThatAccountsIdAndSyncToken()
         Dim reason As String = "", listId As String = "", editSeq As String = ""
         Assert.True(q.AccountAddSub("Service Income", AccountTypeEnum.Income, pOutReason:=reason), reason)
         Assert.True(q.AccountQuerySub(pName:="Service Income", pOutListID:=listId, pOutEditSequence:=editSeq, pOutReason:=reason), reason)
         Assert.NotEqual("", listId)
         Assert.Equal("0", editSeq)
+
+        Dim bankId As String = ""
+        Assert.True(q.AccountAddSub("Checking", AccountTypeEnum.Bank, pOutListID:=bankId, pOutReason:=reason), reason)
+        Assert.True(q.AccountQuerySub(pType:="Bank", pOutListID:=listId, pOutReason:=reason), reason)
+        Assert.Equal(bankId, listId)
     End Sub
 
     <Fact>
