@@ -187,6 +187,16 @@ Partial Public Class QBAPIV3Cl
                 End If
                 sSQL = sSQL & " MaxResults 1000 "
 
+            ElseIf Not String.IsNullOrEmpty(pName) Then
+                Dim lVendors As List(Of Vendor) = QBAPIVendorQuerySub(pName, pOutReason:=pOutReason)
+                If aIsNothingOrEmpty(lVendors, "") Then
+                    pOutReason = "Vendor not found " & pName & " " & pOutReason
+                    GoTo GetOut
+                End If
+                vId = lVendors(0).Id
+                sSQL = "SELECT * FROM VendorCredit WHERE VendorRef = '" & vId.Replace("'", "\'") & "' "
+                vLimit = QBOGetLimit
+
             End If
 
 
@@ -406,9 +416,20 @@ GetOut:
 
         Else
 
+            sSQL = "SELECT * FROM CreditMemo "
             If Not pIDAR Is Nothing Then
                 vText = Join(pIDAR, ",")
                 sSQL = sSQL & " WHERE ID IN (" & vText & ")"
+                pDate = " AND "
+            ElseIf Not String.IsNullOrEmpty(pName) Then
+                QBAPICustomerQuerySub(pName, pOutId:=vId)
+                If vId = "" Then
+                    pOutReason = "Customer not found " & pName
+                    GoTo GetOut
+                End If
+                sSQL = sSQL & " WHERE CustomerRef = '" & vId.Replace("'", "\'") & "' "
+                pDate = " AND "
+                vLimit = QBOGetLimit
             End If
         End If
 

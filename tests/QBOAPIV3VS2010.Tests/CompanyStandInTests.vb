@@ -63,8 +63,9 @@ Public Class CompanyStandInTests
         Dim reason As String = "", custId As String = "", col As Collection = Nothing
         Assert.True(q.CustomerAddSub("Smith Co", pOutReason:=reason), reason)
         Assert.True(q.CustomerQuerySub("Smith Co", pOutListID:=custId, pOutReason:=reason), reason)
+        Dim jonesId As String = q.TheDataService.Add(New Customer With {.DisplayName = "Jones LLC"}).Id
         For Each amount As Decimal In {25D, 0D}
-            q.TheDataService.Add(New CreditMemo With {.DocNumber = "CM-" & amount, .CustomerRef = New ReferenceType With {.Value = custId}, .TxnDate = #7/1/2024#, .TxnDateSpecified = True,
+            q.TheDataService.Add(New CreditMemo With {.DocNumber = "CM-" & amount, .CustomerRef = New ReferenceType With {.Value = If(amount = 0D, jonesId, custId)}, .TxnDate = #7/1/2024#, .TxnDateSpecified = True,
                 .Line = {New Line With {.Amount = amount, .AmountSpecified = True, .DetailType = LineDetailTypeEnum.DescriptionOnly, .DetailTypeSpecified = True}}})
         Next
 
@@ -76,18 +77,23 @@ Public Class CompanyStandInTests
         Assert.Equal("CM-25", DirectCast(Assert.Single(col.Cast(Of Object)()), CreditMemo).DocNumber)
         Assert.True(q.CreditMemoQuerySub(pFromModDate:=Date.Today.AddDays(-1).ToString("yyyy-MM-dd"), pOpenedStr:="N", pDoCollection:=True, pCol:=col, pOutReason:=reason), reason)
         Assert.Equal("CM-25", DirectCast(Assert.Single(col.Cast(Of Object)()), CreditMemo).DocNumber)
+        Assert.True(q.CreditMemoQuerySub("Smith Co", pDoCollection:=True, pCol:=col, pOutReason:=reason), reason)
+        Assert.Equal("CM-25", DirectCast(Assert.Single(col.Cast(Of Object)()), CreditMemo).DocNumber)
     End Sub
 
     <Fact>
     Public Sub VendorCreditQuery_ByDocNumberOrUnpaid_FindsTheCredit()
         Dim reason As String = "", col As Collection = Nothing
+        Dim vendorId As String = q.TheDataService.Add(New Vendor With {.DisplayName = "Acme Supply"}).Id
         For Each amount As Decimal In {25D, 0D}
-            q.TheDataService.Add(New VendorCredit With {.DocNumber = "VC-" & amount, .Line = {New Line With {.Amount = amount, .AmountSpecified = True, .DetailType = LineDetailTypeEnum.DescriptionOnly, .DetailTypeSpecified = True}}})
+            q.TheDataService.Add(New VendorCredit With {.DocNumber = "VC-" & amount, .VendorRef = If(amount = 0D, Nothing, New ReferenceType With {.Value = vendorId}), .Line = {New Line With {.Amount = amount, .AmountSpecified = True, .DetailType = LineDetailTypeEnum.DescriptionOnly, .DetailTypeSpecified = True}}})
         Next
 
         Assert.True(q.VendorCreditQuerySub(pRefNo:="VC-25", pDoCollection:=True, pCol:=col, pOutReason:=reason), reason)
         Assert.Equal(25D, DirectCast(Assert.Single(col.Cast(Of Object)()), VendorCredit).Balance)
         Assert.True(q.VendorCreditQuerySub(pPaidStatus:=QBCommonCL.enPaidStatus.psNotPaidOnly, pDoCollection:=True, pCol:=col, pOutReason:=reason), reason)
+        Assert.Equal("VC-25", DirectCast(Assert.Single(col.Cast(Of Object)()), VendorCredit).DocNumber)
+        Assert.True(q.VendorCreditQuerySub("Acme Supply", pDoCollection:=True, pCol:=col, pOutReason:=reason), reason)
         Assert.Equal("VC-25", DirectCast(Assert.Single(col.Cast(Of Object)()), VendorCredit).DocNumber)
     End Sub
 
