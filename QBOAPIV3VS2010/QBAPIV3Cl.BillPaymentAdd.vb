@@ -159,6 +159,10 @@ Partial Public Class QBAPIV3Cl
         End If
         If pVendorId = "" Then
             aNdx = GetVendorNdx(pVendor, False, True, pVendorId, pgmFCCRAVSStreet, Nothing, pVendorId, pOutReason)
+            If aNdx < 0 Then
+                pOutReason = "Vendor not found " & pVendor & " " & pOutReason
+                GoTo NormalExit
+            End If
         End If
         pOutBillPayment.VendorRef = New ReferenceType With {.name = pVendor, .Value = pVendorId}
         pOutBillPayment.PayType = pPayType
