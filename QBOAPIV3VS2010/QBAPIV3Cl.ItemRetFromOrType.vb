@@ -199,7 +199,7 @@ Partial Public Class QBAPIV3Cl
 
             WhereAt = "GIRFOT Try Sales tax code "
             If pUpdateItemX Or pAddItemX Then
-                ItemXTaxCodeAR(ItemXndx) = GetItemTaxCode(pItemRet, "")
+                ItemXTaxCodeAR(ndx) = GetItemTaxCode(pItemRet, "")
             End If
 
 
@@ -217,39 +217,39 @@ Partial Public Class QBAPIV3Cl
             On Error GoTo ErrorHandler
             Call CheckItemXBounds(False, 200, 100, -33, False, False, "")
             If pUpdateItemX Or pAddItemX Then
-                ItemXTypeAR(ItemXndx) = pOrItemRet.Type
+                ItemXTypeAR(ndx) = pOrItemRet.Type
             End If
             If Not (pUpdateItemX = False And pAddItemX = False) Then
-                ItemXDescAR(ItemXndx) = pDesc
-                ItemXDescPurchAR(ItemXndx) = pDescOfPurch
-                ItemXFNAR(ItemXndx) = pFullyName
-                ItemXTypeAR(ItemXndx) = pOrType
-                ItemXNameAR(ItemXndx) = pName
+                ItemXDescAR(ndx) = pDesc
+                ItemXDescPurchAR(ndx) = pDescOfPurch
+                ItemXFNAR(ndx) = pFullyName
+                ItemXTypeAR(ndx) = pOrType
+                ItemXNameAR(ndx) = pName
 
-                ItemXIDAR(ItemXndx) = ItemID
+                ItemXIDAR(ndx) = ItemID
 
-                ItemXConfirmedAR(ItemXndx) = True
-                ItemXConfirmedRecentAR(ItemXndx) = True
-                ItemXPriceAR(ItemXndx) = PriceStr
-                ItemXCostAR(ItemXndx) = CostStr
+                ItemXConfirmedAR(ndx) = True
+                ItemXConfirmedRecentAR(ndx) = True
+                ItemXPriceAR(ndx) = PriceStr
+                ItemXCostAR(ndx) = CostStr
 
-                ItemXIDAR(ItemXndx) = ItemID
-                ItemXSyncTokenAR(ItemXndx) = pItemRet.SyncToken
-                ItemXPrefVendorAR(ItemXndx) = VendorID
-                ItemXAccntAssetAR(ItemXndx) = assetID
+                ItemXIDAR(ndx) = ItemID
+                ItemXSyncTokenAR(ndx) = pItemRet.SyncToken
+                ItemXPrefVendorAR(ndx) = VendorID
+                ItemXAccntAssetAR(ndx) = assetID
 
-                ItemXAccntCOGSExpAR(ItemXndx) = expenseID
-                ItemXAccntIncomeAR(ItemXndx) = incomeAcctID
+                ItemXAccntCOGSExpAR(ndx) = expenseID
+                ItemXAccntIncomeAR(ndx) = incomeAcctID
 
-                ItemXTypeAR(ItemXndx) = pOrType
+                ItemXTypeAR(ndx) = pOrType
 
-                ItemXTaxCodeAR(ItemXndx) = GetItemTaxCode(pItemRet, "")
+                ItemXTaxCodeAR(ndx) = GetItemTaxCode(pItemRet, "")
 
-                fnDebug("Get ItemRet From Or Type new 222 tax code=" & ItemXTaxCodeAR(ItemXndx) & " tax=" & ItemXTaxableAR(ItemXndx) & " Item=" & pFullyName & " ndx=" & ItemXndx, 8, False, True, True, False, False)
-                ItemXDateTimeCreatedStrAR(ItemXndx) = Format(pItemRet.MetaData.CreateTime, "yyyy-MM-dd HH:mm:ss")
-                ItemXDateTimeModStrAR(ItemXndx) = Format(pItemRet.MetaData.LastUpdatedTime, "yyyy-MM-dd HH:mm:ss")
+                fnDebug("Get ItemRet From Or Type new 222 tax code=" & ItemXTaxCodeAR(ndx) & " tax=" & ItemXTaxableAR(ndx) & " Item=" & pFullyName & " ndx=" & ndx, 8, False, True, True, False, False)
+                ItemXDateTimeCreatedStrAR(ndx) = Format(pItemRet.MetaData.CreateTime, "yyyy-MM-dd HH:mm:ss")
+                ItemXDateTimeModStrAR(ndx) = Format(pItemRet.MetaData.LastUpdatedTime, "yyyy-MM-dd HH:mm:ss")
 
-                QBGetVal(pItemRet.Sku, ItemXSKUAR(ItemXndx), False, False, False)
+                QBGetVal(pItemRet.Sku, ItemXSKUAR(ndx), False, False, False)
                 On Error Resume Next
                 On Error GoTo ErrorHandler
 

@@ -240,30 +240,30 @@ Still_Good:
 
             ItemXTypeAR(ItemXndx) = pOrItemRet.Type
             If pUpdateItemX OrElse pAddItemX Then
-                ItemXDescAR(ItemXndx) = descStr
-                ItemXDescAR(ItemXndx) = purchaseDescStr
-                ItemXFNAR(ItemXndx) = fullNameStr
-                ItemXTypeAR(ItemXndx) = itemType
-                ItemXNameAR(ItemXndx) = nameStr
-                ItemXIDAR(ItemXndx) = itemId
-                ItemXConfirmedAR(ItemXndx) = True
-                ItemXConfirmedRecentAR(ItemXndx) = True
+                ItemXDescAR(itemNdx) = descStr
+                ItemXDescAR(itemNdx) = purchaseDescStr
+                ItemXFNAR(itemNdx) = fullNameStr
+                ItemXTypeAR(itemNdx) = itemType
+                ItemXNameAR(itemNdx) = nameStr
+                ItemXIDAR(itemNdx) = itemId
+                ItemXConfirmedAR(itemNdx) = True
+                ItemXConfirmedRecentAR(itemNdx) = True
 
-                ItemXPriceAR(ItemXndx) = PriceStr
-                ItemXCostAR(ItemXndx) = CostStr
-                ItemXIDAR(ItemXndx) = itemId
-                ItemXSyncTokenAR(ItemXndx) = itemRet.SyncToken
-                ItemXPrefVendorAR(ItemXndx) = prefVendorStr
-                ItemXTypeAR(ItemXndx) = itemType
+                ItemXPriceAR(itemNdx) = PriceStr
+                ItemXCostAR(itemNdx) = CostStr
+                ItemXIDAR(itemNdx) = itemId
+                ItemXSyncTokenAR(itemNdx) = itemRet.SyncToken
+                ItemXPrefVendorAR(itemNdx) = prefVendorStr
+                ItemXTypeAR(itemNdx) = itemType
 
                 'ARTC Make Tax Code same in Item and Aritem
-                ItemXTaxCodeAR(ItemXndx) = GetItemTaxCode(itemRet, "")
-                fnDebug("Get ItemRet From Or Type new 222 tax code=" & ItemXTaxCodeAR(ItemXndx) & " Item=" & fullNameStr & " ndx=" & ItemXndx, 8, False, True, True, False, False)
+                ItemXTaxCodeAR(itemNdx) = GetItemTaxCode(itemRet, "")
+                fnDebug("Get ItemRet From Or Type new 222 tax code=" & ItemXTaxCodeAR(itemNdx) & " Item=" & fullNameStr & " ndx=" & itemNdx, 8, False, True, True, False, False)
 
                 If itemRet.MetaData.CreateTimeSpecified Then
-                    ItemXDateTimeCreatedStrAR(ItemXndx) = Format(itemRet.MetaData.CreateTime, "yyyy-MM-dd HH:mm:ss")
+                    ItemXDateTimeCreatedStrAR(itemNdx) = Format(itemRet.MetaData.CreateTime, "yyyy-MM-dd HH:mm:ss")
                 End If
-                ItemXDateTimeModStrAR(ItemXndx) = Format(itemRet.MetaData.LastUpdatedTime, "yyyy-MM-dd HH:mm:ss")
+                ItemXDateTimeModStrAR(itemNdx) = Format(itemRet.MetaData.LastUpdatedTime, "yyyy-MM-dd HH:mm:ss")
 
                 If pAddItemX Then
                     ItemXndx = ItemXndx + 1

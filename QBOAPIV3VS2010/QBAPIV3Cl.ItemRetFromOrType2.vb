@@ -278,25 +278,25 @@ ExitSelect:
 
             If pUpdateItemX OrElse pAddItemX Then ' Update the item ar
 
-                ItemXDescAR(ItemXndx) = ItemDesc
-                ItemXFNAR(ItemXndx) = ItemX
-                ItemXTypeAR(ItemXndx) = Orir
-                ItemXNameAR(ItemXndx) = Item
-                ItemXIDAR(ItemXndx) = ItemID
-                ItemXConfirmedAR(ItemXndx) = True
-                ItemXConfirmedRecentAR(ItemXndx) = True
-                ItemXPriceAR(ItemXndx) = PriceStr
-                ItemXCostAR(ItemXndx) = CostStr
-                ItemXIDAR(ItemXndx) = ItemID
-                ItemXSyncTokenAR(ItemXndx) = ItemRet.SyncToken
-                ItemXPrefVendorAR(ItemXndx) = ItemPrefVendor
-                ItemXTypeAR(ItemXndx) = Orir
-                ItemXTaxCodeAR(ItemXndx) = GetItemTaxCode(pOrItemRet)
-                fnDebug("Get ItemRet From Or Type new 222 tax code=" & ItemXTaxCodeAR(ItemXndx) & " tax=" & ItemXTaxableAR(ItemXndx) & " Item=" & ItemX & " ndx=" & ItemXndx, 8, False, True, True, False, False)
+                ItemXDescAR(NdxMax) = ItemDesc
+                ItemXFNAR(NdxMax) = ItemX
+                ItemXTypeAR(NdxMax) = Orir
+                ItemXNameAR(NdxMax) = Item
+                ItemXIDAR(NdxMax) = ItemID
+                ItemXConfirmedAR(NdxMax) = True
+                ItemXConfirmedRecentAR(NdxMax) = True
+                ItemXPriceAR(NdxMax) = PriceStr
+                ItemXCostAR(NdxMax) = CostStr
+                ItemXIDAR(NdxMax) = ItemID
+                ItemXSyncTokenAR(NdxMax) = ItemRet.SyncToken
+                ItemXPrefVendorAR(NdxMax) = ItemPrefVendor
+                ItemXTypeAR(NdxMax) = Orir
+                ItemXTaxCodeAR(NdxMax) = GetItemTaxCode(pOrItemRet)
+                fnDebug("Get ItemRet From Or Type new 222 tax code=" & ItemXTaxCodeAR(NdxMax) & " tax=" & ItemXTaxableAR(NdxMax) & " Item=" & ItemX & " ndx=" & NdxMax, 8, False, True, True, False, False)
 
-                ItemXDateTimeCreatedStrAR(ItemXndx) = Format(ItemRet.MetaData.CreateTime, "yyyy-MM-dd HH:mm:ss")
-                ItemXDateTimeModStrAR(ItemXndx) = Format(ItemRet.MetaData.LastUpdatedTime, "yyyy-MM-dd HH:mm:ss")
-                QBGetVal(ItemRet.Sku, ItemXSKUAR(ItemXndx), False, False, False)
+                ItemXDateTimeCreatedStrAR(NdxMax) = Format(ItemRet.MetaData.CreateTime, "yyyy-MM-dd HH:mm:ss")
+                ItemXDateTimeModStrAR(NdxMax) = Format(ItemRet.MetaData.LastUpdatedTime, "yyyy-MM-dd HH:mm:ss")
+                QBGetVal(ItemRet.Sku, ItemXSKUAR(NdxMax), False, False, False)
 
 
                 If pAddItemX Then
