@@ -35,6 +35,7 @@ Partial Public Class QBCommonCL
         Dim ItemQuery As Intuit.Ipp.Data.Item
         Dim IterationCount As Integer
         Dim Method As String
+        Dim ListIDSQL As String = ""
 
         DebugMsg = "Item Inventory Query  entered " & pName
         FnDebug(DebugMsg, 5, False, True, True, False, False)
@@ -47,11 +48,13 @@ Partial Public Class QBCommonCL
         ElseIf Len(pName) > 0 AndAlso pMatchCriteria <= -1 Then
         End If
 
-        If Len(pListIDAR) Then
+        If IsArray(pListIDAR) Then
             itemIDSearch = True
             For i = 0 To UBound(pListIDAR)
                 ItemQuery.Id = pListIDAR(i)
+                ListIDSQL = ListIDSQL & ",'" & Replace(pListIDAR(i), "'", "\'") & "'"
             Next i
+            ListIDSQL = "SELECT * FROM Item WHERE Id IN (" & Mid(ListIDSQL, 2) & ") "
         Else
             QBAddVal(ItemQuery.Id, pListID, False, "")
         End If
@@ -62,7 +65,7 @@ Partial Public Class QBCommonCL
             ResponseMsgSetI = Nothing
 
             Dim item1 As List(Of Intuit.Ipp.Data.Item) = QBAPIV3Cl.QBAPIItemQuerySub(pName,
-                                                     pListID, "",
+                                                     pListID, ListIDSQL,
                                                     False, Intuit.Ipp.Data.ItemTypeEnum.NonInventory,
                                                      Nothing,
                                                     True, True, False, QBAPIV3Cl.ENMatchCriterion.mcNone,

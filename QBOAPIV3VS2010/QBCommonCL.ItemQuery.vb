@@ -70,6 +70,8 @@ Partial Public Class QBCommonCL
     Dim IteratorID As String
     Dim DoFurtherFilter As Boolean
     Dim FurtherFilterDateTimeStr As String
+    Dim FurtherFilterSQL As String = ""
+    Dim FurtherFilterJoin As String = " WHERE "
     Dim TestOutCollection As Collection = Nothing
     Dim NewRetBln As Boolean
     Dim msgstr As String
@@ -154,11 +156,13 @@ Partial Public Class QBCommonCL
       GoTo SkipQCntr
     End If
 
-    If Len(pListIDAR) Then
+    If Not pListIDAR Is Nothing Then
       DoFurtherFilter = True
       For tdx = 0 To UBound(pListIDAR)
         ItemQuery.Id = pListIDAR(tdx)
+        FurtherFilterSQL = FurtherFilterSQL & ",'" & Replace(pListIDAR(tdx), "'", "\'") & "'"
       Next tdx
+      FurtherFilterSQL = "SELECT * FROM Item WHERE Id IN (" & Mid(FurtherFilterSQL, 2) & ") "
       GoTo SkipQCntr
     End If
 
@@ -173,6 +177,7 @@ Partial Public Class QBCommonCL
       If pNameEndsWith = "" _
       And (pMatchCriteria >= 0 And pName <> "") = False Then
         If pFromModDate <> "" Or pToModDate <> "" Then
+          FurtherFilterSQL = "SELECT * FROM Item "
           If pFromModTime <> "" Then
             FurtherFilterDateTimeStr = Year(CDate(pFromModDate)) _
              & "-" & Format(Month(CDate(pFromModDate)), "00") & "-" _
@@ -182,7 +187,12 @@ Partial Public Class QBCommonCL
              & Format(Second(CDate(pFromModTime)), "00")
           Else
             If pFromModDate <> "" Then
+              FurtherFilterDateTimeStr = Format(CDate(pFromModDate), "yyyy-MM-dd")
             End If
+          End If
+          If pFromModDate <> "" Then
+            FurtherFilterSQL = FurtherFilterSQL & FurtherFilterJoin & "MetaData.LastUpdatedTime >= '" & Replace(FurtherFilterDateTimeStr, " ", "T") & "' "
+            FurtherFilterJoin = " AND "
           End If
           If pToModTime <> "" Then
             FurtherFilterDateTimeStr = Year(CDate(pToModDate)) _
@@ -193,7 +203,11 @@ Partial Public Class QBCommonCL
              & Format(Second(CDate(pToModTime)), "00")
           Else
             If pToModDate <> "" Then
+              FurtherFilterDateTimeStr = Format(CDate(pToModDate), "yyyy-MM-dd")
             End If
+          End If
+          If pToModDate <> "" Then
+            FurtherFilterSQL = FurtherFilterSQL & FurtherFilterJoin & "MetaData.LastUpdatedTime <= '" & Replace(FurtherFilterDateTimeStr, " ", "T") & "' "
           End If
         Else
           If DoingQBOE = True Then
@@ -201,8 +215,12 @@ Partial Public Class QBCommonCL
 
         End If
 
+      ElseIf pNameEndsWith <> "" Then
+        FurtherFilterSQL = "SELECT * FROM Item WHERE Name LIKE '%" & Replace(pNameEndsWith, "'", "\'") & "' "
       End If
 
+    Else
+      FurtherFilterSQL = "SELECT * FROM Item WHERE Name LIKE '" & Replace(pNameStartsWith, "'", "\'") & "%" & Replace(pNameEndsWith, "'", "\'") & "' "
     End If
 
 
@@ -219,7 +237,7 @@ SkipQCntr:
     ItemsRetListIE = Nothing
 
     While IteratorCntRemain
-      ItemsRetListIE = QBAPIItemQuerySub(pName, pListID, "", False, 0,
+      ItemsRetListIE = QBAPIItemQuerySub(pName, pListID, FurtherFilterSQL, False, 0,
         Nothing, True, True, False, -4, "", "", False, "", False, Nothing,
         0, -33, -3, Nothing, Nothing, pAddToARandCollection, "", "", pOutReason)
       If IteratorDoFirst = True Then

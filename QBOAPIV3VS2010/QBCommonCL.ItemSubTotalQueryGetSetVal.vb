@@ -50,10 +50,27 @@ Partial Public Class QBCommonCL
 
         Dim mRecCnt As Integer
         Dim mLoopCnt As Integer
+        Dim mSQL As String = "SELECT * FROM Item "
+        Dim mJoin As String = " WHERE "
+        If pActive <> ENActiveStatus.asAll Then
+            mSQL = mSQL & mJoin & "Active = " & If(pActive = ENActiveStatus.asActiveOnly, "true", "false") & " " : mJoin = " AND "
+        End If
+        If pFromModDate <> "" Then mSQL = mSQL & mJoin & "MetaData.LastUpdatedTime >= '" & Format(CDate(pFromModDate), "yyyy-MM-dd") & "' " : mJoin = " AND "
+        If pToModDate <> "" Then mSQL = mSQL & mJoin & "MetaData.LastUpdatedTime <= '" & Format(CDate(pToModDate), "yyyy-MM-dd") & "' " : mJoin = " AND "
+        If pFromCreatedDate <> "" Then mSQL = mSQL & mJoin & "MetaData.CreateTime >= '" & Format(CDate(pFromCreatedDate), "yyyy-MM-dd") & "' " : mJoin = " AND "
+        If pToCreatedDate <> "" Then mSQL = mSQL & mJoin & "MetaData.CreateTime <= '" & Format(CDate(pToCreatedDate), "yyyy-MM-dd") & "' " : mJoin = " AND "
+        If IsArray(pListIDAR) Then
+            Dim mIds As String = ""
+            For Each mId As String In pListIDAR
+                mIds = mIds & ",'" & Replace(mId, "'", "\'") & "'"
+            Next
+            mSQL = mSQL & mJoin & "Id IN (" & Mid(mIds, 2) & ") " : mJoin = " AND "
+        End If
+        If mJoin = " WHERE " OrElse pName <> "" OrElse pListID <> "" Then mSQL = ""
         For mRecCnt = 1 To 1
             mCol = QBAPIV3Cl.QBAPIItemQuerySub(pName, _
-                                        Nothing, _
-                                        "", _
+                                        pListID, _
+                                        mSQL, _
                                         False, _
                                         CType(9, Intuit.Ipp.Data.ItemTypeEnum), _
                                         Nothing, _
@@ -77,6 +94,7 @@ Partial Public Class QBCommonCL
                                         "", _
                                         pOutReason _
                                         )
+            If Response IsNot Nothing Then
             StatusCode = Response.StatusCode
             StatusMessage = Response.StatusMessage
             StatusSeverity = Response.StatusSeverity
@@ -91,6 +109,7 @@ Partial Public Class QBCommonCL
                 Else
                     GoTo zNoData
                 End If
+            End If
             End If
 
             If mCol Is Nothing Then
