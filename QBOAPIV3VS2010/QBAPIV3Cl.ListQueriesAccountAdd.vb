@@ -166,6 +166,7 @@ Partial Public Class QBAPIV3Cl
             If String.IsNullOrEmpty(pName) = True AndAlso String.IsNullOrEmpty(pId) = True Then
                 SQLStr = "SELECT * FROM employee "
                 oRetIdFldVal = mQueryService.ExecuteIdsQuery(SQLStr)
+                If Not ThisIsAWebApp Then Return New List(Of Employee)(CType(oRetIdFldVal, IEnumerable(Of Employee)))
                 tmpList = RestHelper.getEmployeeList(GetMyRestProfile())
                 Return tmpList
 

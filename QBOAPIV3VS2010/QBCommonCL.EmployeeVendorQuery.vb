@@ -55,7 +55,7 @@ Partial Public Class QBCommonCL
         ItemServiceRetList = QBAPIItemQuerySub(pItem, pListID, "", False, CType(0, Intuit.Ipp.Data.ItemTypeEnum), Nothing, True, True, False, _
                                                CType(-4, QBAPIV3Cl.ENMatchCriterion), "", "", False, "", False, Nothing, 0, -33, _
                                                CType(-3, Intuit.Ipp.Data.ItemTypeEnum), Nothing, Nothing, False, "", "", pOutReason)
-        Response = ResponseMsgSetD.ResponseList(0)
+        If ResponseMsgSetD IsNot Nothing Then Response = ResponseMsgSetD.ResponseList(0)
         If ItemServiceRetList IsNot Nothing Then 'v3
             ItemServiceQuerySub = True
             NumItems = ItemServiceRetList.Count
@@ -175,6 +175,8 @@ derror:
 
 
                         For Each EmployeeRet In EmployeeRetList
+                            If pFromModDate <> "" AndAlso EmployeeRet.MetaData.LastUpdatedTime < CDate(Trim(pFromModDate & " " & pFromModTime)) Then Continue For
+                            If pToModDate <> "" AndAlso EmployeeRet.MetaData.LastUpdatedTime > CDate(pToModDate & " " & If(pToModTime = "", "23:59:59", pToModTime)) Then Continue For
                             RetItemIdx = RetItemIdx + 1
                             EmployeeQuerySub = True
                             On Error Resume Next
