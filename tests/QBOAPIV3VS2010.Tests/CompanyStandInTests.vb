@@ -201,12 +201,72 @@ Public Class CompanyStandInTests
     End Sub
 
     <Fact>
-    Public Sub BillPaymentByCheck_WithAPayeeAddress_IsBuiltWithIt()
+    Public Sub BillPaymentByCheck_WithAPayeeAddress_IsBuiltWithIt_ButNotForAnUnknownVendor()
         Dim reason As String = "", bp As BillPayment = Nothing, addr(16) As String
         addr(0) = "12 Main St" : addr(13) = "Springfield"
         Assert.True(QBAPIV3Cl.QBAPIBillPaymentAddSub(bp, BillPaymentTypeEnum.Check, "80", "Acme Supply", "1", "Checking", "2", "Accounts Payable", "3", pAddrAR:=addr, pOutReason:=reason), reason)
         Dim check As BillPaymentCheck = DirectCast(bp.AnyIntuitObject, BillPaymentCheck)
         Assert.Equal({"12 Main St", "Springfield"}, {check.PayeeAddr.Line1, check.PayeeAddr.City})
+
+        Assert.False(QBAPIV3Cl.QBAPIBillPaymentAddSub(Nothing, BillPaymentTypeEnum.Check, "80", "Nobody Inc", "", "Checking", "2", "Accounts Payable", "3", pOutReason:=reason))
+        Assert.StartsWith("Vendor not found Nobody Inc", reason)
+    End Sub
+
+    <Fact>
+    Public Sub ItemQueries_ByIdListModifiedDateOrNamePart_ReturnOnlyThoseItems()
+        Dim reason As String = "", ids As New List(Of String), count As Integer, col As New Collection
+        Dim tomorrow As String = Date.Today.AddDays(1).ToString("MM/dd/yyyy"), today As String = Date.Today.ToString("MM/dd/yyyy")
+        For Each name As String In {"Consulting", "Design", "Cleanup"}
+            ids.Add(q.TheDataService.Add(New Item With {.Name = name, .Type = ItemTypeEnum.Service, .TypeSpecified = True}).Id)
+        Next
+
+        Assert.True(q.ItemQuerySub(pListIDAR:={ids(0), ids(2)}, pOutCnt:=count, pOutReason:=reason), reason)
+        Assert.Equal(2, count)
+        Assert.True(q.ItemQuerySub(pFromModDate:=today, pToModDate:=today, pOutCnt:=count, pOutReason:=reason), reason)
+        Assert.Equal(3, count)
+        q.ItemQuerySub(pFromModDate:=tomorrow, pOutCnt:=count, pOutReason:=reason)
+        Assert.Equal(0, count)
+        Assert.True(q.ItemQuerySub(pNameStartsWith:="C", pNameEndsWith:="up", pOutCnt:=count, pOutObj:=Nothing, pOutReason:=reason), reason)
+        Assert.Equal(1, count)
+
+        Assert.True(q.ItemInventoryQuerySub(pListIDAR:=New String() {ids(1)}, pCol:=col, pOutReason:=reason), reason)
+        Assert.Equal("Design", DirectCast(Assert.Single(col.Cast(Of Object)()), Item).Name)
+        Assert.True(q.ItemSubTotalQuerySub(pListIDAR:=New String() {ids(2)}, pCol:=col, pOutReason:=reason), reason)
+        Assert.Equal("Cleanup", DirectCast(Assert.Single(col.Cast(Of Object)()), Item).Name)
+        Assert.True(q.ItemSubTotalQuerySub(pFromModDate:=tomorrow, pCol:=col, pOutReason:=reason), reason)
+        Assert.Empty(col)
+    End Sub
+
+    <Fact>
+    Public Sub EmployeeQuery_ByModifiedDate_ReturnsOnlyThoseModifiedInTheRange()
+        Dim reason As String = "", col As New Collection
+        q.TheDataService.Add(New Employee With {.DisplayName = "Ann Lee"})
+
+        Assert.True(q.EmployeeQuerySub(pFromModDate:=Date.Today.AddDays(-1).ToString("MM/dd/yyyy"), pToModDate:=Date.Today.ToString("MM/dd/yyyy"), pCol:=col, pOutReason:=reason), reason)
+        Assert.Single(col)
+        Assert.False(q.EmployeeQuerySub(pFromModDate:=Date.Today.AddDays(1).ToString("MM/dd/yyyy"), pCol:=col, pOutReason:=reason))
+    End Sub
+
+    <Fact>
+    Public Sub GetItemRetFromOrType_UpdatingAnItem_WritesTheGivenSlot()
+        Dim copies As New List(Of Func(Of Item, Boolean, Integer, Item)) From {
+            Function(i, add, ndx) q.aQB.GetItemRetFromOrType(i, add, Not add, ndx),
+            Function(i, add, ndx) q.aQB.GetItemRetFromOrType1(i, add, Not add, ndx),
+            Function(i, add, ndx) q.aQB.GetItemRetFromOrType2(i, add, Not add, ndx)}
+        QBAPIV3Cl.CheckItemXBounds()
+        For Each getItemRet In copies
+            Dim slot As Integer = QBAPIV3Cl.ItemXndx
+            Dim items As New List(Of Item)
+            For Each name As String In {"Consulting", "Design"}
+                items.Add(New Item With {.Name = name, .FullyQualifiedName = name, .Type = ItemTypeEnum.Service, .Id = CStr(items.Count + 1), .SyncToken = "0", .MetaData = New ModificationMetaData})
+                getItemRet(items.Last(), True, 0)
+            Next
+
+            items(0).SyncToken = "1"
+            getItemRet(items(0), False, slot)
+            Assert.Equal({"1", "Design", "0"}, {QBAPIV3Cl.ItemXSyncTokenAR(slot), QBAPIV3Cl.ItemXNameAR(slot + 1), QBAPIV3Cl.ItemXSyncTokenAR(slot + 1)})
+            Assert.NotEqual("1", QBAPIV3Cl.ItemXSyncTokenAR(QBAPIV3Cl.ItemXndx))
+        Next
     End Sub
 
     <Fact>
