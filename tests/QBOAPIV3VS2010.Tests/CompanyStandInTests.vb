@@ -229,6 +229,7 @@ Public Class CompanyStandInTests
         Assert.True(q.ItemQuerySub(pNameStartsWith:="C", pNameEndsWith:="up", pOutCnt:=count, pOutObj:=Nothing, pOutReason:=reason), reason)
         Assert.Equal(1, count)
 
+        Assert.True(q.ItemServiceQuerySub("Design", pCol:=col, pOutReason:=reason), reason)
         Assert.True(q.ItemInventoryQuerySub(pListIDAR:=New String() {ids(1)}, pCol:=col, pOutReason:=reason), reason)
         Assert.Equal("Design", DirectCast(Assert.Single(col.Cast(Of Object)()), Item).Name)
         Assert.True(q.ItemSubTotalQuerySub(pListIDAR:=New String() {ids(2)}, pCol:=col, pOutReason:=reason), reason)
